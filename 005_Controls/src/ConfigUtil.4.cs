@@ -162,7 +162,7 @@ public sealed partial class ConfigUtil
     public static void ApplyUpdateOptions()
     {
         // Only the bxh call depends on the amz[511] check. The removals below run either way.
-        if (MainForm.bvy(ref MainForm.amz[511]))
+        if (MainForm.bvy(ref MainForm.LangStrings[511]))
         {
             MainForm.bxh(StringLookup.btg(-1445291910), 1);
         }
@@ -250,7 +250,7 @@ public sealed partial class ConfigUtil
         string listFile = StringLookup.btg(-1445287405);
         // The file is read and rewritten only when both the amz[187] check and HasMatchingFile
         // pass. Otherwise it is left untouched.
-        if (MainForm.bvy(ref MainForm.amz[187]) && MainForm.HasMatchingFile(listFile))
+        if (MainForm.bvy(ref MainForm.LangStrings[187]) && MainForm.HasMatchingFile(listFile))
         {
             StringCollection lines = new StringCollection();
             MainForm.ProcessList(listFile, ref lines);
@@ -334,7 +334,7 @@ public sealed partial class ConfigUtil
             ho(StringLookup.btg(id));
         }
         // Only this one step is skipped when the amz[261] check passes.
-        if (!MainForm.bvy(ref MainForm.amz[261]))
+        if (!MainForm.bvy(ref MainForm.LangStrings[261]))
         {
             ho(StringLookup.btg(-1445272767));
         }
@@ -345,7 +345,7 @@ public sealed partial class ConfigUtil
     {
         // ApplyExceptionRules runs before every other step here, and only when the amz[245] check
         // passes.
-        if (MainForm.bvy(ref MainForm.amz[245]))
+        if (MainForm.bvy(ref MainForm.LangStrings[245]))
         {
             ApplyExceptionRules();
         }
@@ -428,7 +428,7 @@ public sealed partial class ConfigUtil
         MainForm.LoadFileEntries(StringLookup.btg(-1445269538));
         MainForm.RemoveEntriesContaining(StringLookup.btg(-1445269566));
         // These two identifiers are removed only when the amz[279] check fails.
-        if (!MainForm.bvy(ref MainForm.amz[279]))
+        if (!MainForm.bvy(ref MainForm.LangStrings[279]))
         {
             RemoveIdentifierEntries(StringLookup.btg(-1445270478));
             RemoveIdentifierEntries(StringLookup.btg(-1445270493));
@@ -445,7 +445,7 @@ public sealed partial class ConfigUtil
         ho(ref MainForm.aik, StringLookup.btg(-1445270439));
         ho(ref MainForm.aik, StringLookup.btg(-1445293794));
         // The gate here is bxr on amz[307], not bvy. Only AppendQuoted depends on it.
-        if (MainForm.bxr(ref MainForm.amz[307]))
+        if (MainForm.bxr(ref MainForm.LangStrings[307]))
         {
             AppendQuoted(StringLookup.btg(-1445270456));
         }
@@ -628,7 +628,7 @@ public sealed partial class ConfigUtil
     {
         // LoadOptionalModules runs before the loads below, and only when the amz[133] check
         // passes.
-        if (MainForm.bvy(ref MainForm.amz[133]))
+        if (MainForm.bvy(ref MainForm.LangStrings[133]))
         {
             LoadOptionalModules();
         }

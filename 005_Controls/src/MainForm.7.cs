@@ -3,7 +3,7 @@ using System.IO;
 using System.Collections.Specialized;
 using Microsoft.Win32;
 using System.Xml.Serialization;
-using MCDBNET2;
+using LorbeZo;
 using Gui;
 using System.Security.Cryptography;
 using System.Windows.Forms;
@@ -339,12 +339,12 @@ public sealed partial class MainForm : Form
 				found = true;
 				StringCollection lines = new StringCollection();
 				MainForm.biz(fileName, ref lines);
-				if (!secondValue.Equals(MainForm.amz[1433]))
+				if (!secondValue.Equals(MainForm.LangStrings[1433]))
 				{
 					MainForm.bjd(StringLookup.btg(-1445439033), ref lines);
 					MainForm.biz(StringLookup.btg(-1445419470) + secondValue + StringLookup.btg(-1445330342), ref lines, StringLookup.btg(-1445419479));
 				}
-				if (!firstValue.Equals(MainForm.amz[50]))
+				if (!firstValue.Equals(MainForm.LangStrings[50]))
 				{
 					MainForm.bjd(StringLookup.btg(-1445419515), ref lines);
 					MainForm.bjd(StringLookup.btg(-1445419393), ref lines);
@@ -521,7 +521,7 @@ public sealed partial class MainForm : Form
 			}
 		}
 		entries.Clear();
-		if (MainForm.bxr(ref MainForm.amz[1769]))
+		if (MainForm.bxr(ref MainForm.LangStrings[1769]))
 		{
 			aiz.Add(StringLookup.btg(-1445419381));
 			aiz.Add(StringLookup.btg(-1445419293));
@@ -582,7 +582,7 @@ public sealed partial class MainForm : Form
 				{
 					foreach (CatalogNode childNode in parentNode.Nodes)
 					{
-						if (childNode.bqz().Equals(MainForm.amz[541]) && azd.bzp(childNode) == NodeKind.NodeCheckState.Checked)
+						if (childNode.bqz().Equals(MainForm.LangStrings[541]) && azd.bzp(childNode) == NodeKind.NodeCheckState.Checked)
 						{
 							// Blanked rather than removed, so indexes stay stable while iterating.
 							// Blank lines are presumably dropped when the list is written or
@@ -599,7 +599,7 @@ public sealed partial class MainForm : Form
 				{
 					foreach (CatalogNode childNode in parentNode.Nodes)
 					{
-						if (childNode.bqz().Equals(MainForm.amz[1442]) && azd.bzp(childNode) == NodeKind.NodeCheckState.Checked)
+						if (childNode.bqz().Equals(MainForm.LangStrings[1442]) && azd.bzp(childNode) == NodeKind.NodeCheckState.Checked)
 						{
 							air[i] = string.Empty;
 							break;
@@ -611,7 +611,7 @@ public sealed partial class MainForm : Form
 			{
 				if (!ahx)
 				{
-					if (MainForm.bxr(ref MainForm.amz[259]))
+					if (MainForm.bxr(ref MainForm.LangStrings[259]))
 					{
 						if (MainForm.bxn(StringLookup.btg(-1445265967)))
 						{
@@ -648,7 +648,7 @@ public sealed partial class MainForm : Form
 							}
 						}
 					}
-					if (MainForm.bxr(ref MainForm.amz[349]) && MainForm.bxn(StringLookup.btg(-1445444995)))
+					if (MainForm.bxr(ref MainForm.LangStrings[349]) && MainForm.bxn(StringLookup.btg(-1445444995)))
 					{
 						if (apb < apc)
 						{

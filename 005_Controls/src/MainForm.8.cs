@@ -276,7 +276,7 @@ public sealed partial class MainForm : Form
 
             if (!System.IO.File.Exists(targetPath))
 			{
-                if (MessageBox.Show(amz[1555] + agd + fileName + (StringLookup.btg((-1445417935))) + amz[1549] + (StringLookup.btg((-1445233652))) + amz[1556], amz[624], MessageBoxButtons.YesNo, MessageBoxIcon.Error) == DialogResult.Yes)
+                if (MessageBox.Show(LangStrings[1555] + agd + fileName + (StringLookup.btg((-1445417935))) + LangStrings[1549] + (StringLookup.btg((-1445233652))) + LangStrings[1556], LangStrings[624], MessageBoxButtons.YesNo, MessageBoxIcon.Error) == DialogResult.Yes)
 				{
                     // File.Move throws if the destination exists, so any plain-named file is
                     // removed first. After the move the replaced-suffix file is gone from the
@@ -336,14 +336,14 @@ public sealed partial class MainForm : Form
         }
 		else
 		{
-            MessageBox.Show(amz[888] + (StringLookup.btg((-1445439494))) + fileName, amz[624], MessageBoxButtons.OK, MessageBoxIcon.Error);
+            MessageBox.Show(LangStrings[888] + (StringLookup.btg((-1445439494))) + fileName, LangStrings[624], MessageBoxButtons.OK, MessageBoxIcon.Error);
         }
 
         // This check runs after every branch, so a file found nowhere produces this message as
         // well as the one above.
         if (!System.IO.File.Exists(targetPath))
 		{
-            MessageBox.Show(amz[1555] + agd + fileName + (StringLookup.btg((-1445417925))) + amz[1549], amz[624], MessageBoxButtons.OK, MessageBoxIcon.Error);
+            MessageBox.Show(LangStrings[1555] + agd + fileName + (StringLookup.btg((-1445417925))) + LangStrings[1549], LangStrings[624], MessageBoxButtons.OK, MessageBoxIcon.Error);
         }
     }
 

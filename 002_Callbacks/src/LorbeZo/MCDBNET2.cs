@@ -106,6 +106,16 @@ namespace LorbeZo
 
 		private readonly MCDBControl.MsgControl msgControl;
 
+		/// <summary>
+		/// Makes the message window first, so that the native engine is made with its handle.
+		/// </summary>
+		public unsafe MCDBControl()
+		{
+			msgControl = new MsgControl();
+			msgControl.SetMCDBControl(this);
+			mcdb = Module1.NewMCDBurner(Handle);
+		}
+
 		public unsafe string AuthorizationName { get { return m_AuthName; } 
 			set {
 				// The value is copied into an ANSI buffer on the global heap for the native call;
@@ -352,6 +362,19 @@ namespace LorbeZo
 		public unsafe Int32 ErrorNumber()
 		{
 			return (Int32)Module1.GetErrNo(mcdb);
+		}
+		public unsafe string ErrorString()
+		{
+			return Marshal.PtrToStringAnsi((IntPtr)(void*)Module1.GetErrString(mcdb));
+		}
+		public unsafe string FileName(int FileId)
+		{
+			return Marshal.PtrToStringUni((IntPtr)(void*)Module1.GetFileName(mcdb, FileId));
+		}
+		public unsafe string ReadVolumeLabelOfDisc(int DeviceId)
+		{
+			// Ids above 255 wrap in the byte cast.
+			return Marshal.PtrToStringUni((IntPtr)(void*)Module1.ReadVolumeLabel(mcdb, (byte)DeviceId));
 		}
 		public unsafe Int64 FileSize(int FileId)
 		{

@@ -1,0 +1,142 @@
+Imports Notifications.NotifClasses
+
+Public Class NotificationsTests
+
+    ' The stand-ins in stubs/ (SMTP sink, GSM modem behind socat, net command), found from the test folder up.
+    Private Shared ReadOnly Stubs As String = FindStubs()
+
+    Private Shared Function FindStubs() As String
+        Dim Dir As String = AppDomain.CurrentDomain.BaseDirectory
+        Do Until IO.Directory.Exists(IO.Path.Combine(Dir, "stubs", "NetSend"))
+            Dir = IO.Path.GetDirectoryName(Dir.TrimEnd("/"c))
+        Loop
+        Return IO.Path.Combine(Dir, "stubs")
+    End Function
+
+    Private Shared Function TempFolder() As String
+        Dim Folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "notif-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(Folder)
+        Return Folder
+    End Function
+
+    Private Shared Function Start(ByVal FileName As String, ByVal Arguments As String) As Diagnostics.Process
+        Dim Info As New Diagnostics.ProcessStartInfo(FileName, Arguments)
+        Info.UseShellExecute = False
+        Info.RedirectStandardOutput = True
+        Return Diagnostics.Process.Start(Info)
+    End Function
+
+    ' Starts the modem stand-in on a pseudo-terminal; returns socat, Port is the terminal's path.
+    Private Shared Function StartModem(ByVal Folder As String, ByRef Port As String) As Diagnostics.Process
+        Port = IO.Path.Combine(Folder, "modem")
+        Dim Socat = Start("socat", "-T 20 pty,raw,echo=0,wait-slave,link=" & Port & " ""EXEC:python3 " &
+                          IO.Path.Combine(Stubs, "GsmModem", "gsm_modem.py") & " " & IO.Path.Combine(Folder, "sms.txt") & """")
+        Dim Deadline As Date = Now.AddSeconds(10)
+        Do Until IO.File.Exists(Port) OrElse Now > Deadline
+            Threading.Thread.Sleep(50)
+        Loop
+        Return Socat
+    End Function
+
+    <Fact>
+    Public Sub EMailNotifyReachesSmtpServer()
+        Dim Folder As String = TempFolder()
+        Dim Sink = Start("python3", IO.Path.Combine(Stubs, "SmtpSink", "smtp_sink.py") & " " & Folder & " 20")
+        Try
+            Dim PortLine = Sink.StandardOutput.ReadLineAsync()
+            Assert.True(PortLine.Wait(10000))
+            Dim Mail As New EMail()
+            Mail.SMTPServer = "127.0.0.1:" & PortLine.Result
+            Mail.ReceiverAddress = "admin@example.org"
+            Assert.True(Mail.Notify("Disk check", "C: is 95% full"))
+            Dim Received As String = IO.File.ReadAllText(IO.Path.Combine(Folder, "mail1.eml"))
+            Assert.True(Received.Contains("X-Envelope-To: <admin@example.org>"), Received)
+            Assert.True(Received.Contains("Subject: Disk check"), Received)
+            Assert.True(Received.Contains("C: is 95% full"), Received)
+        Finally
+            Sink.Kill()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub EMailNotifyWithRefusedConnectionReturnsFalse()
+        Dim Listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        Listener.Start()
+        Dim Port As Integer = CType(Listener.LocalEndpoint, Net.IPEndPoint).Port
+        Listener.Stop()
+        Dim Mail As New EMail()
+        Mail.SMTPServer = "127.0.0.1:" & Port
+        Assert.False(Mail.Notify("Disk check", "C: is 95% full"))
+    End Sub
+
+    <Fact>
+    Public Sub SmsNotifySendsTextThroughModem()
+        Dim Folder As String = TempFolder()
+        Dim Sms As New SMS()
+        Dim Socat = StartModem(Folder, Sms.SMSComPort)
+        Try
+            Sms.SMSReceiverNumber = "+39123456789"
+            Assert.True(Sms.Notify("Disk check", "C: is 95% full"))
+            Assert.Equal("+39123456789|Disk check: C: is 95% full", IO.File.ReadAllText(IO.Path.Combine(Folder, "sms.txt")).Trim())
+        Finally
+            Socat.Kill()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SmsTestPhoneReturnsPhoneIdentification()
+        Dim Folder As String = TempFolder()
+        Dim Sms As New SMS()
+        Dim Socat = StartModem(Folder, Sms.SMSComPort)
+        Try
+            Assert.Equal("GSM stand-in modem", Sms.TestPhone())
+        Finally
+            Socat.Kill()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub NetSendNotifySendsSubjectAndMessage()
+        Dim Outbox As String = IO.Path.Combine(TempFolder(), "net-send.txt")
+        Environment.SetEnvironmentVariable("PATH", IO.Path.Combine(Stubs, "NetSend") & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Environment.SetEnvironmentVariable("NETSEND_OUTBOX", Outbox)
+        Dim NetSend As New NETSEND()
+        NetSend.ReceiverAddress = "PC01"
+        Assert.True(NetSend.Notify("Disk check", "C: is 95% full"))
+        Assert.Equal("PC01|Disk check: C: is 95% full", IO.File.ReadAllText(Outbox).Trim())
+
+        ' Without a receiver the subject's first word would be taken for one.
+        NetSend.ReceiverAddress = ""
+        Assert.False(NetSend.Notify("Disk check", "C: is 95% full"))
+        Assert.Single(IO.File.ReadAllLines(Outbox))
+    End Sub
+
+    <Fact>
+    Public Sub ScriptNotifyReplacesSubjectAndMessage()
+        Dim Folder As String = TempFolder()
+        IO.File.WriteAllText(IO.Path.Combine(Folder, "NotifyMe.sh"), "printf '%s|%s|%s' ""$1"" ""$2"" ""$3"" > " & Folder & "/out.txt" & vbLf)
+        Dim Script As New Script()
+        Script.ScriptPath = "/bin/sh"
+        Script.ScriptArguments = IO.Path.Combine(Folder, "NotifyMe.sh") & " %S %M jdoe"
+        Assert.True(Script.Notify("Disk check", "C: is 95% full"))
+        Assert.Equal("Disk check|C: is 95% full|jdoe", IO.File.ReadAllText(IO.Path.Combine(Folder, "out.txt")))
+    End Sub
+
+    <Fact>
+    Public Sub SettingsRoundTripThroughRegistry()
+        Dim Engine As New ProcessEngine() With {.Rule = "2", .TimeOut = "6 Hour", .LoggingFile = "/tmp/notif.log"}
+        Dim Mail As New EMail() With {.Enabled = True, .SMTPServer = "127.0.0.1:2525", .SMTPAuthenticated = True, .AuthPassword = "pw"}
+        Dim Sms As New SMS() With {.Enabled = True, .SMSComPort = "COM3", .SMSReceiverNumber = "+391"}
+        Dim NetSend As New NETSEND() With {.Enabled = True, .ReceiverAddress = "PC01"}
+        Dim Script As New Script() With {.Enabled = True, .ScriptPath = "/bin/notify", .ScriptArguments = "%M"}
+        Engine.SaveParameters() : Mail.SaveParameters() : Sms.SaveParameters() : NetSend.SaveParameters() : Script.SaveParameters()
+
+        Engine = New ProcessEngine() : Mail = New EMail() : Sms = New SMS() : NetSend = New NETSEND() : Script = New Script()
+        Assert.True(Engine.ReadParameters() And Mail.ReadParameters() And Sms.ReadParameters() And NetSend.ReadParameters() And Script.ReadParameters())
+        Assert.Equal({"2", "6 Hour", "/tmp/notif.log"}, {Engine.Rule, Engine.TimeOut, Engine.LoggingFile})
+        Assert.True(Mail.Enabled AndAlso Mail.SMTPAuthenticated)
+        Assert.Equal({"127.0.0.1:2525", "pw", "HealthMonitor@mydomain.com"}, {Mail.SMTPServer, Mail.AuthPassword, Mail.SenderAddress})
+        Assert.Equal({"COM3", "+391", "PC01", "/bin/notify", "%M"}, {Sms.SMSComPort, Sms.SMSReceiverNumber, NetSend.ReceiverAddress, Script.ScriptPath, Script.ScriptArguments})
+        Assert.True(Sms.Enabled AndAlso NetSend.Enabled AndAlso Script.Enabled)
+    End Sub
+End Class
