@@ -7,6 +7,9 @@ using System;
 // "How the 005 names were joined". Names no evidence links are left undeclared.
 public sealed partial class ConfigUtil
 {
+	// ConfigUtil's list filters pass MainForm's ignoreCase under this name.
+	static StringComparison textComparison { get { return MainForm.ignoreCase; } }
+
 	// ConfigUtil.cs
 	public static void jj() { InitializeCoreSettings(); }
 	public static void jk() { InitializeExtendedSettings(); }

@@ -864,7 +864,7 @@ public sealed partial class MainForm : Form
             DialogResult g = MessageBox.Show(Owner, lang[600] + StringLookup.Get(-1445399037) + b + StringLookup.Get(-1445027025), lang[598], MessageBoxButtons.YesNo, MessageBoxIcon.Question);
             if (g == DialogResult.Yes)
             {
-                this.DeleteFileIfExists(f);
+                DeleteFileIfExists(f);
                 System.IO.File.Copy(a, f);
             }
         }

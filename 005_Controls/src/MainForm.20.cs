@@ -936,8 +936,8 @@ public sealed partial class MainForm : Form
             // Files at the target name are deleted first because File.Move throws when the
             // destination already exists, which is how an overwrite the user confirmed takes
             // effect.
-            this.DeleteFileIfExists(str4);
-            this.DeleteFileIfExists(str5);
+            DeleteFileIfExists(str4);
+            DeleteFileIfExists(str5);
             // If the first move throws, the second is skipped and the exception is swallowed, so
             // the old pair may stay in place.
             try

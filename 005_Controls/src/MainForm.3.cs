@@ -1862,7 +1862,7 @@ public sealed partial class MainForm : Form
 		// locale are skipped, because those are added separately below.
 		for (int i = 0; i < this.infLines.Count; i++)
 		{
-			if (this.infLines[i].IndexOf(StringLookup.Get(-1445455327), this.ignoreCase) > -1)
+			if (this.infLines[i].IndexOf(StringLookup.Get(-1445455327), ignoreCase) > -1)
 			{
 				if (this.infLines[i].IndexOf(StringLookup.Get(-1445258816)) > -1)
 				{
@@ -1872,7 +1872,7 @@ public sealed partial class MainForm : Form
 					// The locale code is read from fixed columns 56–63, so every matching line
 					// must be at least 64 characters long.
 					text2 = this.infLines[i].Substring(56, 8);
-					if (text2.Equals(this.defaultLocale, this.ignoreCase) || text2.Equals(this.systemLocale, this.ignoreCase))
+					if (text2.Equals(this.defaultLocale, ignoreCase) || text2.Equals(this.systemLocale, ignoreCase))
 					{
 						continue;
 					}
@@ -1887,7 +1887,7 @@ public sealed partial class MainForm : Form
 						'"'
 					});
 					text2 = this.infLines[i].Substring(56, 8);
-					if (text2.Equals(this.defaultLocale, this.ignoreCase) || text2.Equals(this.systemLocale, this.ignoreCase))
+					if (text2.Equals(this.defaultLocale, ignoreCase) || text2.Equals(this.systemLocale, ignoreCase))
 					{
 						continue;
 					}
@@ -1899,7 +1899,7 @@ public sealed partial class MainForm : Form
 					// for its display name.
 					text = this.infLines[i].Substring(this.infLines[i].LastIndexOf(this.listSeparator) + 1);
 					text2 = this.infLines[i].Substring(56, 8);
-					if (text2.Equals(this.defaultLocale, this.ignoreCase) || text2.Equals(this.systemLocale, this.ignoreCase))
+					if (text2.Equals(this.defaultLocale, ignoreCase) || text2.Equals(this.systemLocale, ignoreCase))
 					{
 						continue;
 					}
@@ -1984,7 +1984,7 @@ public sealed partial class MainForm : Form
 			DirectoryInfo directoryInfo2 = directories[i];
 			// Folders whose names match the excluded list are skipped. The comparison uses
 			// ignoreCase.
-			if (!directoryInfo2.Name.Equals(StringLookup.Get(-1445455341), this.ignoreCase) && !directoryInfo2.Name.Equals(StringLookup.Get(-1445455354), this.ignoreCase) && !directoryInfo2.Name.Equals(StringLookup.Get(-1445455243), this.ignoreCase) && !directoryInfo2.Name.Equals(StringLookup.Get(-1445455260), this.ignoreCase) && !directoryInfo2.Name.Equals(StringLookup.Get(-1445455249), this.ignoreCase) && !directoryInfo2.Name.Equals(StringLookup.Get(-1445455277), this.ignoreCase) && !directoryInfo2.Name.Equals(StringLookup.Get(-1445455289), this.ignoreCase) && !directoryInfo2.Name.Equals(StringLookup.Get(-1445323704), this.ignoreCase) && !directoryInfo2.Name.Equals(StringLookup.Get(-1445455285), this.ignoreCase) && !directoryInfo2.Name.Equals(StringLookup.Get(-1445455175), this.ignoreCase) && !directoryInfo2.Name.Equals(StringLookup.Get(-1445455186), this.ignoreCase))
+			if (!directoryInfo2.Name.Equals(StringLookup.Get(-1445455341), ignoreCase) && !directoryInfo2.Name.Equals(StringLookup.Get(-1445455354), ignoreCase) && !directoryInfo2.Name.Equals(StringLookup.Get(-1445455243), ignoreCase) && !directoryInfo2.Name.Equals(StringLookup.Get(-1445455260), ignoreCase) && !directoryInfo2.Name.Equals(StringLookup.Get(-1445455249), ignoreCase) && !directoryInfo2.Name.Equals(StringLookup.Get(-1445455277), ignoreCase) && !directoryInfo2.Name.Equals(StringLookup.Get(-1445455289), ignoreCase) && !directoryInfo2.Name.Equals(StringLookup.Get(-1445323704), ignoreCase) && !directoryInfo2.Name.Equals(StringLookup.Get(-1445455285), ignoreCase) && !directoryInfo2.Name.Equals(StringLookup.Get(-1445455175), ignoreCase) && !directoryInfo2.Name.Equals(StringLookup.Get(-1445455186), ignoreCase))
 			{
 				// The item name is the path relative to sourcePath. The +1 skips the separator,
 				// which assumes sourcePath has no trailing one.

@@ -22,6 +22,12 @@ public sealed partial class MainForm : Form
 	internal static string[] Options { get { return textTable; } }
 	internal static string[] defComps { get { return textTable; } }
 
+	// ignoreCase (MainForm.cs) is the one declared StringComparison; the slices pass it under these names.
+	internal static StringComparison aic { get { return ignoreCase; } }
+	static StringComparison ignoreCaseComparison { get { return ignoreCase; } }
+	static StringComparison ComparisonType { get { return ignoreCase; } }
+	static StringComparison SC { get { return ignoreCase; } }
+
 	// HasMatchingFile (MainForm.18) is called HasFile in MainForm.3 and bxn in the short-named slices.
 	bool HasFile(string a) { return HasMatchingFile(a); }
 	internal static bool bxn(string a) { return HasMatchingFile(a); }

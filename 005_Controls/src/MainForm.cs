@@ -575,7 +575,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 
 	static bool settingEnabled1 = true;
 	static bool settingEnabled2 = true;
-	static StringComparison ignoreCase = StringComparison.OrdinalIgnoreCase;
+	internal static StringComparison ignoreCase = StringComparison.OrdinalIgnoreCase;
 
 	static StringCollection sharedList2 = new StringCollection();
 	static StringCollection sharedList3 = new StringCollection();
