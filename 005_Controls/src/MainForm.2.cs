@@ -414,36 +414,36 @@ public sealed partial class MainForm : Form
 		optionsBag.GetProperties().Add(new PropertySpec(texts[56], typeof(string), texts[1222], texts[1175], string.Empty));
 		optionsBag.GetProperties().Add(new PropertySpec(texts[68], typeof(string), texts[1222], texts[401], string.Empty));
 		optionsBag.GetProperties().Add(new PropertySpec(texts[1022], typeof(string), texts[1222], string.Empty, string.Empty));
-		optionsBag.GetProperties().Add(new PropertySpec(texts[1486], editorValueType, texts[1142], texts[1489], texts[623], typeof(System.Drawing.Design.UITypeEditor), typeof(nLite.RuleED)));
-		optionsBag.GetProperties().Add(new PropertySpec(texts[1485], editorValueType, texts[1142], texts[1488], texts[802], typeof(System.Drawing.Design.UITypeEditor), typeof(nLite.RuleED)));
-		PropertySpec spec = new PropertySpec(texts[87], editorValueType, texts[1145], texts[397], texts[1506], typeof(System.Drawing.Design.UITypeEditor), typeof(nLite.RuleYNR));
+		optionsBag.GetProperties().Add(new PropertySpec(texts[1486], editorValueType, texts[1142], texts[1489], texts[623], typeof(System.Drawing.Design.UITypeEditor), typeof(RuleED)));
+		optionsBag.GetProperties().Add(new PropertySpec(texts[1485], editorValueType, texts[1142], texts[1488], texts[802], typeof(System.Drawing.Design.UITypeEditor), typeof(RuleED)));
+		PropertySpec spec = new PropertySpec(texts[87], editorValueType, texts[1145], texts[397], texts[1506], typeof(System.Drawing.Design.UITypeEditor), typeof(RuleYNR));
 		// This option becomes read-only unless the looked-up item is present.
 		if (!IsPresent(StringLookup.Get(-1445446485)))
 			spec.SetAttributes(new Attribute[] { ReadOnlyAttribute.Yes });
 		optionsBag.GetProperties().Add(spec);
-		spec = new PropertySpec(texts[489], editorValueType, texts[1145], texts[490], texts[1506], typeof(System.Drawing.Design.UITypeEditor), typeof(nLite.RuleYNR));
+		spec = new PropertySpec(texts[489], editorValueType, texts[1145], texts[490], texts[1506], typeof(System.Drawing.Design.UITypeEditor), typeof(RuleYNR));
 		// Stays editable if any one of the four looked-up items is present; it is read-only only
 		// when none of them is.
 		if (!IsPresent(StringLookup.Get(-1445446522)) && !IsPresent(StringLookup.Get(-1445446416)) && !IsPresent(StringLookup.Get(-1445446430)) && !IsPresent(StringLookup.Get(-1445446436)))
 			spec.SetAttributes(new Attribute[] { ReadOnlyAttribute.Yes });
 		optionsBag.GetProperties().Add(spec);
-		optionsBag.GetProperties().Add(new PropertySpec(texts[1487], editorValueType, texts[1146], texts[1490], texts[623], typeof(System.Drawing.Design.UITypeEditor), typeof(nLite.RuleED)));
-		optionsBag.GetProperties().Add(new PropertySpec(texts[410], editorValueType, texts[1146], texts[411], texts[623], typeof(System.Drawing.Design.UITypeEditor), typeof(nLite.RuleED)));
+		optionsBag.GetProperties().Add(new PropertySpec(texts[1487], editorValueType, texts[1146], texts[1490], texts[623], typeof(System.Drawing.Design.UITypeEditor), typeof(RuleED)));
+		optionsBag.GetProperties().Add(new PropertySpec(texts[410], editorValueType, texts[1146], texts[411], texts[623], typeof(System.Drawing.Design.UITypeEditor), typeof(RuleED)));
 		// The default depends on the same presence test as the read-only check below. When that
 		// item is present the default is texts[802], otherwise texts[623].
 		string defaultValue = IsPresent(StringLookup.Get(-1445446450)) ? texts[802] : texts[623];
-		spec = new PropertySpec(texts[1235], editorValueType, texts[1146], texts[601], defaultValue, typeof(System.Drawing.Design.UITypeEditor), typeof(nLite.RuleED));
+		spec = new PropertySpec(texts[1235], editorValueType, texts[1146], texts[601], defaultValue, typeof(System.Drawing.Design.UITypeEditor), typeof(RuleED));
 		// Read-only only when both looked-up items are absent.
 		if (!IsPresent(StringLookup.Get(-1445446450)) && !IsPresent(StringLookup.Get(-1445446344)))
 			spec.SetAttributes(new Attribute[] { ReadOnlyAttribute.Yes });
 		optionsBag.GetProperties().Add(spec);
-		optionsBag.GetProperties().Add(new PropertySpec(texts[957], editorValueType, texts[1146], texts[958], texts[623], typeof(System.Drawing.Design.UITypeEditor), typeof(nLite.RuleED)));
-		optionsBag.GetProperties().Add(new PropertySpec(texts[857], editorValueType, texts[1146], null, texts[802], typeof(System.Drawing.Design.UITypeEditor), typeof(nLite.RuleED)));
-		optionsBag.GetProperties().Add(new PropertySpec(texts[487], editorValueType, texts[1146], texts[488], texts[802], typeof(System.Drawing.Design.UITypeEditor), typeof(nLite.RuleED)));
-		optionsBag.GetProperties().Add(new PropertySpec(texts[633], editorValueType, texts[375], texts[1383], texts[802], typeof(System.Drawing.Design.UITypeEditor), typeof(nLite.RuleED)));
-		optionsBag.GetProperties().Add(new PropertySpec(texts[804], editorValueType, texts[375], texts[805], texts[1506], typeof(System.Drawing.Design.UITypeEditor), typeof(nLite.RuleYNR)));
-		optionsBag.GetProperties().Add(new PropertySpec(texts[408], editorValueType, texts[1147], texts[409], texts[802], typeof(System.Drawing.Design.UITypeEditor), typeof(nLite.RuleED)));
-		optionsBag.GetProperties().Add(new PropertySpec(texts[93], editorValueType, texts[1147], texts[400], texts[802], typeof(System.Drawing.Design.UITypeEditor), typeof(nLite.RuleED)));
+		optionsBag.GetProperties().Add(new PropertySpec(texts[957], editorValueType, texts[1146], texts[958], texts[623], typeof(System.Drawing.Design.UITypeEditor), typeof(RuleED)));
+		optionsBag.GetProperties().Add(new PropertySpec(texts[857], editorValueType, texts[1146], null, texts[802], typeof(System.Drawing.Design.UITypeEditor), typeof(RuleED)));
+		optionsBag.GetProperties().Add(new PropertySpec(texts[487], editorValueType, texts[1146], texts[488], texts[802], typeof(System.Drawing.Design.UITypeEditor), typeof(RuleED)));
+		optionsBag.GetProperties().Add(new PropertySpec(texts[633], editorValueType, texts[375], texts[1383], texts[802], typeof(System.Drawing.Design.UITypeEditor), typeof(RuleED)));
+		optionsBag.GetProperties().Add(new PropertySpec(texts[804], editorValueType, texts[375], texts[805], texts[1506], typeof(System.Drawing.Design.UITypeEditor), typeof(RuleYNR)));
+		optionsBag.GetProperties().Add(new PropertySpec(texts[408], editorValueType, texts[1147], texts[409], texts[802], typeof(System.Drawing.Design.UITypeEditor), typeof(RuleED)));
+		optionsBag.GetProperties().Add(new PropertySpec(texts[93], editorValueType, texts[1147], texts[400], texts[802], typeof(System.Drawing.Design.UITypeEditor), typeof(RuleED)));
 		// RefreshOptions runs before the bag is bound, so the grid first shows values that have
 		// already been refreshed.
 		RefreshOptions();
@@ -520,11 +520,11 @@ public sealed partial class MainForm : Form
 		newTweak.SetValue(texts[1371], String.Empty);
 		newTweak.GetProperties().Add(new PropertySpec(texts[1289], typeof(string), null, null, String.Empty));
 		newTweak.SetValue(texts[1289], String.Empty);
-		newTweak.GetProperties().Add(new PropertySpec(texts[1290], typeof(string), null, null, texts[1291], typeof(System.Drawing.Design.UITypeEditor), typeof(nLite.RuleNB)));
+		newTweak.GetProperties().Add(new PropertySpec(texts[1290], typeof(string), null, null, texts[1291], typeof(System.Drawing.Design.UITypeEditor), typeof(RuleNB)));
 		newTweak.SetValue(texts[1290], texts[1291]);
 		newTweak.GetProperties().Add(new PropertySpec(texts[1294], typeof(string), null, null, StringLookup.Get(-1445446330)));
 		newTweak.SetValue(texts[1294], StringLookup.Get(-1445446330));
-		newTweak.GetProperties().Add(new PropertySpec(texts[1295], typeof(string), null, null, texts[1296], typeof(System.Drawing.Design.UITypeEditor), typeof(nLite.RuleIPX)));
+		newTweak.GetProperties().Add(new PropertySpec(texts[1295], typeof(string), null, null, texts[1296], typeof(System.Drawing.Design.UITypeEditor), typeof(RuleIPX)));
 		newTweak.SetValue(texts[1295], texts[1296]);
 
 		item.Tag = newTweak;
@@ -555,17 +555,17 @@ public sealed partial class MainForm : Form
 	private void ResetSecondaryProperties()
 	{
 		secondaryBag.GetProperties().Clear();
-		secondaryBag.GetProperties().Add(new PropertySpec(texts[1273], editorValueType, texts[1375], string.Empty, texts[802], typeof(System.Drawing.Design.UITypeEditor), typeof(nLite.RuleED)));
-		secondaryBag.GetProperties().Add(new PropertySpec(texts[433], editorValueType, texts[1375], string.Empty, texts[623], typeof(System.Drawing.Design.UITypeEditor), typeof(nLite.RuleED)));
-		secondaryBag.GetProperties().Add(new PropertySpec(texts[1275], editorValueType, texts[1376], string.Empty, texts[802], typeof(System.Drawing.Design.UITypeEditor), typeof(nLite.RuleED)));
-		secondaryBag.GetProperties().Add(new PropertySpec(texts[231], editorValueType, texts[1376], string.Empty, texts[802], typeof(System.Drawing.Design.UITypeEditor), typeof(nLite.RuleED)));
-		secondaryBag.GetProperties().Add(new PropertySpec(texts[1277], editorValueType, texts[1376], string.Empty, texts[623], typeof(System.Drawing.Design.UITypeEditor), typeof(nLite.RuleED)));
-		secondaryBag.GetProperties().Add(new PropertySpec(texts[1278], editorValueType, texts[1377], string.Empty, texts[802], typeof(System.Drawing.Design.UITypeEditor), typeof(nLite.RuleED)));
-		secondaryBag.GetProperties().Add(new PropertySpec(texts[1279], editorValueType, texts[1377], string.Empty, texts[623], typeof(System.Drawing.Design.UITypeEditor), typeof(nLite.RuleED)));
-		secondaryBag.GetProperties().Add(new PropertySpec(texts[1280], editorValueType, texts[1377], string.Empty, texts[623], typeof(System.Drawing.Design.UITypeEditor), typeof(nLite.RuleED)));
-		secondaryBag.GetProperties().Add(new PropertySpec(texts[1281], editorValueType, texts[1377], string.Empty, texts[623], typeof(System.Drawing.Design.UITypeEditor), typeof(nLite.RuleED)));
-		secondaryBag.GetProperties().Add(new PropertySpec(texts[1282], editorValueType, texts[1377], string.Empty, texts[623], typeof(System.Drawing.Design.UITypeEditor), typeof(nLite.RuleED)));
-		secondaryBag.GetProperties().Add(new PropertySpec(texts[1283], editorValueType, texts[1377], string.Empty, texts[623], typeof(System.Drawing.Design.UITypeEditor), typeof(nLite.RuleED)));
+		secondaryBag.GetProperties().Add(new PropertySpec(texts[1273], editorValueType, texts[1375], string.Empty, texts[802], typeof(System.Drawing.Design.UITypeEditor), typeof(RuleED)));
+		secondaryBag.GetProperties().Add(new PropertySpec(texts[433], editorValueType, texts[1375], string.Empty, texts[623], typeof(System.Drawing.Design.UITypeEditor), typeof(RuleED)));
+		secondaryBag.GetProperties().Add(new PropertySpec(texts[1275], editorValueType, texts[1376], string.Empty, texts[802], typeof(System.Drawing.Design.UITypeEditor), typeof(RuleED)));
+		secondaryBag.GetProperties().Add(new PropertySpec(texts[231], editorValueType, texts[1376], string.Empty, texts[802], typeof(System.Drawing.Design.UITypeEditor), typeof(RuleED)));
+		secondaryBag.GetProperties().Add(new PropertySpec(texts[1277], editorValueType, texts[1376], string.Empty, texts[623], typeof(System.Drawing.Design.UITypeEditor), typeof(RuleED)));
+		secondaryBag.GetProperties().Add(new PropertySpec(texts[1278], editorValueType, texts[1377], string.Empty, texts[802], typeof(System.Drawing.Design.UITypeEditor), typeof(RuleED)));
+		secondaryBag.GetProperties().Add(new PropertySpec(texts[1279], editorValueType, texts[1377], string.Empty, texts[623], typeof(System.Drawing.Design.UITypeEditor), typeof(RuleED)));
+		secondaryBag.GetProperties().Add(new PropertySpec(texts[1280], editorValueType, texts[1377], string.Empty, texts[623], typeof(System.Drawing.Design.UITypeEditor), typeof(RuleED)));
+		secondaryBag.GetProperties().Add(new PropertySpec(texts[1281], editorValueType, texts[1377], string.Empty, texts[623], typeof(System.Drawing.Design.UITypeEditor), typeof(RuleED)));
+		secondaryBag.GetProperties().Add(new PropertySpec(texts[1282], editorValueType, texts[1377], string.Empty, texts[623], typeof(System.Drawing.Design.UITypeEditor), typeof(RuleED)));
+		secondaryBag.GetProperties().Add(new PropertySpec(texts[1283], editorValueType, texts[1377], string.Empty, texts[623], typeof(System.Drawing.Design.UITypeEditor), typeof(RuleED)));
 		secondaryBag.SetValue(texts[1273], texts[802]);
 		secondaryBag.SetValue(texts[433], texts[623]);
 		secondaryBag.SetValue(texts[1275], texts[802]);

@@ -342,9 +342,9 @@ public sealed partial class MainForm : Form
             OkButton = { Text = this.lang[0x266] },
             CancelButton = { Text = this.lang[4] }
         };
-        for (int i = 0; i < this.primaryEntries.Count; i++)
+        for (int i = 0; i < primaryEntries.Count; i++)
         {
-            dialog.PrimaryTextBox.AppendText(((string)this.primaryEntries[i]) + ((string)StringLookup.Get(-1445439494L)));
+            dialog.PrimaryTextBox.AppendText(((string)primaryEntries[i]) + ((string)StringLookup.Get(-1445439494L)));
         }
         for (int j = 0; j < this.secondaryEntries.Count; j++)
         {
@@ -355,13 +355,13 @@ public sealed partial class MainForm : Form
         {
             // The lists are cleared only on OK, so Cancel keeps the old entries. Lines without
             // entrySeparator, blank lines included, are dropped.
-            this.primaryEntries.Clear();
+            primaryEntries.Clear();
             this.secondaryEntries.Clear();
             for (int k = 0; k < dialog.PrimaryTextBox.Lines.Length; k++)
             {
                 if (dialog.PrimaryTextBox.Lines[k].IndexOf(this.entrySeparator) > -1)
                 {
-                    this.primaryEntries.Add(dialog.PrimaryTextBox.Lines[k]);
+                    primaryEntries.Add(dialog.PrimaryTextBox.Lines[k]);
                 }
             }
             for (int m = 0; m < dialog.SecondaryTextBox.Lines.Length; m++)

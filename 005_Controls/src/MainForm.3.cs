@@ -990,7 +990,7 @@ public sealed partial class MainForm : Form
 		}
 		// Offered when the first folder exists. Otherwise it is offered only for a non-restricted
 		// source that has the second folder or any of the listed files.
-		if (Directory.Exists(this.sourcePath + StringLookup.Get(-1445302421)) || (!this.restrictedSource && (Directory.Exists(this.sourcePath + StringLookup.Get(-1445302437)) || this.HasFile(StringLookup.Get(-1445302356)) || this.HasFile(StringLookup.Get(-1445302390)) || this.HasFile(StringLookup.Get(-1445302369)) || this.HasFile(StringLookup.Get(-1445302299)))))
+		if (Directory.Exists(sourcePath + StringLookup.Get(-1445302421)) || (!this.restrictedSource && (Directory.Exists(sourcePath + StringLookup.Get(-1445302437)) || this.HasFile(StringLookup.Get(-1445302356)) || this.HasFile(StringLookup.Get(-1445302390)) || this.HasFile(StringLookup.Get(-1445302369)) || this.HasFile(StringLookup.Get(-1445302299)))))
 		{
 			this.AddComponent(ref texts[163], ref texts[164], 12.22, new ItemActionHandler(ConfigUtil.ki), false, string.Empty, 4, null);
 		}
@@ -1977,7 +1977,7 @@ public sealed partial class MainForm : Form
 		// The folder category is the last top-level node at this point, and its index is passed as
 		// the category for each folder item.
 		int folderIndex = this.componentTree.Nodes.Count - 1;
-		DirectoryInfo directoryInfo = new DirectoryInfo(this.sourcePath);
+		DirectoryInfo directoryInfo = new DirectoryInfo(sourcePath);
 		DirectoryInfo[] directories = directoryInfo.GetDirectories();
 		for (int i = 0; i < directories.Length; i++)
 		{
@@ -1988,7 +1988,7 @@ public sealed partial class MainForm : Form
 			{
 				// The item name is the path relative to sourcePath. The +1 skips the separator,
 				// which assumes sourcePath has no trailing one.
-				string text5 = directoryInfo2.FullName.Substring(this.sourcePath.Length + 1);
+				string text5 = directoryInfo2.FullName.Substring(sourcePath.Length + 1);
 				// Unlike the fixed sizes above, a folder's size is measured from disk. No handler
 				// is passed for folder items.
 				double folderSize = this.GetDirectorySize(directoryInfo2);

@@ -777,7 +777,7 @@ public sealed partial class MainForm : Form
 		// agu is cleared before the copy starts. The confirmed branch of OnActionButtonClick sets
 		// it back to true.
 		this.agu = false;
-        this.CopyDirectoryTree(this.aoj, this.aol, true, true);
+        this.CopyDirectoryTree(aoj, this.aol, true, true);
 	}
 	
 	private string FindEntryValue(string name)

@@ -35,4 +35,5 @@ public sealed partial class MainForm : Form
 	public delegate void RemoveNodeHandler(TreeNode node, TreeView tree);
 	public delegate void InsertNodeHandler(TreeNode node, TreeView tree, int index);
 	public delegate void AddChildNodeHandler(TreeNode parent, TreeNode child);
+	public delegate void ReadStringDelegate(TreeView tree, int index, string text);
 }

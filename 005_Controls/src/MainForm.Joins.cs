@@ -21,12 +21,43 @@ public sealed partial class MainForm : Form
 	internal static string[] options { get { return textTable; } }
 	internal static string[] Options { get { return textTable; } }
 	internal static string[] defComps { get { return textTable; } }
+	internal static string[] nLite_CommandList { get { return textTable; } }
 
 	// ignoreCase (MainForm.cs) is the one declared StringComparison; the slices pass it under these names.
 	internal static StringComparison aic { get { return ignoreCase; } }
 	static StringComparison ignoreCaseComparison { get { return ignoreCase; } }
 	static StringComparison ComparisonType { get { return ignoreCase; } }
 	static StringComparison SC { get { return ignoreCase; } }
+
+	// Lists and folders that one slice fills and another reads, joined by the file key each is
+	// loaded from or saved to (bjc/ProcessList), by the loader that fills them, or by case.
+	internal static ref StringCollection aim => ref primaryEntries;
+	internal static ref StringCollection aiq => ref extraEntries;
+	internal static ref StringCollection ExtraEntries => ref extraEntries;
+	internal static ref StringCollection aio => ref optionEntries;
+	internal static ref StringCollection layoutLines => ref LayoutLines;
+	internal static ref StringCollection setupLines => ref SetupLines;
+	internal static ref StringCollection linelist => ref fileEntries;
+	ref StringCollection ail => ref secondaryEntries;
+	ref StringCollection recentSources => ref recentSourcePaths;
+	ref StringCollection recentPaths => ref recentSourcePaths;
+	internal static ref string aoj => ref sourcePath;
+	internal static ref string baseDir => ref sourcePath;
+	internal static ref string stagingFolder => ref sourcePath;
+	internal static ref string nLite_WorkingFilesPath => ref sourcePath;
+	internal static ref string anw => ref workingFolder;
+	System.Drawing.Color mInvalidInputColor { get { return warningColor; } }
+
+	// DeleteFileIfExists (MainForm.14) is bzk where the same folder keys are deleted under aoj.
+	internal static void bzk(string path) { DeleteFileIfExists(path); }
+
+	// The read-lines helper is ProcessList (MainForm.6); the slices call it under these names.
+	internal static void biz(string filename, ref StringCollection list) { ProcessList(filename, ref list); }
+	static void ReadFileLines(string filename, ref StringCollection list, bool a, bool b) { ProcessList(filename, ref list, a, b); }
+	static void ReadLines(string filename, ref StringCollection list, bool a, bool b) { ProcessList(filename, ref list, a, b); }
+	static void LoadTextLines(string filename, ref StringCollection list, bool a, bool b) { ProcessList(filename, ref list, a, b); }
+	static void ReadInfLines(string filename, ref StringCollection list, bool a, bool b) { ProcessList(filename, ref list, a, b); }
+	internal static void LoadLines(string filename, ref StringCollection list, bool a, bool b) { ProcessList(filename, ref list, a, b); }
 
 	// HasMatchingFile (MainForm.18) is called HasFile in MainForm.3 and bxn in the short-named slices.
 	bool HasFile(string a) { return HasMatchingFile(a); }

@@ -12,7 +12,8 @@ public sealed partial class MainForm
 	static bool IsIconic(IntPtr hWnd) { return User32.IsIconic(hWnd); }
 	static bool SetForegroundWindow(IntPtr hWnd) { return User32.SetForegroundWindow(hWnd); }
 
-	// kernel32: GetDiskFreeSpaceEx.
+	// kernel32: GetDiskFreeSpaceEx, and the figures StartBurn reads from it.
+	ulong freeBytesAvailable, totalBytes, totalFreeBytes;
 	static bool GetDiskFreeSpace(string directory, out ulong freeBytesAvailable, out ulong totalBytes, out ulong totalFreeBytes) { return Kernel32.GetDiskFreeSpaceEx(directory, out freeBytesAvailable, out totalBytes, out totalFreeBytes); }
 
 	// The string resources of a PE file: LoadLibraryEx (as a data file), LoadString, FreeLibrary,

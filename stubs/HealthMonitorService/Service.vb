@@ -7,7 +7,6 @@
 Module Service
     Sub Main()
         Dim engine As New PluginMGMT.PluginEngine
-        Logging.TextFileLogging("DEBUGMAIN " & Environment.StackTrace)
         engine.LoadPlugins()
         For i As Integer = 0 To engine.plugins.Count - 1
             engine.plugins.Item(i).TimerStart()

@@ -94,15 +94,18 @@ Public Class InterfaceTests
         Loop
         Dim server As Process = Process.Start(New ProcessStartInfo("python3", String.Join(" ", IO.Path.Combine(dir, "stubs/UpdateServer/update_server.py"), port, page, 60)) With {.UseShellExecute = False})
         Try
+            Dim ready As Boolean = False
             For i As Integer = 1 To 50
                 Try
                     Using c As New Net.Sockets.TcpClient("127.0.0.1", port)
                     End Using
+                    ready = True
                     Exit For
                 Catch ex As Net.Sockets.SocketException
                     Threading.Thread.Sleep(100)
                 End Try
             Next
+            Assert.True(ready, "update server stand-in did not start")
             Using key As RegistryKey = Registry.LocalMachine.CreateSubKey("SOFTWARE\HealthMonitor\Update")
                 For Each v As String() In {({"Enabled", "True"}), ({"ProxyAuthenticated", "False"}), ({"ProxyAddress", "127.0.0.1"}),
                                            ({"ProxyPort", port.ToString}), ({"ProxyUser", ""}), ({"ProxyPassword", ""})}

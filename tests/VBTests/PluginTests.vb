@@ -12,7 +12,9 @@ Public Class PluginTests
 
     Shared Sub New()
         Dim start As Long = If(File.Exists(ServiceLog), New FileInfo(ServiceLog).Length, 0)
-        Dim service As New Thread(Sub() AppDomain.CurrentDomain.ExecuteAssembly(Path.Combine(Folder, "HealthMonitorService.exe")))
+        ' A local, as the thread would wait for this type's initializer to read a Shared field.
+        Dim exe As String = Path.Combine(Folder, "HealthMonitorService.exe")
+        Dim service As New Thread(Sub() AppDomain.CurrentDomain.ExecuteAssembly(exe))
         service.IsBackground = True
         service.Start()
         ' Bounded wait for the service's timers to be set up.
@@ -50,6 +52,7 @@ Public Class PluginTests
         engine.LoadPlugins()
         Assert.Equal(1, engine.plugins.Count)
         Assert.Equal("CheckCPU", engine.plugins.Item(0).Name)
+        Assert.NotNull(engine.plugins.Item(0).Icon)
     End Sub
 
     <Fact>

@@ -1,0 +1,18 @@
+using System.Windows.Forms;
+
+namespace Gui
+{
+	/// <summary>
+	/// One page of the Wizard: a panel with a title and a description that the wizard shows above
+	/// it while it is the current page. A page with Skip set is passed over by Next and Back.
+	/// </summary>
+	public class WizardPage : Panel
+	{
+		public bool Skip;
+		public string Title = string.Empty;
+		public string Description = string.Empty;
+
+		public void b(string title) {Title = title;}
+		public void c(string description) {Description = description;}
+	}
+}

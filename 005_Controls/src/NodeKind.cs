@@ -1,0 +1,18 @@
+/// <summary>
+/// Kinds shared by the program's check-state trees.
+/// </summary>
+public static class NodeKind
+{
+	/// <summary>
+	/// A node's check state. Selected is the state a sub-entry is saved in and is loaded back as
+	/// Indeterminate (MainForm.4 writes Selected sub-entries, MainForm.5 reads them back as
+	/// Indeterminate), so the two are one value.
+	/// </summary>
+	public enum NodeCheckState
+	{
+		Unchecked = 0,
+		Checked = 1,
+		Indeterminate = 2,
+		Selected = Indeterminate
+	}
+}
