@@ -38,9 +38,9 @@ public sealed partial class MainForm : Form
                     // This test is more specific than the next one, so it has to come first. An
                     // entry that passes it supplies its own file name, and the fixed name below is
                     // used only for matching entries without that flag.
-                    if (i.d() && bfb.SelectedIndex > 1 && i.Index.Equals(aqb))
+                    if (i.IsShortcut && bfb.SelectedIndex > 1 && i.Index.Equals(aqb))
                     {
-                        aqt = Path.GetFileName(i.a());
+                        aqt = Path.GetFileName(i.ResolvedPath);
                         break;
                     }
 

@@ -525,29 +525,29 @@ public sealed partial class MainForm : Form
 			// A file counts as already present when either its given path or its resolved path
 			// matches. silentMode suppresses the notice so directory scans can skip duplicates
 			// quietly.
-			if (location.Equals(li.FilePath(), SC) || location.Equals(li.ResolvedPath(), SC))
+			if (location.Equals(li.FilePath, SC) || location.Equals(li.ResolvedPath, SC))
 			{
 				if (!silentMode)
 				{
-					MessageBox.Show(Owner, strLabels[1651] + StringLookup.GetString(-1445233652) + li.FilePath(), strLabels[1652], MessageBoxButtons.OK, MessageBoxIcon.Information);
+					MessageBox.Show(Owner, strLabels[1651] + StringLookup.GetString(-1445233652) + li.FilePath, strLabels[1652], MessageBoxButtons.OK, MessageBoxIcon.Information);
 				}
 				return;
 			}
 		}
 		FileEntry newEntry = new FileEntry(string.Empty, location);
-		newEntry.DisplayName(ReadPathBuffer(newEntry.ResolvedPath(), 5000u));
+		newEntry.DisplayName = ReadPathBuffer(newEntry.ResolvedPath, 5000u);
 		// Files whose resolved path lies directly in the sBasicDir-based folder are refused.
-		if (newEntry.ResolvedPath().Length > 0 && Path.GetDirectoryName(newEntry.ResolvedPath()).Equals(sBasicDir + StringLookup.GetString(-1445243363), SC))
+		if (newEntry.ResolvedPath.Length > 0 && Path.GetDirectoryName(newEntry.ResolvedPath).Equals(sBasicDir + StringLookup.GetString(-1445243363), SC))
 		{
 			if (!silentMode)
-				MessageBox.Show(StringLookup.GetString(-1445024790) + newEntry.ResolvedPath() + StringLookup.GetString(-1445025744));
+				MessageBox.Show(StringLookup.GetString(-1445024790) + newEntry.ResolvedPath + StringLookup.GetString(-1445025744));
 			return;
 		}
 		integrationAddonsList.Items.Add(newEntry);
 
 		// The combo entry is appended in step with the list item, which keeps the combo-to-list
 		// index offset valid.
-		cbDriverSource.Items.Add(newEntry.DisplayName());
+		cbDriverSource.Items.Add(newEntry.DisplayName);
 	}
 
 	private void UpdateRemoveButton(object sender, EventArgs e)
@@ -709,18 +709,18 @@ public sealed partial class MainForm : Form
 
 	private void FillPrimaryList(FileEntry item)
 	{
-		if (item.PrimaryStrings() != null)
+		if (item.PrimaryStrings != null)
 		{
-			foreach (string s in item.PrimaryStrings())
+			foreach (string s in item.PrimaryStrings)
 				lbDriverComponent.Items.Add(s);
 		}
 	}
 
 	private void FillSecondaryList(FileEntry item)
 	{
-		if (item.SecondaryStrings() != null)
+		if (item.SecondaryStrings != null)
 		{
-			foreach (string s in item.SecondaryStrings())
+			foreach (string s in item.SecondaryStrings)
 				lbDriverFilter.Items.Add(s);
 		}
 	}

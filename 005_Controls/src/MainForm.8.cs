@@ -614,7 +614,7 @@ public sealed partial class MainForm : Form
             MainForm.CopyFileWithFallback((StringLookup.btg((-1445438310))));
             aqc = new FileEntry(string.Empty, aoj + (StringLookup.btg((-1445417655))));
             // The copied file is read with a 5000-character limit and then deleted.
-            amz[1435] = ReadPathBuffer(aqc.ResolvedPath(), 5000u);
+            amz[1435] = ReadPathBuffer(aqc.ResolvedPath, 5000u);
             MainForm.DeleteFileIfExists(aoj + (StringLookup.btg((-1445417655))));
         }
 	}
