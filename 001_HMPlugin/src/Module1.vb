@@ -32,7 +32,7 @@ Module Module1
         Try
             Dim myStream As IO.Stream
             Dim myBitmap As Bitmap
-            myStream = Reflection.Assembly.GetCallingAssembly.GetManifestResourceStream(IconName)
+            myStream = Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(IconName)
             myBitmap = New Bitmap(myStream)
             Return myBitmap
         Catch ex As Exception

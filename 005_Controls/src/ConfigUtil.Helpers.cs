@@ -146,6 +146,9 @@ public sealed partial class ConfigUtil
     }
 
     public static void RemoveMatchingLines(string text) { MainForm.RemoveEntriesMatching(text); }
+    // MainForm.10 names RemoveListEntries so.
+    public static void RemoveMatchingLines(ref StringCollection list, string key) { RemoveListEntries(ref list, key); }
+    public static void RemoveMatchingLines(ref StringCollection list, string key, bool partial) { RemoveListEntries(ref list, key, partial); }
     public static void PurgeMatchingLines(string text) { MainForm.RemoveEntriesMatching(text); }
     public static void ClearEntriesContaining(string text) { MainForm.RemoveEntriesContaining(text); }
 

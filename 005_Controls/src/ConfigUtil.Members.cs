@@ -68,6 +68,7 @@ public sealed partial class ConfigUtil
     public static void strstr(string removeLine) { RemoveLinesContaining(removeLine); }
     public static void strst(ref StringCollection list, string key) { RemoveListEntries(ref list, key); }
     public static void strst(ref StringCollection list, string key, bool partial) { RemoveListEntries(ref list, key, partial); }
+    public static void strst(ref StringCollection list, string key, bool partial, bool keepSections) { RemoveData(ref list, key, partial, keepSections); }
     public static void SearchReplace(string removeLine) { RemoveLinesContaining(removeLine); }
     public static void SearchReplace(ref StringCollection list, string key, bool partial) { RemoveListEntries(ref list, key, partial); }
     public static void RemoveFromList(ref StringCollection list, string key) { RemoveListEntries(ref list, key); }

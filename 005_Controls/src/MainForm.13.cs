@@ -905,7 +905,7 @@ public sealed partial class MainForm : Form
 
             // The summary begins with the label from node 6 of bfq. Folder sizes and the net
             // change are appended in that order.
-            string summary = amz[113] + agd + ((LabelProvider)bfq.Nodes[6]).a();
+            string summary = amz[113] + agd + ((LabelProvider)bfq.Nodes[6]).Value;
             double firstFolderSize = 0.0; double secondFolderSize = 0.0;
             if (Directory.Exists(anw + StringLookup.btg(-1445455277)))
             {

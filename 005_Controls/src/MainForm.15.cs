@@ -4,6 +4,7 @@ using System.Drawing;
 using System.IO;
 using System.Threading;
 using System.Windows.Forms;
+using Gui;
 
 public sealed partial class MainForm : Form
 {
@@ -385,11 +386,11 @@ public sealed partial class MainForm : Form
 
 		// The file list state is copied into fields before the worker thread starts.
 		fileListEnabled = fileList.Enabled;
-		fileCount = fileList.Items.Count;
+		fileListCount = fileList.Items.Count;
 		if (fileList.Items.Count > 0)
 		{
 			foreach (FileEntry entry in fileList.Items)
-				fileEntries.Add(entry);
+				afm.Add(entry);
 		}
 
 		if (chkSettings.Checked)

@@ -874,7 +874,7 @@ public sealed partial class MainForm : Form
         }
         if (System.IO.File.Exists(e))
         {
-            this.DeleteFileIfExists(presetsPath + b + StringLookup.Get(-1445433574));
+            DeleteFileIfExists(presetsPath + b + StringLookup.Get(-1445433574));
             System.IO.File.Copy(e, presetsPath + b + StringLookup.Get(-1445433574));
         }
         this.ReloadRecentMenus();

@@ -101,7 +101,7 @@ public sealed partial class MainForm : Form
     {
         if ((this.wizard.CurrentPage() == 1) && this.sourcePathBox.CanFocus)
         {
-            if ((this.sourceInfo == null) || !this.sourcePathBox.Text.Equals(((LabelProvider)this.pageTree.Nodes[5]).Value()))
+            if ((this.sourceInfo == null) || !this.sourcePathBox.Text.Equals(((LabelProvider)this.pageTree.Nodes[5]).Value))
             {
                 b.SetResult(0);
                 this.ApplySourceSelection(false);
@@ -264,7 +264,7 @@ public sealed partial class MainForm : Form
             if (this.wizard.NextButton.Focused)
             {
                 string str = (string)this.optionsBag.GetValue(this.lang[0x44]);
-                if (str.EndsWith((string)StringLookup.Get(-1445258816L)) && (this.currentVersion < this.requiredVersion))
+                if (str.EndsWith((string)StringLookup.Get(-1445258816L)) && (currentVersion < this.requiredVersion))
                 {
                     MessageBox.Show(this.Owner, this.lang[0x3b3], this.lang[0x44], MessageBoxButtons.OK, MessageBoxIcon.Hand);
                     this.optionsTabs.SelectedTab = this.generalTab;

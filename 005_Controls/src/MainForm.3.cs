@@ -1533,7 +1533,7 @@ public sealed partial class MainForm : Form
 			{
 				// The key is everything before keySeparator, minus the character right before it,
 				// then trimmed. The line must contain keySeparator at index 1 or later.
-				string key = line.Substring(0, line.IndexOf(this.keySeparator) - 1).Trim();
+				string key = line.Substring(0, line.IndexOf(keySeparator) - 1).Trim();
 				// Fields are split on listSeparator. Index 2 holds the default group and index 3
 				// an optional alternative, so the line needs at least four fields.
 				string[] fields = line.Split(new char[]

@@ -35,10 +35,10 @@ public sealed partial class MainForm : Form
 				w.WriteLine(StringLookup.Get(-1445455598));
 				w.WriteLine(string.Concat(StringLookup.Get(-1445455609), lblVersion.Text, StringLookup.Get(-1445446358),
 					Environment.Version, osDescription, Environment.OSVersion));
-				w.WriteLine(string.Concat(StringLookup.Get(-1445455500), ((LabelProvider)trTarget.Nodes[1]).Label(),
-					StringLookup.Get(-1445455516), ((LabelProvider)trTarget.Nodes[3]).Label(),
-					StringLookup.Get(-1445446358), ((LabelProvider)trTarget.Nodes[4]).Label(),
-					StringLookup.Get(-1445446358), ((LabelProvider)trTarget.Nodes[2]).Label()));
+				w.WriteLine(string.Concat(StringLookup.Get(-1445455500), ((LabelProvider)trTarget.Nodes[1]).Value,
+					StringLookup.Get(-1445455516), ((LabelProvider)trTarget.Nodes[3]).Value,
+					StringLookup.Get(-1445446358), ((LabelProvider)trTarget.Nodes[4]).Value,
+					StringLookup.Get(-1445446358), ((LabelProvider)trTarget.Nodes[2]).Value));
 				w.WriteLine(string.Empty);
 				#endregion
 

@@ -4,6 +4,7 @@ using System.IO;
 using System.Windows.Forms;
 using System.Collections.Generic;
 using Microsoft.Win32;
+using Gui;
 
 public sealed partial class MainForm : Form
 {

@@ -401,7 +401,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 	private System.Windows.Forms.Label aun;
 	private System.Windows.Forms.Label auo;
 	private System.Windows.Forms.Label aup;
-	private System.Windows.Forms.Label auq;
+	private System.Windows.Forms.CheckBox auq;
 	private System.Windows.Forms.Label auw;
 	private System.Windows.Forms.Label auy;
 	private System.Windows.Forms.Label avd;
@@ -1262,7 +1262,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.aun = new System.Windows.Forms.Label();
 		this.auo = new System.Windows.Forms.Label();
 		this.aup = new System.Windows.Forms.Label();
-		this.auq = new System.Windows.Forms.Label();
+		this.auq = new System.Windows.Forms.CheckBox();
 		this.auw = new System.Windows.Forms.Label();
 		this.auy = new System.Windows.Forms.Label();
 		this.avd = new System.Windows.Forms.Label();

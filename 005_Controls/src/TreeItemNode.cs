@@ -37,6 +37,19 @@ public sealed class TreeItemNode : TreeNode
         this.fallbackItems = dependents;
     }
 
+    /// <summary>
+    /// For category nodes, which pass a null string array where an item's action goes: the node
+    /// gets no action.
+    /// </summary>
+    public TreeItemNode(ref string text, ref string filename, double sortKey, ref string[] noAction, bool isDirectory, ref string installComment, string[] dependents) : base(text)
+    {
+        this.key = filename;
+        this.weight = sortKey;
+        this.enabled = isDirectory;
+        this.description = installComment;
+        this.fallbackItems = dependents;
+    }
+
     public string GetKey()
     {
         return this.key;
@@ -58,6 +71,11 @@ public sealed class TreeItemNode : TreeNode
     }
 
     public bool GetEnabled()
+    {
+        return this.enabled;
+    }
+
+    public bool IsFlagged()
     {
         return this.enabled;
     }

@@ -196,6 +196,7 @@ internal sealed class FileEntry : ListViewItem
 	{
 		get { return is_nliteos; }
 	}
+	public string GetPath() { return FilePath; }
 }
 #endregion 
 
@@ -223,6 +224,9 @@ internal sealed class LabelProvider : TreeNode
 		}
 	}
 	private string _appendText;
+	public string GetText() { return Value; }
+	public string Label() { return Value; }
+	public string a() { return Value; }
 }
 #endregion
 

@@ -11,6 +11,8 @@ public static class StringLookup
 		return "0.0." + (k >> 16) + "." + (k & 0xFFFF);
 	}
 
+	public static string Get(long key) { return Get(unchecked((int)key)); }
+
 	public static string GetString(int key) { return Get(key); }
 
 	public static string btg(int key) { return Get(key); }

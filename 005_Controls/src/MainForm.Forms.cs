@@ -1,0 +1,38 @@
+using System;
+using System.Collections.Specialized;
+using System.Drawing;
+using System.IO;
+using System.Windows.Forms;
+
+// Members the slices call in another form than the one declared (other argument types or count,
+// or an Invoke target under the short name biz). Each forwards to the declared member.
+public sealed partial class MainForm : Form
+{
+	// The file list as MainForm.15 copies it for the worker (FileEntry items; MainForm.12/13 read
+	// it as afm). MainForm.6's fileCount is another list, so the count has its own field.
+	System.Collections.ArrayList afm = new System.Collections.ArrayList();
+	int fileListCount;
+
+	// SaveSession (MainForm.4) tests a bag value as IsFlaggedValue does.
+	private bool IsChecked(object value) { return IsFlaggedValue(value); }
+
+	// MainForm.6 passes the FileInfo itself.
+	public Version GetFileVersion(FileInfo file) { return GetFileVersion(file.FullName); }
+
+	// MainForm.20 refreshes the texts as the language box's handler does.
+	private void HandleLoadClick() { HandleLoadClick(this, EventArgs.Empty); }
+
+	// MainForm.3 reads one section's lines with a filter, through this.
+	string[] GetSectionLines(ref StringCollection lines, string section, string filter) { return GetFilteredSectionLines(ref lines, section, filter); }
+
+	// biz in the short-named slices (7/8/11/12/13/16), by argument shape.
+	void biz(Control control, string text) { SetControlText(control, text); }
+	void biz(Control control, Font font) { SetLabelFont(control, font); }
+	void biz(Control control, bool enabled) { SetControlEnabled(control, enabled); }
+	bool biz(PropertyBag bag, string key) { return IsFlaggedProperty(bag, key); }
+	bool biz(ref CheckBox box) { return IsChecked(ref box); }
+	void biz(ref ComboBox box) { RebuildSortCombo(ref box); }
+	static void biz(ref StringCollection lines) { RemoveBlankLines(ref lines); }
+	Version biz(string file) { return GetFileVersion(file); }
+	static void biz(string filename, ref StringCollection list, bool lowerCase, bool trimLines) { ProcessList(filename, ref list, lowerCase, trimLines); }
+}
