@@ -59,6 +59,21 @@ public sealed partial class MainForm : Form
 	static void ReadInfLines(string filename, ref StringCollection list, bool a, bool b) { ProcessList(filename, ref list, a, b); }
 	internal static void LoadLines(string filename, ref StringCollection list, bool a, bool b) { ProcessList(filename, ref list, a, b); }
 
+	// Controls the designer part declares once, read under other names: the wizard (same Invoke and
+	// button sequence), the progress panel (MainForm.13:949 = MainForm.15:134), the burner component.
+	Gui.Wizard ui => wizard;
+	Gui.Wizard pageHost => wizard;
+	Gui.Wizard pagePanel => wizard;
+	Gui.Wizard aur => wizard;
+	Gui.ProgressPanel avo => progressPanel;
+	LorbeZo.MCDBControl FileBurner => mBurner;
+	// MainForm.21's burn result reads the burn page's state (MainForm.14): modes 0/1 burn a disc,
+	// mode 2 writes the image file, which both delete when the job fails.
+	ref int mOutputMode => ref burnMethod;
+	ref string mISOFile => ref burnImageFilename;
+	// The Windows folder, written between the same keys as winDir (MainForm.9:97).
+	static string anx => windowsDirectory;
+
 	// HasMatchingFile (MainForm.18) is called HasFile in MainForm.3 and bxn in the short-named slices.
 	bool HasFile(string a) { return HasMatchingFile(a); }
 	internal static bool bxn(string a) { return HasMatchingFile(a); }

@@ -68,7 +68,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 
 		// The tab is removed from the control but not disposed, so code can still reach the page
 		// object.
-		tabPageNlite.TabPages.Remove(tpApplications);
+		mainTabs.TabPages.Remove(tpApplications);
 
 		LoadBackupList();
 
@@ -470,7 +470,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 	Color warningColor = Color.FromArgb(220, 0, 40);
 
 	// dedicated collections
-	ListView itemList = new ListView();
+	ref ListView itemList => ref payloadList;
 	StringCollection secondaryEntries = new StringCollection();
 	StringCollection infLines = new StringCollection();
 	StringCollection keyboardEntries = new StringCollection();
