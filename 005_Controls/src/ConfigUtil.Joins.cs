@@ -1,4 +1,5 @@
 using System;
+using System.Collections.Specialized;
 
 // The component tree (MainForm.3, LoadCatalog) names each action by a short name. The short names
 // were given in declaration order of ConfigUtil's parameterless actions, slice after slice, so each
@@ -9,6 +10,14 @@ public sealed partial class ConfigUtil
 {
 	// ConfigUtil's list filters pass MainForm's ignoreCase under this name.
 	static StringComparison textComparison { get { return MainForm.ignoreCase; } }
+
+	// ConfigUtil.4's short names for the helpers ConfigUtil.3 calls DeleteFile and SearchReplace
+	// (one shared lookup key each) and ConfigUtil.2/.5 call RemoveFromList (lists by ref).
+	public static void hq(string fileName) { DeleteFile(fileName); }
+	public static void ho(string removeLine) { SearchReplace(removeLine); }
+	public static void ho(ref StringCollection list, string key) { RemoveFromList(ref list, key); }
+	public static void ho(ref StringCollection list, string key, bool partial) { RemoveFromList(ref list, key, partial); }
+	public static void ho(ref StringCollection list, string key, bool partial, bool keepSections) { RemoveData(ref list, key, partial, keepSections); }
 
 	// ConfigUtil.cs
 	public static void jj() { InitializeCoreSettings(); }

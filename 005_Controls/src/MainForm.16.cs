@@ -46,9 +46,9 @@ public sealed partial class MainForm : Form
 						// Lines shorter than 7 characters, lines that start with the marker
 						// string, and lines with no agf separator are skipped. Only the first agf
 						// splits the line, so the value may itself contain agf.
-						if (text.Length >= 7 && !text.StartsWith(StringLookup.btg(-1445237342)) && text.IndexOf(this.agf) != -1)
+						if (text.Length >= 7 && !text.StartsWith(StringLookup.btg(-1445237342)) && text.IndexOf(agf) != -1)
 						{
-							string text2 = text.Substring(text.IndexOf(this.agf) + 1).Trim();
+							string text2 = text.Substring(text.IndexOf(agf) + 1).Trim();
 							// Surrounding quotes are removed, and '|' in the value becomes a line
 							// break.
 							string text3 = text2.Trim(new char[]
@@ -104,7 +104,7 @@ public sealed partial class MainForm : Form
 											// alternate separator, so both spellings of a key line
 											// are accepted. The first index whose key matches
 											// wins, and the loop stops there.
-											if (text.StartsWith(value + this.agf) || text.StartsWith(value + StringLookup.btg(-1445413398)))
+											if (text.StartsWith(value + agf) || text.StartsWith(value + StringLookup.btg(-1445413398)))
 											{
 												this.amz[i] = text3;
 												break;

@@ -22,6 +22,7 @@ public sealed partial class MainForm : Form
 	internal static string[] Options { get { return textTable; } }
 	internal static string[] defComps { get { return textTable; } }
 	internal static string[] nLite_CommandList { get { return textTable; } }
+	internal static string[] SpecMsg { get { return textTable; } }
 
 	// ignoreCase (MainForm.cs) is the one declared StringComparison; the slices pass it under these names.
 	internal static StringComparison aic { get { return ignoreCase; } }
@@ -46,6 +47,11 @@ public sealed partial class MainForm : Form
 	internal static ref string stagingFolder => ref sourcePath;
 	internal static ref string nLite_WorkingFilesPath => ref sourcePath;
 	internal static ref string anw => ref workingFolder;
+	internal static ref string SourceFolder => ref sourcePath;
+	internal static ref string SourcePath => ref sourcePath;
+	internal static ref string TargetPath => ref sourcePath;
+	internal static ref string hives => ref sourcePath;
+	internal static StringComparison PathComparison { get { return ignoreCase; } }
 	System.Drawing.Color mInvalidInputColor { get { return warningColor; } }
 
 	// DeleteFileIfExists (MainForm.14) is bzk where the same folder keys are deleted under aoj.
@@ -53,6 +59,8 @@ public sealed partial class MainForm : Form
 
 	// The read-lines helper is ProcessList (MainForm.6); the slices call it under these names.
 	internal static void biz(string filename, ref StringCollection list) { ProcessList(filename, ref list); }
+	// The list writer: bjc and SaveList write the same file key -1445416046 (MainForm.13:483, MainForm.9:389).
+	internal static void bjc(string filename, ref StringCollection list) { SaveList(filename, ref list); }
 	static void ReadFileLines(string filename, ref StringCollection list, bool a, bool b) { ProcessList(filename, ref list, a, b); }
 	static void ReadLines(string filename, ref StringCollection list, bool a, bool b) { ProcessList(filename, ref list, a, b); }
 	static void LoadTextLines(string filename, ref StringCollection list, bool a, bool b) { ProcessList(filename, ref list, a, b); }
@@ -73,6 +81,22 @@ public sealed partial class MainForm : Form
 	ref string mISOFile => ref burnImageFilename;
 	// The Windows folder, written between the same keys as winDir (MainForm.9:97).
 	static string anx => windowsDirectory;
+
+	// After the run MainForm.13 packs the folders that ConfigureImageEntries (MainForm.14) unpacked with
+	// RestoreFolder, with the same seven folder keys in the same order: CompressFolderToCab is its inverse.
+	void bjn(string folderName) { CompressFolderToCab(folderName); }
+
+	// key=value lines: agf splits them in the statement shape MainForm.cs:91 uses with equalsSign.
+	internal static char agf => equalsSign;
+	// The property bags: apl is read as optionsBag (biz(apl, amz[1486]) && ayo.Checked is MainForm.14's
+	// IsFlaggedProperty(optionSettings, elems[1486]) && optionCheckBox.Checked); apm reads the
+	// secondary bag's keys amz[1273]/[433]/[1275] (= propertyBag, as unattendSettings).
+	PropertyBag apl => optionsBag;
+	PropertyBag apm => propertyBag;
+
+	// MainForm.16 fills slots 0 to 17 of ase from the table; the one fixed-size string array MainForm.cs
+	// declares for such texts is fieldValues (19 slots), which no slice reads under its own name.
+	string[] ase => fieldValues;
 
 	// HasMatchingFile (MainForm.18) is called HasFile in MainForm.3 and bxn in the short-named slices.
 	bool HasFile(string a) { return HasMatchingFile(a); }
