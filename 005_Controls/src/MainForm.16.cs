@@ -220,7 +220,7 @@ public sealed partial class MainForm : Form
 		this.aut.c(this.amz[27]);
 		this.auv.c(this.amz[28]);
 		this.auw.Text = this.amz[29];
-		this.auy.Text = this.agd + this.amz[31] + this.agd;
+		this.auy.Text = agd + this.amz[31] + agd;
 		this.awc.Text = this.amz[33];
 		this.bdu.Text = this.amz[1303];
 		this.bby.Text = this.amz[1391];
@@ -304,7 +304,7 @@ public sealed partial class MainForm : Form
 		this.axv.Text = this.amz[544];
 		this.asw.Text = this.amz[1141];
 		this.atk.Text = this.amz[552];
-		this.atj.Text = (this.ati.Text = this.agd + this.amz[474] + this.agd);
+		this.atj.Text = (this.ati.Text = agd + this.amz[474] + agd);
 		this.atb.Text = this.amz[553];
 		this.atd.Text = this.amz[554];
 		this.ath.Text = this.amz[555];

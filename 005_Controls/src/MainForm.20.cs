@@ -242,7 +242,7 @@ public sealed partial class MainForm : Form
         // The lang[0x1e7] property is editable only while option lang[0x141] is on. Attributes are
         // set before SelectedObject is assigned, so the grid builds its rows with the current
         // state.
-        if (this.IsOptionEnabled(ref this.lang[0x141]))
+        if (IsOptionEnabled(ref this.lang[0x141]))
         {
             this.optionsBag.Properties().ItemAt(this.optionsBag.Properties().IndexOf(this.lang[0x1e7])).SetAttributes(null);
         }

@@ -229,6 +229,7 @@ public sealed partial class MainForm : Form
 
 	void AddComponentNode(TreeNode node, int categoryIndex)
 	{
+		componentNodes[node.Text] = node;
 		TreeNode category = componentTree.Nodes[categoryIndex];
 		if (componentTree.InvokeRequired)
 			componentTree.Invoke(new AddChildNodeHandler(AddChildNode), new object[] { category, node });

@@ -644,11 +644,11 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 	internal static StringCollection ajs = new StringCollection();
 	internal static StringCollection ajk = new StringCollection();
 	internal static StringCollection ajp = new StringCollection();
-	static StringCollection sharedList67 = new StringCollection();
-	static StringCollection sharedList68 = new StringCollection();
-	static StringCollection sharedList69 = new StringCollection();
-	static StringCollection sharedList70 = new StringCollection();
-	static StringCollection sharedList71 = new StringCollection();
+	static StringCollection akx = new StringCollection();
+	static StringCollection aiz = new StringCollection();
+	static StringCollection aii = new StringCollection();
+	static StringCollection aid = new StringCollection();
+	static StringCollection aiy = new StringCollection();
 
 	static Process workerProcess = new Process();
 

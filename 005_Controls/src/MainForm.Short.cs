@@ -1,0 +1,212 @@
+using System;
+using System.Collections;
+using System.Diagnostics;
+using System.Drawing;
+using System.Text.RegularExpressions;
+using System.Windows.Forms;
+
+// The short names of MainForm.7/.8/.11/.12/.13/.16 and ConfigUtil.4, and the descriptive names that
+// stand for the same members, joined to what MainForm declares (see README, "How the 005 names were
+// joined"); the few that no slice declares under any name are written here from their callers.
+public sealed partial class MainForm : Form
+{
+	// MainForm.cs declares dot, space, comma and equalsSign in a row; agf is equalsSign, and the
+	// three before it are read as one character each: agc ends a summary and marks an extension,
+	// agd splits "name text" combo items, age splits "name,value" lines.
+	static char agc => dot;
+	static char agd => space;
+	internal static char age => comma;
+
+	// The version of the loaded source: MainForm.13:890 packs the folder key -1445424115 under the
+	// source when apb >= apd, where MainForm.19:635 allows it when targetBuild >= buildLevel2.
+	static Version apb => targetBuild;
+	// The nine short names between apb and apl (apc..apk) are the nine knownVersions, in order.
+	static Version apc => knownVersion1;
+	static Version apd => knownVersion2;
+	static Version apf => knownVersion4;
+	static Version api => knownVersion7;
+	// buildLevel2 = apd (the gate above); the other build levels follow the same order.
+	static Version buildLevel1 => knownVersion1;
+	static Version buildLevel2 => knownVersion2;
+	static Version buildLevel3 => knownVersion3;
+	static Version buildLevel4 => knownVersion4;
+	static Version buildLevel5 => knownVersion5;
+	static Version buildLevel6 => knownVersion6;
+	// MainForm.10 splits sources into below / between / above versionBoundary1 and 2 as MainForm.11:666
+	// does with apc and api; its one equality test (versionBoundary4) is MainForm.8:167's apb == apf.
+	static Version versionBoundary1 => knownVersion1;
+	static Version versionBoundary2 => knownVersion7;
+	static Version versionBoundary3 => knownVersion3;
+	static Version versionBoundary4 => knownVersion4;
+	// The two known versions no other name takes, in order (minimum below maximum).
+	Version minimumVersion => knownVersion8;
+	Version maximumVersion => knownVersion9;
+	internal static bool isVista => IsVista;
+
+	// Fonts: amr, ams follow boldFont, regularFont; a step label turns amr when its step starts
+	// (MainForm.13:56) and ams when done. MainForm.15:302 sets largeFont in the same statements as
+	// MainForm.13:56 sets amr. statusFont draws the owner-drawn list's status text: smallFont.
+	Font amr => boldFont;
+	Font ams => regularFont;
+	Font largeFont => boldFont;
+	Font statusFont => smallFont;
+
+	// The three declared patterns no slice reads, in the order MainForm.20 first uses its validators.
+	Regex labelRegex => pattern1;
+	Regex nameRegex => pattern2;
+	Regex numberRegex => pattern3;
+
+	// The "text|path" snapshot of the list the worker walks (MainForm.11 splits afk's lines in two).
+	static string[] afk => itemSnapshot;
+	// A copy of a list taken before it is rebuilt (MainForm.7:758, MainForm.13:571).
+	static string[] amk;
+	// MainForm.15's process is the burn page's tool process (MainForm.14).
+	Process p => toolProcess;
+
+	// After the run MainForm.13 either packs the helper folders (bjn = CompressFolderToCab) or, in the
+	// other branch, hands the same folder names to bjl: PrepareFolderFiles, declared beside
+	// CompressFolderToCab with the same folder path and called by no other slice.
+	void bjl(string folderName) { PrepareFolderFiles(folderName); }
+
+	// The component tree's nodes by their text (the string-table slot AddComponent was given).
+	static Hashtable componentNodes = new Hashtable();
+
+	/// <summary>
+	/// Whether the component with this text is ticked in the component tree. ConfigUtil and the
+	/// short-named slices gate steps on it by the component's string-table slot.
+	/// </summary>
+	internal static bool IsOptionSet(ref string text)
+	{
+		TreeNode node = (TreeNode)componentNodes[text];
+		Gui.TriStateTreeView tree = node == null ? null : node.TreeView as Gui.TriStateTreeView;
+		return tree != null && tree.GetCheckState(node) == NodeKind.NodeCheckState.Checked;
+	}
+	internal static bool bvy(ref string text) { return IsOptionSet(ref text); }
+	internal static bool IsOptionEnabled(ref string text) { return IsOptionSet(ref text); }
+	internal static bool IsChecked(ref string text) { return IsOptionSet(ref text); }
+	internal static bool IsIncluded(ref string text) { return IsOptionSet(ref text); }
+
+	/// <summary>
+	/// Whether the source offers the component with this text: AddComponent puts a component in the
+	/// tree only where the source holds it.
+	/// </summary>
+	internal static bool HasComponent(ref string text) { return componentNodes.ContainsKey(text); }
+	internal static bool bxr(ref string text) { return HasComponent(ref text); }
+
+	// The mode each entry was last given.
+	static Hashtable entryModes = new Hashtable();
+
+	/// <summary>
+	/// Puts the entry once into aip, the entry list that MainForm.8 loads and MainForm.13 saves
+	/// (MainForm.7:802 tests aip.Contains(apa) before adding apa, as MainForm.13:844 does), and
+	/// gives it the mode (1, 2 or 5; CatalogNode.bqy) it is added with; a later call for the same
+	/// entry changes its mode.
+	/// </summary>
+	internal static void SetEntryMode(string entry, int mode)
+	{
+		if (!aip.Contains(entry))
+			aip.Add(entry);
+		entryModes[entry] = mode;
+	}
+	internal static void bxh(string entry, int mode) { SetEntryMode(entry, mode); }
+	// MainForm.7:561 deletes the second group of source folders (keys -1445439713, -1445419200) only
+	// under ahq, as MainForm.18:517 searches that group only under includeSecondaryFolders.
+	static bool ahq => includeSecondaryFolders;
+
+	// The section readers of MainForm.11: byc(ref list, section) is called as GetSectionLines is,
+	// bzc(ref aig, -1445439518, "") as MainForm.10:655 calls GetFilteredSectionLines with that key.
+	static string[] byc(ref System.Collections.Specialized.StringCollection lines, string section) { return GetSectionLines(ref lines, section); }
+	static string[] bzc(ref System.Collections.Specialized.StringCollection lines, string section, string filter) { return GetFilteredSectionLines(ref lines, section, filter); }
+
+	// bxk(name) leaves the file at aoj + separator + name (MainForm.13:864 "the path the file is
+	// extracted to when missing"): CopyFileWithFallback (MainForm.8) builds that same target.
+	static void bxk(string fileName) { CopyFileWithFallback(fileName); }
+
+	/// <summary>
+	/// The status line of the process page (lMessage), set from any thread. SetStatusText and byx
+	/// show the same slot amz[867]/elems[867] around the same tool run (MainForm.11:119, MainForm.14:523).
+	/// </summary>
+	void SetStatusText(string text)
+	{
+		if (lMessage.InvokeRequired)
+			lMessage.Invoke(new SetLabelTextHandler(SetLabelText), lMessage, text);
+		else
+			lMessage.Text = text;
+	}
+	void byx(string text) { SetStatusText(text); }
+
+	// MainForm.15 and MainForm.6 ask the same two questions of a component slot: ticked
+	// (IsFeatureEnabled, CheckOption) and offered (IsFeatureAvailable, HasOption); MainForm.15:591
+	// shows the "unavailable" hint when a slot is offered but not enabled.
+	static bool IsFeatureEnabled(ref string text) { return IsOptionSet(ref text); }
+	static bool CheckOption(ref string text) { return IsOptionSet(ref text); }
+	static bool IsFeatureAvailable(ref string text) { return HasComponent(ref text); }
+	static bool HasOption(ref string text) { return HasComponent(ref text); }
+	// The tool MainForm.11 starts and waits for: the declared helperProcess, which MainForm.14 kills
+	// on cancel beside toolProcess and workerProcess and which no slice starts under its own name.
+	static Process aqr => helperProcess;
+
+	/// <summary>
+	/// Adds a line to ajq, the list MainForm.13 writes under its own header. bze in the short-named
+	/// slices (MainForm.7:791 passes the same closing key -1445235417 and true as ConfigUtil.7's
+	/// AppendQuoted). With once set the line is added only when ajq lacks it; callers that pass
+	/// false remove the older line themselves first (MainForm.12:830, 884).
+	/// </summary>
+	internal static void AppendSetting(string line, bool once)
+	{
+		if (!once || !ajq.Contains(line))
+			ajq.Add(line);
+	}
+	static void bze(string line, bool once) { AppendSetting(line, once); }
+
+	// The short-named slices' own data members that no other name provides, with the type their
+	// use implies: set in these slices (aqw, anj, ank, aqt, aqc, aha, ahk, ahx, ahy, agi, agj, agr,
+	// agv, aqx, afv, aqv, ait) or only read there (the rest).
+	static EntryListViewItem aqw;
+	static FileEntry aqc;
+	static string anj = string.Empty, ank = string.Empty, aqt = string.Empty, anb = string.Empty,
+		anq = string.Empty, anr = string.Empty, aop = string.Empty, aos = string.Empty, aou = string.Empty,
+		apa = string.Empty, aqu = string.Empty;
+	static bool aha, ahk, ahx, ahy, agi, agj, agr, agv, aqx, ahg, aht, agz, ahz, aho, ahm, ahc, apn, ahs,
+		ahn, ahl, ahh, ahf, ahe, ahd, ahb, agy, agx, agw, agt, agq, agm;
+	static int afv, aqv, afr, afz, aqb;
+	static double aga, agb, apv, apw;
+	static string[] aeq = new string[0];
+	static System.Collections.Specialized.StringCollection ait = new System.Collections.Specialized.StringCollection(),
+		aix = new System.Collections.Specialized.StringCollection(), ais = new System.Collections.Specialized.StringCollection(),
+		aje = new System.Collections.Specialized.StringCollection(), ajd = new System.Collections.Specialized.StringCollection(),
+		aja = new System.Collections.Specialized.StringCollection(), ajn = new System.Collections.Specialized.StringCollection(),
+		ala = new System.Collections.Specialized.StringCollection(), alb = new System.Collections.Specialized.StringCollection();
+	// Separators joined by statement shape. ConfigUtil.4:503-519 cuts an entry at agf (equalsSign),
+	// then at age (comma), each with Substring(0, IndexOf(X) - 1).Trim(); ConfigUtil.6:396-401 does
+	// the same with altmarker then secmarker, ConfigUtil.5:22-29 with modifier then divider,
+	// ConfigUtil.2:86-91 with valueSeparator (= equalsSign) then alternateSeparator, and MainForm.6:182
+	// keeps the name before startDelimiter the same way and reads comma fields after endDelimiter.
+	internal static char altmarker => equalsSign;
+	internal static char secmarker => comma;
+	internal static char modifier => equalsSign;
+	internal static char divider => comma;
+	internal static char alternateSeparator => comma;
+	static char startDelimiter => equalsSign;
+	static char endDelimiter => comma;
+	// MainForm.5:643 takes the last field after LastIndexOf(fieldSeparator) as MainForm.cs:163 does
+	// with comma ("rather than valueSeparator", MainForm.5:438).
+	static char fieldSeparator => comma;
+	// ConfigUtil.cs:207 cuts a file name at its first extension separator (extensionSeparator, by case).
+	internal static char ExtensionSeparator => dot;
+	// MainForm.9:743 joins a label text and a name with MulticharChar as MainForm.13:908 does with agd.
+	static char MulticharChar => space;
+	// The end of the run: MainForm.13:952 refreshes aur (= wizard) through Invoke as MainForm.15:138
+	// refreshes ui (= wizard) with RefreshWizardBar.
+	void bjj() { RefreshWizardBar(); }
+	// MainForm.13:972's Invoke target; its own-thread branch calls aur.c(value), the wizard's GoToPage.
+	void bja(int page) { wizard.GoToPage(page); }
+	// CopyFileWithFallback (MainForm.8) hands a packed file and aoj to bja where it needs the file
+	// unpacked into aoj: ExtractCab(cabFile, folder).
+	static void bja(string cabFile, string folder) { ExtractCab(cabFile, folder); }
+	// MainForm.11:172 reads the unpacked file into a list with the read-lines helper's shape.
+	static void bja(string filename, ref System.Collections.Specialized.StringCollection list, bool lowerCase, bool trimLines) { ProcessList(filename, ref list, lowerCase, trimLines); }
+	// biz(ref list) is RemoveBlankLines (MainForm.8:913); bja(ref list), the next short name, is the
+	// next method declared there, RemoveDuplicateSections (MainForm.8:935).
+	static void bja(ref System.Collections.Specialized.StringCollection lines) { RemoveDuplicateSections(ref lines); }
+}
