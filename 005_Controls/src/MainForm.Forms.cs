@@ -25,6 +25,47 @@ public sealed partial class MainForm : Form
 	// MainForm.3 reads one section's lines with a filter, through this.
 	string[] GetSectionLines(ref StringCollection lines, string section, string filter) { return GetFilteredSectionLines(ref lines, section, filter); }
 
+	/// <summary>
+	/// Adds line to the end of the section in list (after its last non-empty line), with the
+	/// header test of GetFilteredSectionLines; a missing section is appended with its header.
+	/// Nothing is checked for duplicates, so callers that must add a line once test first.
+	/// </summary>
+	static void AddSectionEntry(string line, ref StringCollection list, string section)
+	{
+		string marker = StringLookup.btg(-1445322295);
+		string header = marker + section + StringLookup.btg(-1445281426);
+		int start = -1;
+		for (int i = 0; i < list.Count && start < 0; i++)
+			if (list[i].StartsWith(header, aic))
+				start = i;
+		if (start < 0)
+		{
+			list.Add(header);
+			list.Add(line);
+			return;
+		}
+		int at = start + 1;
+		for (int i = start + 1; i < list.Count && !list[i].StartsWith(marker); i++)
+			if (list[i].Length > 0)
+				at = i + 1;
+		list.Insert(at, line);
+	}
+	// MainForm.18 (through this.), MainForm.7/8/13 (biz, bjb) name it so.
+	void AddToSection(string line, ref StringCollection list, string section) { AddSectionEntry(line, ref list, section); }
+	static void biz(string line, ref StringCollection list, string section) { AddSectionEntry(line, ref list, section); }
+	static void bjb(string line, ref StringCollection list, string section) { AddSectionEntry(line, ref list, section); }
+
+	/// <summary>
+	/// The size of every file below the folder, in MiB like the other sizes of the program.
+	/// </summary>
+	double GetDirectorySize(DirectoryInfo folder)
+	{
+		long bytes = 0;
+		foreach (FileInfo file in folder.GetFiles("*", SearchOption.AllDirectories))
+			bytes += file.Length;
+		return bytes / 1048576.0;
+	}
+
 	// biz in the short-named slices (7/8/11/12/13/16), by argument shape.
 	void biz(Control control, string text) { SetControlText(control, text); }
 	void biz(Control control, Font font) { SetLabelFont(control, font); }
@@ -34,5 +75,6 @@ public sealed partial class MainForm : Form
 	void biz(ref ComboBox box) { RebuildSortCombo(ref box); }
 	static void biz(ref StringCollection lines) { RemoveBlankLines(ref lines); }
 	Version biz(string file) { return GetFileVersion(file); }
+	double biz(DirectoryInfo folder) { return GetDirectorySize(folder); }
 	static void biz(string filename, ref StringCollection list, bool lowerCase, bool trimLines) { ProcessList(filename, ref list, lowerCase, trimLines); }
 }

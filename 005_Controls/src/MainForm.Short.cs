@@ -209,4 +209,12 @@ public sealed partial class MainForm : Form
 	// biz(ref list) is RemoveBlankLines (MainForm.8:913); bja(ref list), the next short name, is the
 	// next method declared there, RemoveDuplicateSections (MainForm.8:935).
 	static void bja(ref System.Collections.Specialized.StringCollection lines) { RemoveDuplicateSections(ref lines); }
+	// MainForm.13 runs bka only when the drivers task is ticked and afk holds entries, saving aig's
+	// file before and reading it back after: ProcessUpdateQueue (MainForm.11) runs its tools over
+	// afk's entries and is called by no slice under its own name.
+	void bka() { ProcessUpdateQueue(); }
+	// MainForm.7:876-889 removes a folder "even if it still holds files" (DeleteDirectoryForce, MainForm.8).
+	static void bxp(string path) { DeleteDirectoryForce(path); }
+	// The encoding a text file is read with (MainForm.11:546, MainForm.16:40).
+	System.Text.Encoding bwd(string path) { return DetectEncoding(path); }
 }
