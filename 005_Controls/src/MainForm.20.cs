@@ -264,7 +264,7 @@ public sealed partial class MainForm : Form
             if (this.wizard.NextButton.Focused)
             {
                 string str = (string)this.optionsBag.GetValue(this.lang[0x44]);
-                if (str.EndsWith((string)StringLookup.Get(-1445258816L)) && (currentVersion < this.requiredVersion))
+                if (str.EndsWith((string)StringLookup.Get(-1445258816L)) && (currentVersion < requiredVersion))
                 {
                     MessageBox.Show(this.Owner, this.lang[0x3b3], this.lang[0x44], MessageBoxButtons.OK, MessageBoxIcon.Hand);
                     this.optionsTabs.SelectedTab = this.generalTab;

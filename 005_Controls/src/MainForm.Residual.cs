@@ -158,4 +158,22 @@ public sealed partial class MainForm : Form
 	internal static StringCollection messages = new StringCollection();
 	// ItemPickerForm searches the file lists with it: the one declared comparison (as aic, SC).
 	internal static StringComparison Culture => ignoreCase;
+
+	/// <summary>
+	/// Adds the line to that section of each of the three profile files that exist: MainForm.13:303-321
+	/// does so, entry by entry, with the same section (-1445398060) and the same three files as
+	/// WriteProfileFiles (MainForm.7).
+	/// </summary>
+	static void bje(string line, string section)
+	{
+		foreach (string fileName in new string[] { StringLookup.btg(-1445320164), StringLookup.btg(-1445320178), StringLookup.btg(-1445320065) })
+		{
+			if (!bxn(fileName))
+				continue;
+			StringCollection lines = new StringCollection();
+			biz(fileName, ref lines);
+			biz(line, ref lines, section);
+			bjc(fileName, ref lines);
+		}
+	}
 }
