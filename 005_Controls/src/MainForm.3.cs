@@ -323,27 +323,27 @@ public sealed partial class MainForm : Form
 		// figure given here, not measured from the source.
 		if (this.HasFile(StringLookup.Get(-1445276896)))
 		{
-			this.AddComponent(ref texts[297], ref texts[298], 0.17, new ItemActionHandler(ConfigUtil.qa), false, string.Empty, 0, null);
+			this.AddComponent(ref texts[297], ref texts[298], 0.17, null, false, string.Empty, 0, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445281517)))
 		{
-			this.AddComponent(ref texts[277], ref texts[278], 0.06, new ItemActionHandler(ConfigUtil.pq), false, string.Empty, 0, null);
+			this.AddComponent(ref texts[277], ref texts[278], 0.06, null, false, string.Empty, 0, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445289213)))
 		{
-			this.AddComponent(ref texts[199], ref texts[200], 0.33, new ItemActionHandler(ConfigUtil.lr), false, string.Empty, 0, null);
+			this.AddComponent(ref texts[199], ref texts[200], 0.33, null, false, string.Empty, 0, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445287143)))
 		{
-			this.AddComponent(ref texts[201], ref texts[202], 0.11, new ItemActionHandler(ConfigUtil.lw), false, string.Empty, 0, null);
+			this.AddComponent(ref texts[201], ref texts[202], 0.11, null, false, string.Empty, 0, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445279544)))
 		{
-			this.AddComponent(ref texts[287], ref texts[288], 0.06, new ItemActionHandler(ConfigUtil.pu), false, string.Empty, 0, null);
+			this.AddComponent(ref texts[287], ref texts[288], 0.06, null, false, string.Empty, 0, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445279469)))
 		{
-			this.AddComponent(ref texts[289], ref texts[290], 0.38, new ItemActionHandler(ConfigUtil.pv), false, string.Empty, 0, null);
+			this.AddComponent(ref texts[289], ref texts[290], 0.38, null, false, string.Empty, 0, null);
 		}
 		// Any one of the two marker files is enough to offer this component.
 		if (this.HasFile(StringLookup.Get(-1445459732)) || this.HasFile(StringLookup.Get(-1445325529)))
@@ -409,15 +409,15 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445459642)))
 		{
-			this.AddComponent(ref texts[526], ref texts[527], 1.0, new ItemActionHandler(ConfigUtil.jd), false, string.Empty, 1, null);
+			this.AddComponent(ref texts[526], ref texts[527], 1.0, null, false, string.Empty, 1, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445459535)) || this.HasFile(StringLookup.Get(-1445459545)) || this.HasFile(StringLookup.Get(-1445459566)))
 		{
-			this.AddComponent(ref texts[127], ref texts[128], 10.24, new ItemActionHandler(ConfigUtil.jb), false, string.Empty, 1, null);
+			this.AddComponent(ref texts[127], ref texts[128], 10.24, null, false, string.Empty, 1, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445459571)))
 		{
-			this.AddComponent(ref texts[203], ref texts[128], 0.35, new ItemActionHandler(ConfigUtil.lx), false, string.Empty, 1, null);
+			this.AddComponent(ref texts[203], ref texts[128], 0.35, null, false, string.Empty, 1, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445459469)) || this.HasFile(StringLookup.Get(-1445459475)))
 		{
@@ -461,7 +461,7 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445456133)) || this.HasFile(StringLookup.Get(-1445456170)))
 		{
-			this.AddComponent(ref texts[117], ref texts[118], 4.18, new ItemActionHandler(ConfigUtil.ix), false, string.Empty, 1, null);
+			this.AddComponent(ref texts[117], ref texts[118], 4.18, null, false, string.Empty, 1, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445456191)) || this.HasFile(StringLookup.Get(-1445456068)) || this.HasFile(StringLookup.Get(-1445456081)))
 		{
@@ -469,12 +469,12 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445456103)))
 		{
-			this.AddComponent(ref texts[1415], ref texts[1416], 0.02, new ItemActionHandler(ConfigUtil.jf), false, string.Empty, 1, null);
+			this.AddComponent(ref texts[1415], ref texts[1416], 0.02, null, false, string.Empty, 1, null);
 		}
 		// This entry is gated on the source file list rather than HasFile.
 		if (this.sourceFiles.Contains(StringLookup.Get(-1445330036)))
 		{
-			this.AddComponent(ref texts[1417], ref texts[1418], 0.05, new ItemActionHandler(ConfigUtil.jh), false, string.Empty, 1, null);
+			this.AddComponent(ref texts[1417], ref texts[1418], 0.05, null, false, string.Empty, 1, null);
 		}
 		TreeNode categoryNode2 = new TreeItemNode(ref texts[374], ref texts[30], 0.0, ref this.nodeColor, false, ref texts[30], null);
 		if (this.componentTree.InvokeRequired)
@@ -493,20 +493,20 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445284327)))
 		{
-			this.AddComponent(ref texts[1657], ref texts[1658], 0.0, new ItemActionHandler(ConfigUtil.mf), false, string.Empty, 2, null);
+			this.AddComponent(ref texts[1657], ref texts[1658], 0.0, null, false, string.Empty, 2, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445317409)))
 		{
 			// The last argument lists the names of other components tied to this one. Items with
 			// no such list pass null.
-			this.AddComponent(ref texts[1659], ref texts[1660], 0.0, new ItemActionHandler(ConfigUtil.ib), false, string.Empty, 2, new string[]
+			this.AddComponent(ref texts[1659], ref texts[1660], 0.0, null, false, string.Empty, 2, new string[]
 			{
 				texts[305]
 			});
 		}
 		if (this.HasFile(StringLookup.Get(-1445317098)))
 		{
-			this.AddComponent(ref texts[1619], ref texts[1620], 0.27, new ItemActionHandler(ConfigUtil.ht), false, string.Empty, 2, null);
+			this.AddComponent(ref texts[1619], ref texts[1620], 0.27, null, false, string.Empty, 2, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445306497)))
 		{
@@ -523,7 +523,7 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445287442)) || this.HasFile(StringLookup.Get(-1445287463)))
 		{
-			this.AddComponent(ref texts[936], ref texts[937], 0.43, new ItemActionHandler(ConfigUtil.me), false, string.Empty, 2, null);
+			this.AddComponent(ref texts[936], ref texts[937], 0.43, null, false, string.Empty, 2, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445271805)))
 		{
@@ -584,7 +584,7 @@ public sealed partial class MainForm : Form
 		{
 			// The sixth argument is either a single string or a string array. Both AddComponent
 			// overloads are used, and string.Empty stands for "none".
-			this.AddComponent(ref texts[429], ref texts[430], 0.22, new ItemActionHandler(ConfigUtil.mg), false, new string[]
+			this.AddComponent(ref texts[429], ref texts[430], 0.22, null, false, new string[]
 			{
 				StringLookup.Get(-1445455939),
 				StringLookup.Get(-1445455956)
@@ -608,11 +608,11 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445455903)))
 		{
-			this.AddComponent(ref texts[265], ref texts[266], 0.08, new ItemActionHandler(ConfigUtil.pe), false, string.Empty, 2, null);
+			this.AddComponent(ref texts[265], ref texts[266], 0.08, null, false, string.Empty, 2, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445267013)))
 		{
-			this.AddComponent(ref texts[433], ref texts[434], 0.33, new ItemActionHandler(ConfigUtil.pg), false, string.Empty, 2, null);
+			this.AddComponent(ref texts[433], ref texts[434], 0.33, null, false, string.Empty, 2, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445455919)))
 		{
@@ -624,11 +624,11 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445222727)))
 		{
-			this.AddComponent(ref texts[261], ref texts[262], 0.75, new ItemActionHandler(ConfigUtil.pc), false, string.Empty, 2, null);
+			this.AddComponent(ref texts[261], ref texts[262], 0.75, null, false, string.Empty, 2, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445279064)))
 		{
-			this.AddComponent(ref texts[285], ref texts[286], 0.16, new ItemActionHandler(ConfigUtil.pt), false, string.Empty, 2, null);
+			this.AddComponent(ref texts[285], ref texts[286], 0.16, null, false, string.Empty, 2, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445269169)))
 		{
@@ -648,15 +648,15 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445286553)))
 		{
-			this.AddComponent(ref texts[1409], ref texts[1410], 0.033, new ItemActionHandler(ConfigUtil.lu), false, string.Empty, 2, null);
+			this.AddComponent(ref texts[1409], ref texts[1410], 0.033, null, false, string.Empty, 2, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445456846)))
 		{
-			this.AddComponent(ref texts[1440], ref texts[1441], 0.0, new ItemActionHandler(ConfigUtil.jg), false, string.Empty, 2, null);
+			this.AddComponent(ref texts[1440], ref texts[1441], 0.0, null, false, string.Empty, 2, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445319686)))
 		{
-			this.AddComponent(ref texts[1635], ref texts[1636], 1.09, new ItemActionHandler(ConfigUtil.hs), true, new string[]
+			this.AddComponent(ref texts[1635], ref texts[1636], 1.09, null, true, new string[]
 			{
 				StringLookup.Get(-1445456851),
 				StringLookup.Get(-1445456877),
@@ -682,7 +682,7 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445277093)))
 		{
-			this.AddComponent(ref texts[293], ref texts[294], 0.15, new ItemActionHandler(ConfigUtil.py), true, string.Empty, 3, new string[]
+			this.AddComponent(ref texts[293], ref texts[294], 0.15, null, true, string.Empty, 3, new string[]
 			{
 				texts[1750],
 				texts[1751]
@@ -710,7 +710,7 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445280716)))
 		{
-			this.AddComponent(ref texts[893], ref texts[894], 0.4, new ItemActionHandler(ConfigUtil.pj), false, string.Empty, 3, null);
+			this.AddComponent(ref texts[893], ref texts[894], 0.4, null, false, string.Empty, 3, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445289351)) || this.HasFile(StringLookup.Get(-1445456821)))
 		{
@@ -722,11 +722,11 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445276229)))
 		{
-			this.AddComponent(ref texts[291], ref texts[292], 3.36, new ItemActionHandler(ConfigUtil.px), false, string.Empty, 3, null);
+			this.AddComponent(ref texts[291], ref texts[292], 3.36, null, false, string.Empty, 3, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445456730)))
 		{
-			this.AddComponent(ref texts[207], ref texts[208], 0.61, new ItemActionHandler(ConfigUtil.lz), false, string.Empty, 3, null);
+			this.AddComponent(ref texts[207], ref texts[208], 0.61, null, false, string.Empty, 3, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445303200)))
 		{
@@ -734,7 +734,7 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445456747)))
 		{
-			this.AddComponent(ref texts[295], ref texts[296], 0.04, new ItemActionHandler(ConfigUtil.pz), false, string.Empty, 3, null);
+			this.AddComponent(ref texts[295], ref texts[296], 0.04, null, false, string.Empty, 3, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445456763)))
 		{
@@ -750,11 +750,11 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445456671)))
 		{
-			this.AddComponent(ref texts[115], ref texts[116], 2.93, new ItemActionHandler(ConfigUtil.hx), false, string.Empty, 3, null);
+			this.AddComponent(ref texts[115], ref texts[116], 2.93, null, false, string.Empty, 3, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445456682)) || this.HasFile(StringLookup.Get(-1445456699)))
 		{
-			this.AddComponent(ref texts[299], ref texts[300], 2.78, new ItemActionHandler(ConfigUtil.qb), false, string.Empty, 3, null);
+			this.AddComponent(ref texts[299], ref texts[300], 2.78, null, false, string.Empty, 3, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445302936)))
 		{
@@ -800,7 +800,7 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445281032)))
 		{
-			this.AddComponent(ref texts[1692], ref texts[1693], 0.03, new ItemActionHandler(ConfigUtil.pm), false, string.Empty, 4, null);
+			this.AddComponent(ref texts[1692], ref texts[1693], 0.03, null, false, string.Empty, 4, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445268971)))
 		{
@@ -812,23 +812,23 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445314764)))
 		{
-			this.AddComponent(ref texts[1669], ref texts[1670], 0.27, new ItemActionHandler(ConfigUtil.io), false, string.Empty, 4, null);
+			this.AddComponent(ref texts[1669], ref texts[1670], 0.27, null, false, string.Empty, 4, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445314793)))
 		{
-			this.AddComponent(ref texts[1673], ref texts[1674], 0.55, new ItemActionHandler(ConfigUtil.ip), true, string.Empty, 4, null);
+			this.AddComponent(ref texts[1673], ref texts[1674], 0.55, null, true, string.Empty, 4, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445314814)))
 		{
-			this.AddComponent(ref texts[1675], ref texts[1676], 0.56, new ItemActionHandler(ConfigUtil.iq), true, string.Empty, 4, null);
+			this.AddComponent(ref texts[1675], ref texts[1676], 0.56, null, true, string.Empty, 4, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445317175)) || this.HasFile(StringLookup.Get(-1445318099)))
 		{
-			this.AddComponent(ref texts[1677], ref texts[1678], 0.0, new ItemActionHandler(ConfigUtil.id), true, string.Empty, 4, null);
+			this.AddComponent(ref texts[1677], ref texts[1678], 0.0, null, true, string.Empty, 4, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445319124)))
 		{
-			this.AddComponent(ref texts[1639], ref texts[1640], 0.25, new ItemActionHandler(ConfigUtil.ho), false, string.Empty, 4, new string[]
+			this.AddComponent(ref texts[1639], ref texts[1640], 0.25, null, false, string.Empty, 4, new string[]
 			{
 				texts[1629]
 			});
@@ -853,7 +853,7 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445317120)))
 		{
-			this.AddComponent(ref texts[1621], ref texts[1622], 0.15, new ItemActionHandler(ConfigUtil.hu), true, string.Empty, 4, null);
+			this.AddComponent(ref texts[1621], ref texts[1622], 0.15, null, true, string.Empty, 4, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445311210)))
 		{
@@ -878,11 +878,11 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445314744)))
 		{
-			this.AddComponent(ref texts[1181], ref texts[1182], 0.81, new ItemActionHandler(ConfigUtil.ir), false, string.Empty, 4, null);
+			this.AddComponent(ref texts[1181], ref texts[1182], 0.81, null, false, string.Empty, 4, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445315307)))
 		{
-			this.AddComponent(ref texts[1179], ref texts[1180], 0.2, new ItemActionHandler(ConfigUtil.iw), false, string.Empty, 4, null);
+			this.AddComponent(ref texts[1179], ref texts[1180], 0.2, null, false, string.Empty, 4, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445269701)))
 		{
@@ -894,7 +894,7 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445456629)))
 		{
-			this.AddComponent(ref texts[940], ref texts[941], 0.12, new ItemActionHandler(ConfigUtil.pw), false, string.Empty, 4, null);
+			this.AddComponent(ref texts[940], ref texts[941], 0.12, null, false, string.Empty, 4, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445456517)))
 		{
@@ -919,7 +919,7 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445284585)))
 		{
-			this.AddComponent(ref texts[742], ref texts[743], 0.01, new ItemActionHandler(ConfigUtil.mh), false, string.Empty, 4, null);
+			this.AddComponent(ref texts[742], ref texts[743], 0.01, null, false, string.Empty, 4, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445314436)))
 		{
@@ -938,14 +938,14 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445316459)))
 		{
-			this.AddComponent(ref texts[125], ref texts[126], 0.3, new ItemActionHandler(ConfigUtil.ja), false, string.Empty, 4, new string[]
+			this.AddComponent(ref texts[125], ref texts[126], 0.3, null, false, string.Empty, 4, new string[]
 			{
 				texts[1753]
 			});
 		}
 		if (this.HasFile(StringLookup.Get(-1445285907)) || this.HasFile(StringLookup.Get(-1445457197)))
 		{
-			this.AddComponent(ref texts[579], ref texts[580], 2.84, new ItemActionHandler(ConfigUtil.lt), true, string.Empty, 4, new string[]
+			this.AddComponent(ref texts[579], ref texts[580], 2.84, null, true, string.Empty, 4, new string[]
 			{
 				texts[191],
 				StringLookup.Get(-1445457202),
@@ -959,7 +959,7 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445457124)))
 		{
-			this.AddComponent(ref texts[123], ref texts[124], 1.21, new ItemActionHandler(ConfigUtil.iz), true, string.Empty, 4, new string[]
+			this.AddComponent(ref texts[123], ref texts[124], 1.21, null, true, string.Empty, 4, new string[]
 			{
 				StringLookup.Get(-1445457137)
 			});
@@ -970,7 +970,7 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445457068)))
 		{
-			this.AddComponent(ref texts[309], ref texts[310], 0.06, new ItemActionHandler(ConfigUtil.qi), false, string.Empty, 4, null);
+			this.AddComponent(ref texts[309], ref texts[310], 0.06, null, false, string.Empty, 4, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445296844)))
 		{
@@ -1000,11 +1000,11 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445278054)))
 		{
-			this.AddComponent(ref texts[279], ref texts[280], 44.0, new ItemActionHandler(ConfigUtil.pr), true, string.Empty, 4, null);
+			this.AddComponent(ref texts[279], ref texts[280], 44.0, null, true, string.Empty, 4, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445457007)) || this.HasFile(StringLookup.Get(-1445457022)))
 		{
-			this.AddComponent(ref texts[259], ref texts[260], 2.81, new ItemActionHandler(ConfigUtil.pb), true, string.Empty, 4, new string[]
+			this.AddComponent(ref texts[259], ref texts[260], 2.81, null, true, string.Empty, 4, new string[]
 			{
 				texts[826],
 				texts[191],
@@ -1016,7 +1016,7 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445456911)))
 		{
-			this.AddComponent(ref texts[209], ref texts[210], 2.17, new ItemActionHandler(ConfigUtil.mb), true, string.Empty, 4, new string[]
+			this.AddComponent(ref texts[209], ref texts[210], 2.17, null, true, string.Empty, 4, new string[]
 			{
 				texts[281],
 				texts[1759]
@@ -1036,7 +1036,7 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445279217)))
 		{
-			this.AddComponent(ref texts[281], ref texts[282], 5.55, new ItemActionHandler(ConfigUtil.ps), false, string.Empty, 4, null);
+			this.AddComponent(ref texts[281], ref texts[282], 5.55, null, false, string.Empty, 4, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445269970)))
 		{
@@ -1060,22 +1060,22 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445316769)))
 		{
-			this.AddComponent(ref texts[1407], ref texts[1408], 0.5, new ItemActionHandler(ConfigUtil.hy), true, string.Empty, 4, null);
+			this.AddComponent(ref texts[1407], ref texts[1408], 0.5, null, true, string.Empty, 4, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445286576)))
 		{
-			this.AddComponent(ref texts[1411], ref texts[1412], 0.2, new ItemActionHandler(ConfigUtil.lv), true, string.Empty, 4, new string[]
+			this.AddComponent(ref texts[1411], ref texts[1412], 0.2, null, true, string.Empty, 4, new string[]
 			{
 				texts[309]
 			});
 		}
 		if (this.HasFile(StringLookup.Get(-1445330212)))
 		{
-			this.AddComponent(ref texts[1413], ref texts[1414], 0.512, new ItemActionHandler(ConfigUtil.je), true, string.Empty, 4, null);
+			this.AddComponent(ref texts[1413], ref texts[1414], 0.512, null, true, string.Empty, 4, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445316720)))
 		{
-			this.AddComponent(ref texts[1455], ref texts[1456], 0.034, new ItemActionHandler(ConfigUtil.hz), false, string.Empty, 4, null);
+			this.AddComponent(ref texts[1455], ref texts[1456], 0.034, null, false, string.Empty, 4, null);
 		}
 		TreeNode categoryNode5 = new TreeItemNode(ref texts[379], ref texts[30], 0.0, ref this.nodeColor, false, ref texts[30], null);
 		if (this.componentTree.InvokeRequired)
@@ -1089,7 +1089,7 @@ public sealed partial class MainForm : Form
 		// Items from here go under category index 5, the last fixed component category.
 		if (this.HasFile(StringLookup.Get(-1445318836)))
 		{
-			this.AddComponent(ref texts[1775], ref texts[1776], 0.0, new ItemActionHandler(ConfigUtil.hp), false, StringLookup.Get(-1445319495), 5, new string[]
+			this.AddComponent(ref texts[1775], ref texts[1776], 0.0, null, false, StringLookup.Get(-1445319495), 5, new string[]
 			{
 				texts[1769]
 			});
@@ -1136,19 +1136,19 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445314896)))
 		{
-			this.AddComponent(ref texts[1679], ref texts[1680], 0.0, new ItemActionHandler(ConfigUtil.il), false, string.Empty, 5, null);
+			this.AddComponent(ref texts[1679], ref texts[1680], 0.0, null, false, string.Empty, 5, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445318500)))
 		{
-			this.AddComponent(ref texts[1681], ref texts[1682], 0.0, new ItemActionHandler(ConfigUtil.ij), false, string.Empty, 5, null);
+			this.AddComponent(ref texts[1681], ref texts[1682], 0.0, null, false, string.Empty, 5, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445317744)))
 		{
-			this.AddComponent(ref texts[1683], ref texts[1684], 0.0, new ItemActionHandler(ConfigUtil.ie), false, string.Empty, 5, null);
+			this.AddComponent(ref texts[1683], ref texts[1684], 0.0, null, false, string.Empty, 5, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445457908)))
 		{
-			this.AddComponent(ref texts[1685], ref texts[1686], 0.0, new ItemActionHandler(ConfigUtil.ia), false, string.Empty, 5, null);
+			this.AddComponent(ref texts[1685], ref texts[1686], 0.0, null, false, string.Empty, 5, null);
 		}
 		if (this.sourceEntries.Contains(StringLookup.Get(-1445457794)))
 		{
@@ -1163,11 +1163,11 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445330428)))
 		{
-			this.AddComponent(ref texts[828], ref texts[829], 0.002, new ItemActionHandler(ConfigUtil.jc), false, StringLookup.Get(-1445457747), 5, null);
+			this.AddComponent(ref texts[828], ref texts[829], 0.002, null, false, StringLookup.Get(-1445457747), 5, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445279769)))
 		{
-			this.AddComponent(ref texts[271], ref texts[272], 0.06, new ItemActionHandler(ConfigUtil.pi), true, new string[]
+			this.AddComponent(ref texts[271], ref texts[272], 0.06, null, true, new string[]
 			{
 				StringLookup.Get(-1445457776),
 				StringLookup.Get(-1445457787),
@@ -1182,7 +1182,7 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445289655)))
 		{
-			this.AddComponent(ref texts[561], ref texts[562], 0.3, new ItemActionHandler(ConfigUtil.ls), true, string.Empty, 5, null);
+			this.AddComponent(ref texts[561], ref texts[562], 0.3, null, true, string.Empty, 5, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445325931)))
 		{
@@ -1216,7 +1216,7 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445457634)))
 		{
-			this.AddComponent(ref texts[211], ref texts[212], 0.92, new ItemActionHandler(ConfigUtil.mc), false, StringLookup.Get(-1445457655), 5, new string[]
+			this.AddComponent(ref texts[211], ref texts[212], 0.92, null, false, StringLookup.Get(-1445457655), 5, new string[]
 			{
 				texts[1741],
 				texts[1742]
@@ -1243,7 +1243,7 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445457577)) || this.HasFile(StringLookup.Get(-1445457598)))
 		{
-			this.AddComponent(ref texts[275], ref texts[276], 1.99, new ItemActionHandler(ConfigUtil.po), true, new string[]
+			this.AddComponent(ref texts[275], ref texts[276], 1.99, null, true, new string[]
 			{
 				StringLookup.Get(-1445281761),
 				StringLookup.Get(-1445457475)
@@ -1258,14 +1258,14 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445320102)))
 		{
-			this.AddComponent(ref texts[1617], ref texts[1618], 0.0, new ItemActionHandler(ConfigUtil.hr), true, new string[]
+			this.AddComponent(ref texts[1617], ref texts[1618], 0.0, null, true, new string[]
 			{
 				StringLookup.Get(-1445457491)
 			}, 5, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445457506)) || this.HasFile(StringLookup.Get(-1445457527)))
 		{
-			this.AddComponent(ref texts[239], ref texts[240], 0.55, new ItemActionHandler(ConfigUtil.pn), true, StringLookup.Get(-1445280956), 5, new string[]
+			this.AddComponent(ref texts[239], ref texts[240], 0.55, null, true, StringLookup.Get(-1445280956), 5, new string[]
 			{
 				texts[191],
 				texts[275],
@@ -1318,7 +1318,7 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445274390)) || this.HasFile(StringLookup.Get(-1445275103)))
 		{
-			this.AddComponent(ref texts[305], ref texts[306], 0.27, new ItemActionHandler(ConfigUtil.qf), false, StringLookup.Get(-1445274199), 5, null);
+			this.AddComponent(ref texts[305], ref texts[306], 0.27, null, false, StringLookup.Get(-1445274199), 5, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445272463)))
 		{
@@ -1361,14 +1361,14 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445277351)))
 		{
-			this.AddComponent(ref texts[303], ref texts[304], 0.04, new ItemActionHandler(ConfigUtil.qd), true, StringLookup.Get(-1445277254), 5, new string[]
+			this.AddComponent(ref texts[303], ref texts[304], 0.04, null, true, StringLookup.Get(-1445277254), 5, new string[]
 			{
 				texts[532]
 			});
 		}
 		if (this.HasFile(StringLookup.Get(-1445277224)))
 		{
-			this.AddComponent(ref texts[457], ref texts[458], 0.4, new ItemActionHandler(ConfigUtil.qe), true, string.Empty, 5, new string[]
+			this.AddComponent(ref texts[457], ref texts[458], 0.4, null, true, string.Empty, 5, new string[]
 			{
 				texts[532],
 				texts[275],
@@ -1390,7 +1390,7 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445287928)) || this.HasFile(StringLookup.Get(-1445287815)))
 		{
-			this.AddComponent(ref texts[205], ref texts[206], 0.03, new ItemActionHandler(ConfigUtil.ly), false, StringLookup.Get(-1445287830), 5, null);
+			this.AddComponent(ref texts[205], ref texts[206], 0.03, null, false, StringLookup.Get(-1445287830), 5, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445291697)))
 		{
@@ -1414,19 +1414,19 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445287540)))
 		{
-			this.AddComponent(ref texts[427], ref texts[428], 0.03, new ItemActionHandler(ConfigUtil.md), false, string.Empty, 5, null);
+			this.AddComponent(ref texts[427], ref texts[428], 0.03, null, false, string.Empty, 5, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445454105)))
 		{
-			this.AddComponent(ref texts[307], ref texts[308], 0.34, new ItemActionHandler(ConfigUtil.qh), false, StringLookup.Get(-1445275014), 5, null);
+			this.AddComponent(ref texts[307], ref texts[308], 0.34, null, false, StringLookup.Get(-1445275014), 5, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445280128)))
 		{
-			this.AddComponent(ref texts[269], ref texts[270], 0.09, new ItemActionHandler(ConfigUtil.ph), false, StringLookup.Get(-1445279759), 5, null);
+			this.AddComponent(ref texts[269], ref texts[270], 0.09, null, false, StringLookup.Get(-1445279759), 5, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445280414)))
 		{
-			this.AddComponent(ref texts[273], ref texts[274], 1.53, new ItemActionHandler(ConfigUtil.pk), true, StringLookup.Get(-1445454121), 5, new string[]
+			this.AddComponent(ref texts[273], ref texts[274], 1.53, null, true, StringLookup.Get(-1445454121), 5, new string[]
 			{
 				texts[1437],
 				texts[1743],
@@ -1436,11 +1436,11 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445454143)))
 		{
-			this.AddComponent(ref texts[1429], ref texts[1430], 0.25, new ItemActionHandler(ConfigUtil.pl), false, string.Empty, 5, null);
+			this.AddComponent(ref texts[1429], ref texts[1430], 0.25, null, false, string.Empty, 5, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445266588)))
 		{
-			this.AddComponent(ref texts[263], ref texts[264], 31.37, new ItemActionHandler(ConfigUtil.pd), false, string.Empty, 5, null);
+			this.AddComponent(ref texts[263], ref texts[264], 31.37, null, false, string.Empty, 5, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445302805)))
 		{
@@ -1448,7 +1448,7 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445267246)))
 		{
-			this.AddComponent(ref texts[267], ref texts[268], 0.29, new ItemActionHandler(ConfigUtil.pf), false, new string[]
+			this.AddComponent(ref texts[267], ref texts[268], 0.29, null, false, new string[]
 			{
 				StringLookup.Get(-1445267153),
 				StringLookup.Get(-1445454043)
@@ -1476,7 +1476,7 @@ public sealed partial class MainForm : Form
 		// Offered only for versions in the half-open range [minimumVersion, maximumVersion).
 		if (this.HasFile(StringLookup.Get(-1445277490)) && this.sourceVersion >= this.minimumVersion && this.sourceVersion < this.maximumVersion)
 		{
-			this.AddComponent(ref texts[301], ref texts[302], 0.09, new ItemActionHandler(ConfigUtil.qc), false, StringLookup.Get(-1445277429), 5, null);
+			this.AddComponent(ref texts[301], ref texts[302], 0.09, null, false, StringLookup.Get(-1445277429), 5, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445299808)) && this.sourceVersion >= this.minimumVersion)
 		{
@@ -1488,7 +1488,7 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445453962)))
 		{
-			this.AddComponent(ref texts[1427], ref texts[1428], 1.16, new ItemActionHandler(ConfigUtil.ih), true, string.Empty, 5, null);
+			this.AddComponent(ref texts[1427], ref texts[1428], 1.16, null, true, string.Empty, 5, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445453977)))
 		{
@@ -1496,7 +1496,7 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445320159)))
 		{
-			this.AddComponent(ref texts[1637], ref texts[1638], 0.06, new ItemActionHandler(ConfigUtil.hq), true, StringLookup.Get(-1445454000), 5, null);
+			this.AddComponent(ref texts[1637], ref texts[1638], 0.06, null, true, StringLookup.Get(-1445454000), 5, null);
 		}
 		// The language category becomes top-level index 6. The loop below reaches it as Nodes[6],
 		// so the six component categories above must stay exactly six.
@@ -1633,23 +1633,23 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445316964)))
 		{
-			this.AddComponent(ref texts[1623], ref texts[1624], 0.0, new ItemActionHandler(ConfigUtil.hw), false, string.Empty, 7, null);
+			this.AddComponent(ref texts[1623], ref texts[1624], 0.0, null, false, string.Empty, 7, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445453932)))
 		{
-			this.AddComponent(ref texts[1187], ref texts[1188], 0.02, new ItemActionHandler(ConfigUtil.ii), true, string.Empty, 7, null);
+			this.AddComponent(ref texts[1187], ref texts[1188], 0.02, null, true, string.Empty, 7, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445453946)))
 		{
-			this.AddComponent(ref texts[1189], ref texts[1190], 0.02, new ItemActionHandler(ConfigUtil.iu), false, string.Empty, 7, null);
+			this.AddComponent(ref texts[1189], ref texts[1190], 0.02, null, false, string.Empty, 7, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445453839)))
 		{
-			this.AddComponent(ref texts[1183], ref texts[1184], 0.05, new ItemActionHandler(ConfigUtil.iv), false, string.Empty, 7, null);
+			this.AddComponent(ref texts[1183], ref texts[1184], 0.05, null, false, string.Empty, 7, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445453854)))
 		{
-			this.AddComponent(ref texts[1185], ref texts[1186], 0.15, new ItemActionHandler(ConfigUtil.it), true, string.Empty, 7, null);
+			this.AddComponent(ref texts[1185], ref texts[1186], 0.15, null, true, string.Empty, 7, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445453870)))
 		{
@@ -1713,7 +1713,7 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445454538)))
 		{
-			this.AddComponent(ref texts[121], ref texts[122], 0.5, new ItemActionHandler(ConfigUtil.iy), true, string.Empty, 7, null);
+			this.AddComponent(ref texts[121], ref texts[122], 0.5, null, true, string.Empty, 7, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445454553)))
 		{
@@ -1721,7 +1721,7 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445281628)) || this.sourceFiles.Contains(StringLookup.Get(-1445281719)))
 		{
-			this.AddComponent(ref texts[606], ref texts[607], 1.23, new ItemActionHandler(ConfigUtil.pp), true, string.Empty, 7, null);
+			this.AddComponent(ref texts[606], ref texts[607], 1.23, null, true, string.Empty, 7, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445454574)))
 		{
@@ -1745,11 +1745,11 @@ public sealed partial class MainForm : Form
 		}
 		if (this.HasFile(StringLookup.Get(-1445454472)))
 		{
-			this.AddComponent(ref texts[528], ref texts[529], 0.03, new ItemActionHandler(ConfigUtil.ig), true, string.Empty, 7, null);
+			this.AddComponent(ref texts[528], ref texts[529], 0.03, null, true, string.Empty, 7, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445454485)))
 		{
-			this.AddComponent(ref texts[518], ref texts[519], 0.1, new ItemActionHandler(ConfigUtil.ji), true, string.Empty, 7, null);
+			this.AddComponent(ref texts[518], ref texts[519], 0.1, null, true, string.Empty, 7, null);
 		}
 		if (this.HasFile(StringLookup.Get(-1445454522)))
 		{
