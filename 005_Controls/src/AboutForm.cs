@@ -177,7 +177,7 @@ public sealed class AboutForm : System.Windows.Forms.Form
 	private void pictureBox_Paint(object sender, System.Windows.Forms.PaintEventArgs e)
 	{
 		e.Graphics.Clear(SystemColors.Control);
-		e.Graphics.DrawIcon(MainForm.nLiteIcon, 0, 0);
+		e.Graphics.DrawIcon(MainForm.programIcon, 0, 0);
 	}
 
 	private void linkWebSite_LinkClicked(object sender, System.Windows.Forms.LinkLabelLinkClickedEventArgs e)

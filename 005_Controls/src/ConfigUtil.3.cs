@@ -870,9 +870,9 @@ public sealed partial class ConfigUtil
         SearchReplace(StringLookup.Get(-1445292110));
         SearchReplace(StringLookup.Get(-1445292115));
         DeleteFile(StringLookup.Get(-1445292136));
-        // Built on nLite_MP_ImagePath rather than nLite_WorkingFilesPath, so this folder is
+        // Built on imagePath rather than nLite_WorkingFilesPath, so this folder is
         // removed under a different base than the ones in DeleteInstallFolders.
-        MainForm.DeleteDirectoryForce(MainForm.nLite_MP_ImagePath + StringLookup.Get(-1445292151));
+        MainForm.DeleteDirectoryForce(MainForm.imagePath + StringLookup.Get(-1445292151));
         SearchReplace(StringLookup.Get(-1445292036));
         SearchReplace(StringLookup.Get(-1445292052));
         DeleteFile(StringLookup.Get(-1445292066));

@@ -990,7 +990,7 @@ public sealed partial class MainForm : Form
 		}
 		// Offered when the first folder exists. Otherwise it is offered only for a non-restricted
 		// source that has the second folder or any of the listed files.
-		if (Directory.Exists(sourcePath + StringLookup.Get(-1445302421)) || (!this.restrictedSource && (Directory.Exists(sourcePath + StringLookup.Get(-1445302437)) || this.HasFile(StringLookup.Get(-1445302356)) || this.HasFile(StringLookup.Get(-1445302390)) || this.HasFile(StringLookup.Get(-1445302369)) || this.HasFile(StringLookup.Get(-1445302299)))))
+		if (Directory.Exists(sourcePath + StringLookup.Get(-1445302421)) || (!IsRestricted && (Directory.Exists(sourcePath + StringLookup.Get(-1445302437)) || this.HasFile(StringLookup.Get(-1445302356)) || this.HasFile(StringLookup.Get(-1445302390)) || this.HasFile(StringLookup.Get(-1445302369)) || this.HasFile(StringLookup.Get(-1445302299)))))
 		{
 			this.AddComponent(ref texts[163], ref texts[164], 12.22, new ItemActionHandler(ConfigUtil.ki), false, string.Empty, 4, null);
 		}

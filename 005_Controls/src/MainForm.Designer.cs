@@ -398,7 +398,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 	private System.Windows.Forms.Label auc;
 	private System.Windows.Forms.Label aug;
 	private System.Windows.Forms.Label aul;
-	private System.Windows.Forms.Label aun;
+	private System.Windows.Forms.ListBox aun;
 	private System.Windows.Forms.Label auo;
 	private System.Windows.Forms.Label aup;
 	private System.Windows.Forms.CheckBox auq;
@@ -440,6 +440,8 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 	private System.Windows.Forms.Label ayh;
 	private System.Windows.Forms.Label ayi;
 	private System.Windows.Forms.Label ayn;
+	// Hint-only labels of MainForm.16:402-409 (their one use is TextBinder.a): FIN-SHORT.
+	private System.Windows.Forms.Label ayj, ayk, ayl, bbj, bbi, bhw;
 	private System.Windows.Forms.Label ayr;
 	private System.Windows.Forms.Label ays;
 	private System.Windows.Forms.Label ayu;
@@ -1259,7 +1261,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.auc = new System.Windows.Forms.Label();
 		this.aug = new System.Windows.Forms.Label();
 		this.aul = new System.Windows.Forms.Label();
-		this.aun = new System.Windows.Forms.Label();
+		this.aun = new System.Windows.Forms.ListBox();
 		this.auo = new System.Windows.Forms.Label();
 		this.aup = new System.Windows.Forms.Label();
 		this.auq = new System.Windows.Forms.CheckBox();
@@ -1301,6 +1303,8 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.ayh = new System.Windows.Forms.Label();
 		this.ayi = new System.Windows.Forms.Label();
 		this.ayn = new System.Windows.Forms.Label();
+		this.ayj = new System.Windows.Forms.Label(); this.ayk = new System.Windows.Forms.Label(); this.ayl = new System.Windows.Forms.Label();
+		this.bbj = new System.Windows.Forms.Label(); this.bbi = new System.Windows.Forms.Label(); this.bhw = new System.Windows.Forms.Label();
 		this.ayr = new System.Windows.Forms.Label();
 		this.ays = new System.Windows.Forms.Label();
 		this.ayu = new System.Windows.Forms.Label();
@@ -2012,6 +2016,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 			this.bho, this.bhr, this.bhs, this.bht, this.bhu, this.bhz,
 			this.bia, this.bib, this.bie, this.big, this.bij, this.bis,
 			this.bit, this.bix, this.asm, this.bbl, this.bhe,
+			this.ayj, this.ayk, this.ayl, this.bbj, this.bbi, this.bhw,
 		});
 		// taskSelectPage
 		PlaceControls(this.taskSelectPage, new Control[] {
@@ -2047,8 +2052,10 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.processPage.Leave += this.OnPanelClosed;
 		this.processPage.Enter += this.OnPanelShown;
 		this.optionsPage.Leave += this.HideOptionPanels;
+		this.Load += this.HandleLoadClick;
 		this.Load += this.OnFormLoad;
 		this.Shown += this.RefreshAfterLoad;
+		this.Shown += delegate { this.ProcessCommandLine(); };
 		this.btnProcess.Click += this.OnStartClicked;
 		this.chkComponents.CheckedChanged += this.OnOptionsChanged;
 		this.chkSettings.CheckedChanged += this.OnOptionsChanged;

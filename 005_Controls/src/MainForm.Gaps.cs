@@ -1,4 +1,5 @@
 using System;
+using System.Collections;
 using System.Collections.Specialized;
 using System.Diagnostics;
 using System.Text;
@@ -141,6 +142,28 @@ public sealed partial class MainForm : Form
 		string fileName = Path.GetFileName(packageFile).ToLowerInvariant();
 		File.Copy(packageFile, Path.Combine(workingFolder, fileName), true);
 		AddSectionEntry(StringLookup.Get(-1445427672) + fileName + StringLookup.Get(-1445330342), ref addedEntries, StringLookup.Get(-1445414892));
+	}
+	#endregion
+
+	#region Files
+	/// <summary>
+	/// DecideFileCopy's replace step: the modified file takes the place of the source's file. A
+	/// packed source file (its name ends with the packed suffix) gets a cabinet of the modified
+	/// file under the name the old cabinet stored; any other is overwritten with a copy.
+	/// </summary>
+	void OverwriteOriginal(FileInfo modified, FileInfo original)
+	{
+		File.SetAttributes(original.FullName, FileAttributes.Normal);
+		if (!original.Name.EndsWith(StringLookup.Get(-1445446493)))
+		{
+			File.Copy(modified.FullName, original.FullName, true);
+			return;
+		}
+		string storedName = GetCabinetFileName(original.FullName);
+		ArrayList files = new ArrayList();
+		files.Add(new string[] { modified.FullName, storedName.Length > 0 ? storedName : modified.Name });
+		File.Delete(original.FullName);
+		new CabLib.Compress().CompressFileList(files, original.FullName, false, true, 0);
 	}
 	#endregion
 

@@ -91,6 +91,8 @@ namespace Gui
 			UseWaitCursor = Busy;
 		}
 		public void UpdateNavigation() {UpdateButtons();}
+		public void UpdateView() {UpdateButtons();}
+		public bool Locked { get { return Busy; } set { Busy = value; } }
 
 		void Next()
 		{
