@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Specialized;
 using System.Drawing;
+using System.IO;
 using System.Runtime.InteropServices;
 using System.Text;
 using System.Windows.Forms;
@@ -60,4 +61,72 @@ public sealed partial class MainForm : Form
 			catch (EntryPointNotFoundException) { }
 		}
 	}
+
+	// Same shape as IsOptionSet and its other names (IsFeatureEnabled, CheckOption): ref slot of the table.
+	bool IsSettingEnabled(ref string text) { return IsOptionSet(ref text); }
+	bool IsTextSupported(ref string text) { return IsOptionSet(ref text); }
+	// MainForm.2 gates option rows on a looked-up file as MainForm.3 does with HasFile.
+	bool IsPresent(string name) { return HasFile(name); }
+	// ConfigUtil names SetEntryMode(entry, mode) so after LoadFileEntries, as ConfigUtil.2 does.
+	internal static void WriteLine(string entry, int mode) { SetEntryMode(entry, mode); }
+	internal static void SetKeyValue(string entry, int mode) { SetEntryMode(entry, mode); }
+	internal static void SetFileFlags(string entry, int mode) { SetEntryMode(entry, mode); }
+	// MainForm.18 writes the settings list as the other slices do with WriteFileFromStringCollection.
+	void WriteLines(string filename, ref StringCollection list, bool unused) { WriteFileFromStringCollection(filename, ref list); }
+	// ListViewAction targets (MainForm.5/.18): the else branch beside the Invoke clears the items itself.
+	void ClearItems(ListView list) { list.Items.Clear(); }
+	void ClearListItems(ListView list) { list.Items.Clear(); }
+
+	// Inferred from callers (IsProcessElevated): asks the process token whether it is elevated;
+	// false when the query fails (as where there is no such token call).
+	[DllImport("advapi32.dll", SetLastError = true)]
+	static extern bool OpenProcessToken(IntPtr process, uint access, out IntPtr token);
+	[DllImport("advapi32.dll", SetLastError = true)]
+	static extern bool GetTokenInformation(IntPtr token, int infoClass, out int info, int length, out int returned);
+	static bool GetTokenElevation(IntPtr process, out bool elevated)
+	{
+		elevated = false;
+		IntPtr token;
+		int value, returned;
+		try
+		{
+			// TOKEN_QUERY = 8, TokenElevation = 20.
+			if (!OpenProcessToken(process, 8, out token) || !GetTokenInformation(token, 20, out value, 4, out returned))
+				return false;
+		}
+		catch (DllNotFoundException) { return false; }
+		catch (EntryPointNotFoundException) { return false; }
+		elevated = value != 0;
+		return true;
+	}
+
+	// Inferred from callers (MainForm.6): the names ApplyOptions passes on for removal join privTerm3,
+	// the list its kept-names loop fills; XPsp1 moves two names from privTerm2 (kept) to here.
+	void getFileStats(string name) { privTerm3.Add(name); }
+	void createFileArray(string[] names) { foreach (string name in names) getFileStats(name); }
+
+	// Inferred from callers (ConfigUtil.3): removes the empty folders under the source's folder,
+	// down to the given depth, then the folder itself when it is left empty.
+	internal static void DeleteEmptyDirectories(string folder, int depth)
+	{
+		DeleteEmptyBelow(new System.IO.DirectoryInfo(sourcePath + folder), depth);
+	}
+	static void DeleteEmptyBelow(System.IO.DirectoryInfo dir, int depth)
+	{
+		if (!dir.Exists) return;
+		if (depth > 0)
+			foreach (System.IO.DirectoryInfo sub in dir.GetDirectories())
+				DeleteEmptyBelow(sub, depth - 1);
+		if (dir.GetFileSystemInfos().Length == 0) dir.Delete();
+	}
+
+	// A language group's display name, looked up in languageLines as LoadCatalog looks up language names.
+	string GetGroupName(string group) { return LookupName(ref languageLines, group); }
+	// After saving, the preset lists are rescanned: ShowMenuForMode(-1) (MainForm.18) does that.
+	void RefreshSavedList() { ShowMenuForMode(-1); }
+	// Inferred from callers (MainForm.18): redraws componentTree after its check states were set.
+	void RefreshTreeView() { componentTree.Refresh(); }
+	// Inferred from callers (MainForm.4): an existing file is made writable before FileMode.Create,
+	// as ApplyOptions clears attributes before moving a file.
+	static void PrepareFile(string path) { if (File.Exists(path)) File.SetAttributes(path, FileAttributes.Normal); }
 }
