@@ -129,4 +129,16 @@ public sealed partial class MainForm : Form
 	// Inferred from callers (MainForm.4): an existing file is made writable before FileMode.Create,
 	// as ApplyOptions clears attributes before moving a file.
 	static void PrepareFile(string path) { if (File.Exists(path)) File.SetAttributes(path, FileAttributes.Normal); }
+
+	// MainForm.2 deletes a stale file by its full path, as DeleteFileIfExists (MainForm.14) does.
+	static void DeleteFile(string path) { DeleteFileIfExists(path); }
+	// CopyFolderContents (MainForm.15): the plain copy is CopyFileToFolder (MainForm.11), the
+	// processed one CopyAndPackFile (MainForm.9), which packs the copy where the source is packed.
+	void CopyFileDirect(FileInfo file, string target) { CopyFileToFolder(file, target); }
+	void CopyFileWithCheck(FileInfo file, string target) { CopyAndPackFile(file.FullName, target); }
+	// Inferred from callers (ConfigUtil.2, beside SetEntryMode): sets the entry's start mode to
+	// 4, the disabled one, when asked.
+	internal static void DisableEntry(string entry, bool disable) { if (disable) SetEntryMode(entry, 4); }
+	// AddFilesFromDialog (MainForm.21) adds the picked files as ScanDirectoryForFiles does, with notices.
+	void AddAddons(string location, bool silentMode) { AddFileIfNew(location, silentMode); }
 }
