@@ -141,4 +141,12 @@ public sealed partial class MainForm : Form
 	internal static void DisableEntry(string entry, bool disable) { if (disable) SetEntryMode(entry, 4); }
 	// AddFilesFromDialog (MainForm.21) adds the picked files as ScanDirectoryForFiles does, with notices.
 	void AddAddons(string location, bool silentMode) { AddFileIfNew(location, silentMode); }
+	// MainForm.19's check-all/uncheck-all handlers end with this where MainForm.18's same handlers call RefreshTreeView.
+	void UpdateSelectionSummary() { RefreshTreeView(); }
+	// The full rebuild of the entry list, as OnReloadClick in the same slice does.
+	void RefreshAllLists() { RebuildItemList(true); }
+	// PopulateOptionsGrid fills the new optionsBag (= Nt) before binding it, and the grid's refresh
+	// reloads it: LoadNewTweakDefaults (MainForm.4) sets exactly those spec names and has no other caller.
+	void RefreshOptions() { LoadNewTweakDefaults(); }
+	void ReloadOptions() { LoadNewTweakDefaults(); }
 }
