@@ -146,7 +146,7 @@ public sealed partial class MainForm : Form
                         // hideFirstSource is false. For example, with hideFirstSource set and four
                         // valid lines, the combo gains items three and four after its fixed entry.
                         if (sourceListView.Items.Count != 2 && (!hideFirstSource || sourceListView.Items.Count != 1))
-                            sourceComboBox.Items.Add(isofile.Title);
+                            sourceComboBox.Items.Add(isofile.Title());
                     }
                 }
                 // UpdateSourceButtons runs only when fewer than two sources were loaded.
