@@ -677,7 +677,8 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 	static string workText8 = string.Empty;
 	static string workText9 = string.Empty;
 
-	static string systemDirectory = Environment.SystemDirectory;
+	// Mono on Linux has no system folder (SystemDirectory is empty): a System32 folder under the temp folder stands in.
+	static string systemDirectory = Environment.SystemDirectory != string.Empty ? Environment.SystemDirectory : Path.Combine(Path.GetTempPath(), "System32");
 	/// <summary>
 	/// Static fields initialise in textual order. This line and others built from earlier fields,
 	/// such as dataFolderPrefix and windowsSubFolder, must stay below the fields they use, or they

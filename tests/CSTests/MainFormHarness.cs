@@ -1,0 +1,47 @@
+using System;
+using System.Collections;
+using System.Collections.Specialized;
+using System.Reflection;
+using System.Runtime.Serialization;
+using System.Windows.Forms;
+
+// MainForm's constructor runs the start check first, and nobody can pass it. The jobs are tried
+// behind it: the form is made without its constructor, its own fields get empty values, then
+// InitializeComponent and the load sequence run as the program's Load event runs them.
+static class MainFormHarness
+{
+	const BindingFlags All = BindingFlags.Instance | BindingFlags.Static | BindingFlags.Public | BindingFlags.NonPublic;
+
+	public static MainForm Create()
+	{
+		var form = (MainForm)FormatterServices.GetUninitializedObject(typeof(MainForm));
+		typeof(Form).GetConstructor(Type.EmptyTypes).Invoke(form, null);
+		foreach (FieldInfo field in typeof(MainForm).GetFields(All & ~BindingFlags.Static | BindingFlags.DeclaredOnly))
+		{
+			if (field.GetValue(form) != null) continue;
+			if (field.FieldType == typeof(string)) field.SetValue(form, string.Empty);
+			else if (field.FieldType == typeof(StringCollection) || field.FieldType == typeof(ArrayList) || field.FieldType == typeof(Hashtable) || field.FieldType == typeof(PropertyBag))
+				field.SetValue(form, Activator.CreateInstance(field.FieldType));
+		}
+		Call(form, "InitializeComponent");
+		return form;
+	}
+
+	public static object Call(object target, string name, params object[] args)
+	{
+		Type type = target as Type ?? target.GetType();
+		foreach (MethodInfo method in type.GetMethods(All))
+			if (method.Name == name && method.GetParameters().Length == args.Length)
+				try { return method.Invoke(target is Type ? null : target, args); }
+				catch (ArgumentException) { }
+		throw new MissingMethodException(type.Name, name);
+	}
+
+	public static object Get(object target, string name)
+	{
+		Type type = target as Type ?? target.GetType();
+		FieldInfo field = type.GetField(name, All);
+		if (field != null) return field.GetValue(target is Type ? null : target);
+		return type.GetProperty(name, All).GetValue(target is Type ? null : target, null);
+	}
+}
