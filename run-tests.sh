@@ -12,12 +12,13 @@ status=0
 for dll in tests/*/bin/Debug/net48/*Tests.dll; do
   xvfb-run -a mono "$runner" "$dll" -parallel none -noshadow -xml "$results/$(basename "$dll").xml" || status=1
 done
-python3 - "$results" <<'PY'
+python3 - "$results" $(ls tests/*/bin/Debug/net48/*Tests.dll | wc -l) <<'PY'
 import glob, sys, xml.etree.ElementTree as ET
 passed = failed = 0
 for f in glob.glob(sys.argv[1] + "/*.xml"):
     for a in ET.parse(f).getroot().iter("assembly"):
         passed += int(a.get("passed")); failed += int(a.get("failed")) + int(a.get("errors", "0"))
+failed += int(sys.argv[2]) - len(glob.glob(sys.argv[1] + "/*.xml"))  # a runner that wrote no result
 print(f"{passed} passed, {failed} failed")
 PY
 exit $status
