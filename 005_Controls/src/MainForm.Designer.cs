@@ -1778,6 +1778,8 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.bfh.Items.AddRange(new object[] { string.Empty, string.Empty, string.Empty, string.Empty, string.Empty, string.Empty });
 		this.bgc.Items.AddRange(new object[] { string.Empty });
 		this.bgp.Items.AddRange(new object[] { string.Empty, string.Empty, string.Empty, string.Empty });
+		this.bbl.Items.Add(new ListViewItem());
+		this.biq.Items.Add(string.Empty);
 		this.payloadList.AllowDrop = true;
 		this.presetList.AllowDrop = true;
 		this.compRawPass.PasswordChar = this.compCryptPass.PasswordChar = '*';

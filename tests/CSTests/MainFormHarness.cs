@@ -6,11 +6,14 @@ using System.Runtime.Serialization;
 using System.Windows.Forms;
 
 // MainForm's constructor runs the start check first, and nobody can pass it. The jobs are tried
-// behind it: the form is made without its constructor, its own fields get empty values, then
+// behind it: the form is made without its constructor, its own fields get empty values (arrays a slot per string-table entry), then
 // InitializeComponent and the load sequence run as the program's Load event runs them.
 static class MainFormHarness
 {
 	const BindingFlags All = BindingFlags.Instance | BindingFlags.Static | BindingFlags.Public | BindingFlags.NonPublic;
+
+	// Arrays get a slot for every entry of the string table, the largest table the form indexes.
+	static readonly int TableSize = ((string[])Get(typeof(MainForm), "textTable")).Length;
 
 	public static MainForm Create()
 	{
@@ -20,6 +23,7 @@ static class MainFormHarness
 		{
 			if (field.GetValue(form) != null) continue;
 			if (field.FieldType == typeof(string)) field.SetValue(form, string.Empty);
+			else if (field.FieldType.IsArray) field.SetValue(form, Array.CreateInstance(field.FieldType.GetElementType(), TableSize));
 			else if (field.FieldType == typeof(StringCollection) || field.FieldType == typeof(ArrayList) || field.FieldType == typeof(Hashtable) || field.FieldType == typeof(PropertyBag))
 				field.SetValue(form, Activator.CreateInstance(field.FieldType));
 		}
