@@ -1780,6 +1780,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.bgp.Items.AddRange(new object[] { string.Empty, string.Empty, string.Empty, string.Empty });
 		this.bbl.Items.Add(new ListViewItem());
 		this.biq.Items.Add(string.Empty);
+		this.sourceModeComboBox.Items.Add(string.Empty);
 		this.payloadList.AllowDrop = true;
 		this.presetList.AllowDrop = true;
 		this.compRawPass.PasswordChar = this.compCryptPass.PasswordChar = '*';
