@@ -209,7 +209,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 	private System.Windows.Forms.ComboBox bcs;
 	private System.Windows.Forms.ComboBox bcx;
 	private System.Windows.Forms.ComboBox bdc;
-	private System.Windows.Forms.ComboBox bdx;
 	private System.Windows.Forms.ComboBox bex;
 	private System.Windows.Forms.ComboBox bey;
 	private System.Windows.Forms.ComboBox bfb;
@@ -286,7 +285,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 	private System.Windows.Forms.ComboBox screenSizeCombo;
 	private System.Windows.Forms.ComboBox selectionCombo;
 	private System.Windows.Forms.ComboBox settingCombo;
-	private System.Windows.Forms.ComboBox sourceComboBox;
 	private System.Windows.Forms.ComboBox sourceModeComboBox;
 	private System.Windows.Forms.ComboBox sourcePathCombo;
 	private System.Windows.Forms.ComboBox sourceTypeCombo;
@@ -633,7 +631,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 	private System.Windows.Forms.ListView ayv;
 	private System.Windows.Forms.ListView bbk;
 	private System.Windows.Forms.ListView bbl;
-	private System.Windows.Forms.ListView bdl;
 	private System.Windows.Forms.ListView bhe;
 	private System.Windows.Forms.ListView chkTreeGeneralTweak;
 	private System.Windows.Forms.ListView compList;
@@ -661,7 +658,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 	private System.Windows.Forms.ListView resultList;
 	private System.Windows.Forms.ListView secondaryListView;
 	private System.Windows.Forms.ListView sessionTextures;
-	private System.Windows.Forms.ListView sourceListView;
 	private System.Windows.Forms.ListView unattendFileList;
 	private System.Windows.Forms.ListView unattendListBox;
 	private System.Windows.Forms.ListView wuLst;
@@ -1072,7 +1068,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.bcs = new System.Windows.Forms.ComboBox();
 		this.bcx = new System.Windows.Forms.ComboBox();
 		this.bdc = new System.Windows.Forms.ComboBox();
-		this.bdx = new System.Windows.Forms.ComboBox();
 		this.bex = new System.Windows.Forms.ComboBox();
 		this.bey = new System.Windows.Forms.ComboBox();
 		this.bfb = new System.Windows.Forms.ComboBox();
@@ -1149,7 +1144,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.screenSizeCombo = new System.Windows.Forms.ComboBox();
 		this.selectionCombo = new System.Windows.Forms.ComboBox();
 		this.settingCombo = new System.Windows.Forms.ComboBox();
-		this.sourceComboBox = new System.Windows.Forms.ComboBox();
 		this.sourceModeComboBox = new System.Windows.Forms.ComboBox();
 		this.sourcePathCombo = new System.Windows.Forms.ComboBox();
 		this.sourceTypeCombo = new System.Windows.Forms.ComboBox();
@@ -1496,7 +1490,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.ayv = new System.Windows.Forms.ListView();
 		this.bbk = new System.Windows.Forms.ListView();
 		this.bbl = new System.Windows.Forms.ListView();
-		this.bdl = new System.Windows.Forms.ListView();
 		this.bhe = new System.Windows.Forms.ListView();
 		this.chkTreeGeneralTweak = new System.Windows.Forms.ListView();
 		this.compList = new System.Windows.Forms.ListView();
@@ -1524,7 +1517,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.resultList = new System.Windows.Forms.ListView();
 		this.secondaryListView = new System.Windows.Forms.ListView();
 		this.sessionTextures = new System.Windows.Forms.ListView();
-		this.sourceListView = new System.Windows.Forms.ListView();
 		this.unattendFileList = new System.Windows.Forms.ListView();
 		this.unattendListBox = new System.Windows.Forms.ListView();
 		this.wuLst = new System.Windows.Forms.ListView();
@@ -1738,12 +1730,12 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		//
 		foreach (ListView list in new ListView[] {
 			this.addonListView, this.asm, this.atransinst, this.atw, this.axs, this.ayv,
-			this.bbk, this.bbl, this.bdl, this.bhe, this.chkTreeGeneralTweak, this.compList,
+			this.bbk, this.bbl, this.bhe, this.chkTreeGeneralTweak, this.compList,
 			this.driverResultList, this.entryList, this.featureListView, this.fileList, this.groupList, this.hotfixListView,
 			this.imageListView, this.integrationAddonsList, this.itemsListView, this.lAddonsListview, this.lbDriverList, this.lCustomizationsListview,
 			this.lstFiles, this.lvDrivers, this.lvEntries, this.lvItems, this.lvOEMFiles, this.packageList,
 			this.payloadList, this.presetList, this.presetsList, this.resultList, this.secondaryListView, this.sessionTextures,
-			this.sourceListView, this.unattendFileList, this.unattendListBox, this.wuLst,
+			this.unattendFileList, this.unattendListBox, this.wuLst,
 		})
 		{
 			list.View = View.Details;
@@ -1754,12 +1746,12 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 			this.azd, this.componentTree, this.featureTree, this.treeSysComp, this.trTask, this.tvComponents,
 			this.tvDrivers, this.tvStruct, this.codecListBox, this.lbDriverComponent, this.lbDriverFilter, this.lbDriverListFilterType,
 			this.lbLanguages, this.lbolDriverListFilteringMethod, this.lbOsWinVer, this.addonListView, this.asm, this.atransinst,
-			this.atw, this.axs, this.ayv, this.bbk, this.bbl, this.bdl,
+			this.atw, this.axs, this.ayv, this.bbk, this.bbl, 
 			this.bhe, this.chkTreeGeneralTweak, this.compList, this.driverResultList, this.entryList, this.featureListView,
 			this.fileList, this.groupList, this.hotfixListView, this.imageListView, this.integrationAddonsList, this.itemsListView,
 			this.lAddonsListview, this.lbDriverList, this.lCustomizationsListview, this.lstFiles, this.lvDrivers, this.lvEntries,
 			this.lvItems, this.lvOEMFiles, this.packageList, this.payloadList, this.presetList, this.presetsList,
-			this.resultList, this.secondaryListView, this.sessionTextures, this.sourceListView, this.unattendFileList, this.unattendListBox,
+			this.resultList, this.secondaryListView, this.sessionTextures, this.unattendFileList, this.unattendListBox,
 			this.wuLst, this.detailsGrid, this.optionsGrid, this.propertyGrid, this.unattendPropertyGrid, this.bfq,
 			this.navigationTree, this.nodeTree, this.pageTree, this.trTarget,
 		})
@@ -1928,12 +1920,12 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 			this.nativeCheckBox5, this.nativeCheckBox6, this.nativeCheckBox7, this.nativeCheckBox8, this.nativeCheckBox9, this.unattendCheckBox1,
 			this.unattendCheckBox10, this.unattendCheckBox11, this.unattendCheckBox2, this.unattendCheckBox3, this.unattendCheckBox4, this.unattendCheckBox5,
 			this.unattendCheckBox6, this.unattendCheckBox7, this.unattendCheckBox8, this.unattendCheckBox9, this.autologonComboBox1, this.autologonComboBox2,
-			this.autologonUserComboBox, this.optionComboBox1, this.optionComboBox2, this.optionComboBox3, this.optionComboBox4, this.sourceComboBox,
+			this.autologonUserComboBox, this.optionComboBox1, this.optionComboBox2, this.optionComboBox3, this.optionComboBox4, 
 			this.sourceModeComboBox, this.unattendComboBox1, this.unattendComboBox10, this.unattendComboBox11, this.unattendComboBox12, this.unattendComboBox13,
 			this.unattendComboBox14, this.unattendComboBox15, this.unattendComboBox16, this.unattendComboBox17, this.unattendComboBox2, this.unattendComboBox3,
 			this.unattendComboBox4, this.unattendComboBox5, this.unattendComboBox6, this.unattendComboBox7, this.unattendComboBox8, this.unattendComboBox9,
 			this.presetLabel, this.codecListBox, this.addonListView, this.featureListView, this.hotfixListView, this.imageListView,
-			this.sourceListView, this.unattendFileList, this.unattendListBox, this.optionNumeric, this.unattendNumeric1, this.unattendNumeric2,
+			this.unattendFileList, this.unattendListBox, this.optionNumeric, this.unattendNumeric1, this.unattendNumeric2,
 			this.unattendNumeric3, this.unattendNumeric4, this.unattendNumeric5, this.mainPanel, this.unattendPropertyGrid, this.autologonTextBox,
 			this.customLabelTextBox, this.optionTextBox1, this.optionTextBox10, this.optionTextBox11, this.optionTextBox2, this.optionTextBox3,
 			this.optionTextBox4, this.optionTextBox5, this.optionTextBox6, this.optionTextBox7, this.optionTextBox8, this.optionTextBox9,
@@ -1967,9 +1959,9 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 			this.avz, this.awv, this.axd, this.axe, this.baz, this.bbx,
 			this.bby, this.bew, this.bim, this.biv, this.atc, this.ate,
 			this.atg, this.awb, this.awo, this.awq, this.aws, this.axa,
-			this.axn, this.bca, this.bcf, this.bdx, this.bex, this.bey,
+			this.axn, this.bca, this.bcf, this.bex, this.bey,
 			this.bfb, this.bfh, this.bfl, this.bfs, this.bfu, this.bfv,
-			this.bii, this.axy, this.axs, this.bbk, this.bdl, this.axf,
+			this.bii, this.axy, this.axs, this.bbk, this.axf,
 			this.axg, this.bbq, this.bcd, this.bdv, this.biu, this.asv,
 			this.asx, this.asz, this.avv, this.axh, this.axi, this.axj,
 			this.axk, this.axl, this.axm, this.axo, this.axq, this.azg,

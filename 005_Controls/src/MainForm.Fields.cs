@@ -63,7 +63,7 @@ public sealed partial class MainForm : Form
 		componentFlag8, componentFlag9, componentFlag10, componentFlag11, componentFlag12, componentFlag13,
 		componentFlag14, componentFlag11Default, componentsEnabled, confirmationsEnabled, deleteTempFile,
 		do_encKey, do_MUI, doAddonsV, doFScheck, driverOption, fileListEnabled, forceReplace, GUIEnabled,
-		hideFirstSource, iDetailsRefreshing, iNameInvalid, includeSecondaryFolders, iNoneEntryHidden,
+		iDetailsRefreshing, iNameInvalid, includeSecondaryFolders, iNoneEntryHidden,
 		inVersionSection, iPathInvalid, isInUBack, keepSettings, levelChanged, lzxFix, mergeSubfolders,
 		mGenerateReferences, miscExtraEnabled, modeFlag, nt, olderFileUsed, Optimize, optionOne, optionTwo,
 		optionThree, optionFour, optionFive, optionSix, optionSeven, optionEight, optionNine, optionTen,

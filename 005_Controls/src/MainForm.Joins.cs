@@ -24,6 +24,16 @@ public sealed partial class MainForm : Form
 	internal static string[] nLite_CommandList { get { return textTable; } }
 	internal static string[] SpecMsg { get { return textTable; } }
 
+	// The user accounts list and its title combo. MainForm.21 keeps items 0 and 1 titled
+	// textTable[50] and [1433] and offers every title but item 1's in compParent, item 0's only
+	// while iNoneEntryHidden is clear; MainForm.5 loads the same items, with the same titles rule,
+	// under the source names, and MainForm.12 writes them under the short ones.
+	ListView sourceListView => compList;
+	ListView bdl => compList;
+	ComboBox sourceComboBox => compParent;
+	ComboBox bdx => compParent;
+	static ref bool hideFirstSource => ref iNoneEntryHidden;
+
 	// ignoreCase (MainForm.cs) is the one declared StringComparison; the slices pass it under these names.
 	internal static StringComparison aic { get { return ignoreCase; } }
 	static StringComparison ignoreCaseComparison { get { return ignoreCase; } }
