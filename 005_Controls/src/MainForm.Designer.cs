@@ -1773,6 +1773,8 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.bbl.Items.Add(new ListViewItem());
 		this.biq.Items.Add(string.Empty);
 		this.sourceModeComboBox.Items.Add(string.Empty);
+		// MainForm.21's driver source combo lists the added driver files after two fixed entries.
+		this.cbDriverSource.Items.AddRange(new object[] { string.Empty, string.Empty });
 		this.payloadList.AllowDrop = true;
 		this.presetList.AllowDrop = true;
 		this.compRawPass.PasswordChar = this.compCryptPass.PasswordChar = '*';

@@ -1,0 +1,99 @@
+using System;
+using System.Diagnostics;
+using System.IO;
+using System.Windows.Forms;
+using Xunit;
+
+public class MainFormIntegrateTests
+{
+	// A hotfix as the run meets it: a program that, given the extract switch and a folder, unpacks its
+	// cabinet (built with gcab from the named files) into that folder.
+	static string MakePackage(string root, params string[] names)
+	{
+		string cab = Path.Combine(root, "kb1.cab"), package = Path.Combine(root, "kb1.exe");
+		Process.Start(new ProcessStartInfo("gcab", "-c -n \"" + cab + "\" " + string.Join(" ", names)) { WorkingDirectory = root, UseShellExecute = false }).WaitForExit();
+		File.WriteAllText(package, "#!/bin/sh\nd=\"${1#" + StringLookup.Get(-1445425750) + "}\"; d=\"${d%" + StringLookup.Get(-1445330342) + "}\"\nmkdir -p \"$d\" && cabextract -q -d \"$d\" \"" + cab + "\"\n");
+		Process.Start("chmod", "+x \"" + package + "\"").WaitForExit();
+		return package;
+	}
+
+	[Fact]
+	public void InstallPackageReadsTheInfEntriesAndExpandsThePackageFileIntoTheWorkingFolder()
+	{
+		MainForm form = MainFormHarness.Create();
+		MainFormHarness.Call(form, "HandleLoadClick", form, EventArgs.Empty);
+		// The run invokes onto the shown form's thread, so the form needs its window.
+		Assert.NotEqual(IntPtr.Zero, form.Handle);
+		string root = Path.Combine(Path.GetTempPath(), "integ-" + Path.GetRandomFileName());
+		string source = Path.Combine(root, "src") + Path.DirectorySeparatorChar, work = Path.Combine(root, "work");
+		Directory.CreateDirectory(MainForm.sourcePath = source);
+		Directory.CreateDirectory(MainForm.workingFolder = work);
+		string inf = StringLookup.Get(-1445413804), payload = StringLookup.Get(-1445422553);
+		File.WriteAllText(Path.Combine(root, inf), StringLookup.Get(-1445322295) + StringLookup.Get(-1445422080) + StringLookup.Get(-1445281426) + "\r\nkb1.dll\r\n");
+		File.WriteAllText(Path.Combine(root, payload), "payload");
+		// Both package files update files the source holds.
+		File.WriteAllText(source + StringLookup.Get(-1445439731) + inf, "");
+		File.WriteAllText(source + StringLookup.Get(-1445439731) + payload, "");
+		string package = MakePackage(root, inf, payload);
+		string temp = Path.Combine(root, "t") + Path.DirectorySeparatorChar;
+
+		bool done = (bool)MainFormHarness.Call(form, "InstallPackage", new[] { "KB1", package }, 0, temp, true);
+
+		Assert.True(MainForm.aip.Contains("kb1.dll"));
+		Assert.Equal("payload", File.ReadAllText(Path.Combine(work, StringLookup.Get(-1445422576))));
+		Assert.False(Directory.Exists(temp));
+		Assert.Equal(1, ((Gui.ProgressPanel)MainFormHarness.Get(form, "progressPanel")).GetProgress());
+		Assert.True(((ListBox)MainFormHarness.Get(form, "aun")).Items.Contains("KB1"));
+		// The copy into the source is a step no file holds (AbsentSteps): it reports failure.
+		Assert.False(done);
+		Assert.True(AbsentSteps.Reached.Contains("CopyPackageFiles"));
+		MainForm.sourcePath = MainForm.workingFolder = string.Empty;
+		form.Dispose();
+		Directory.Delete(root, true);
+	}
+
+	[Fact]
+	public void AddedDriverIsOfferedAsSourceAndShowsItsComponentsAndFilters()
+	{
+		MainForm form = MainFormHarness.Create();
+		MainFormHarness.Call(form, "HandleLoadClick", form, EventArgs.Empty);
+		string root = Path.Combine(Path.GetTempPath(), "drv-" + Path.GetRandomFileName());
+		Directory.CreateDirectory(root);
+		// A driver file whose string table names it (5000), its components (1000...) and filters (4000...).
+		using (var res = new BinaryWriter(File.Create(Path.Combine(root, "d.res"))))
+		{
+			res.Write(new byte[] { 0, 0, 0, 0, 32, 0, 0, 0, 255, 255, 0, 0, 255, 255, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0 });
+			StringBlock(res, 1000, "comp one");
+			StringBlock(res, 4000, "filter one");
+			StringBlock(res, 5000, "Driver X");
+		}
+		File.WriteAllText(Path.Combine(root, "d.cs"), "class D {}");
+		Process.Start(new ProcessStartInfo("mcs", "-target:library -win32res:d.res -out:d.dll d.cs") { WorkingDirectory = root, UseShellExecute = false }).WaitForExit();
+
+		MainFormHarness.Call(form, "AddFileIfNew", Path.Combine(root, "d.dll"), false);
+		((ComboBox)MainFormHarness.Get(form, "cbDriverSource")).SelectedItem = "Driver X";
+
+		ListBox components = (ListBox)MainFormHarness.Get(form, "lbDriverComponent"), filters = (ListBox)MainFormHarness.Get(form, "lbDriverFilter");
+		Assert.Equal("comp one", components.Items.Count == 1 ? components.Items[0] : null);
+		Assert.Equal("filter one", filters.Items.Count == 1 ? filters.Items[0] : null);
+		form.Dispose();
+		Directory.Delete(root, true);
+	}
+
+	// One RT_STRING block of a .res file, holding text under id.
+	static void StringBlock(BinaryWriter res, int id, string text)
+	{
+		var data = new MemoryStream();
+		var block = new BinaryWriter(data, System.Text.Encoding.Unicode);
+		for (int i = 0; i < 16; i++)
+		{
+			string t = i == id % 16 ? text : string.Empty;
+			block.Write((ushort)t.Length);
+			block.Write(t.ToCharArray());
+		}
+		foreach (int field in new[] { (int)data.Length, 32, 0x6FFFF, 0xFFFF | (id / 16 + 1) << 16 }) res.Write(field);
+		res.Write(new byte[] { 0, 0, 0, 0, 0x30, 0x10, 0x09, 0x04, 0, 0, 0, 0, 0, 0, 0, 0 });
+		res.Write(data.ToArray());
+		while (res.BaseStream.Position % 4 != 0) res.Write((byte)0);
+	}
+}
