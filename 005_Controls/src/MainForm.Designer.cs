@@ -334,11 +334,8 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 	private Gui.TriStateTreeView azd;
 	private Gui.TriStateTreeView componentTree;
 	private Gui.TriStateTreeView featureTree;
-	private Gui.TriStateTreeView treeSysComp;
 	private Gui.TriStateTreeView trTask;
-	private Gui.TriStateTreeView tvComponents;
 	private Gui.TriStateTreeView tvDrivers;
-	private Gui.TriStateTreeView tvStruct;
 	private Gui.Wizard wizard;
 	private Gui.WizardPage asl;
 	private Gui.WizardPage atv;
@@ -1193,11 +1190,8 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.azd = new Gui.TriStateTreeView();
 		this.componentTree = new Gui.TriStateTreeView();
 		this.featureTree = new Gui.TriStateTreeView();
-		this.treeSysComp = new Gui.TriStateTreeView();
 		this.trTask = new Gui.TriStateTreeView();
-		this.tvComponents = new Gui.TriStateTreeView();
 		this.tvDrivers = new Gui.TriStateTreeView();
-		this.tvStruct = new Gui.TriStateTreeView();
 		this.wizard = new Gui.Wizard();
 		this.asl = new Gui.WizardPage();
 		this.atv = new Gui.WizardPage();
@@ -1743,8 +1737,8 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 			list.HideSelection = false;
 		}
 		foreach (Control box in new Control[] {
-			this.azd, this.componentTree, this.featureTree, this.treeSysComp, this.trTask, this.tvComponents,
-			this.tvDrivers, this.tvStruct, this.codecListBox, this.lbDriverComponent, this.lbDriverFilter, this.lbDriverListFilterType,
+			this.azd, this.componentTree, this.featureTree, this.trTask,
+			this.tvDrivers, this.codecListBox, this.lbDriverComponent, this.lbDriverFilter, this.lbDriverListFilterType,
 			this.lbLanguages, this.lbolDriverListFilteringMethod, this.lbOsWinVer, this.addonListView, this.asm, this.atransinst,
 			this.atw, this.axs, this.ayv, this.bbk, this.bbl, 
 			this.bhe, this.chkTreeGeneralTweak, this.compList, this.driverResultList, this.entryList, this.featureListView,
@@ -1852,7 +1846,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 			this.chkExtra, this.chkFormatOption, this.cmbBackups, this.cmbBootType, this.cmbFormat, this.cmbImage,
 			this.cmbInteg, this.cmbLevel, this.cmbMode, this.cmbPriority, this.cmbSourceSelect, this.cmbTargetSelect,
 			this.cmbVersion, this.grpExtras, this.optionsControl, this.sourceControl, this.targetControl, this.fileProgress,
-			this.tvStruct, this.lblBootType, this.lblBootUnavailable, this.lblCopyStatus, this.lblInfo, this.lblLevel,
+			this.lblBootType, this.lblBootUnavailable, this.lblCopyStatus, this.lblInfo, this.lblLevel,
 			this.lblNodeInfo, this.lblUpgradeHint, this.fileList, this.optionPanelBottom, this.optionPanelMiddle, this.optionPanelTop,
 			this.optionsPanel, this.propertyGrid, this.txtBuild,
 		});
@@ -1908,7 +1902,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 			this.cmbBuildMode, this.cmbFwEv, this.cmbHost, this.cmbIntegrateLevel, this.cmbIsoArch, this.cmbIsoHost,
 			this.cmbIsoIndex, this.cmbIsoLanguage, this.cmbIsoOrg, this.cmbMiscIndexA, this.cmbMiscIndexB, this.cmbMiscItemA,
 			this.cmbMiscItemB, this.cmbMiscItemC, this.cmbMiscModeB, this.cmbModeA, this.cmbModeB, this.cmbModeC,
-			this.cmbRes, this.cmbUserName, this.cmoTargetDest, this.token, this.treeSysComp, this.trTask,
+			this.cmbRes, this.cmbUserName, this.cmoTargetDest, this.token, this.trTask,
 			this.lblVersion, this.lbLanguages, this.chkTreeGeneralTweak, this.lstFiles, this.lvDrivers, this.lvEntries,
 			this.lvItems, this.lvOEMFiles, this.wuLst, this.numExtraValue, this.numIndex, this.numIsoVerColor,
 			this.numMiscValue, this.numTo, this.numVer, this.rbIntegrateNU, this.txtBootIso, this.txtExtraPath,
@@ -1936,7 +1930,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		// tpIntegration
 		PlaceControls(this.tpIntegration, new Control[] {
 			this.cbxAddFiles, this.cbxSysprep, this.chkAddonsV, this.chkFileCheck, this.cbxMode, this.cbxMuiLoc,
-			this.tvComponents, this.tvDrivers, this.atransinst,
+			this.tvDrivers, this.atransinst,
 		});
 		// tpBurn
 		PlaceControls(this.tpBurn, new Control[] {

@@ -133,7 +133,7 @@ public sealed partial class MainForm : Form
 		excludedFiles27 = new StringCollection(), excludedFiles28 = new StringCollection(),
 		excludedFiles29 = new StringCollection(), extraPackages = new StringCollection(),
 		keptItems = new StringCollection(), pendingComponents = new StringCollection(),
-		pendingItems = new StringCollection(), pickedItems = new StringCollection(),
+		pendingItems = new StringCollection(),
 		presetNames = new StringCollection(), privTerm1 = new StringCollection(),
 		privTerm2 = new StringCollection(), privTerm3 = new StringCollection(),
 		protectedItems = new StringCollection(), recommendedItems = new StringCollection(),

@@ -34,6 +34,17 @@ public sealed partial class MainForm : Form
 	ComboBox bdx => compParent;
 	static ref bool hideFirstSource => ref iNoneEntryHidden;
 
+	// The component tree LoadCatalog fills (MainForm.3): the run reads its categories texts[373],
+	// [616], [375], [1245] and their TreeItemNode keys as tvComponents (MainForm.6), the hover shows
+	// a TreeItemNode's key and size from tvStruct (MainForm.15), and the session writes as
+	// treeSysComp (MainForm.4) the checked names ApplyProfile ticks again in componentTree (MainForm.5).
+	Gui.TriStateTreeView tvComponents => componentTree;
+	Gui.TriStateTreeView tvStruct => componentTree;
+	Gui.TriStateTreeView treeSysComp => componentTree;
+	// The item picker (MainForm.19) writes its "name|state" lines here just before LoadCatalog, which
+	// reads them as selectionOverrides; nothing else fills or reads either name.
+	StringCollection pickedItems => selectionOverrides;
+
 	// ignoreCase (MainForm.cs) is the one declared StringComparison; the slices pass it under these names.
 	internal static StringComparison aic { get { return ignoreCase; } }
 	static StringComparison ignoreCaseComparison { get { return ignoreCase; } }
