@@ -651,7 +651,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 	private System.Windows.Forms.ListView packageList;
 	private System.Windows.Forms.ListView payloadList;
 	private System.Windows.Forms.ListView presetList;
-	private System.Windows.Forms.ListView presetsList;
 	private System.Windows.Forms.ListView resultList;
 	private System.Windows.Forms.ListView secondaryListView;
 	private System.Windows.Forms.ListView sessionTextures;
@@ -859,7 +858,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 	private System.Windows.Forms.TreeView navigationTree;
 	private System.Windows.Forms.TreeView nodeTree;
 	private System.Windows.Forms.TreeView pageTree;
-	private System.Windows.Forms.TreeView trTarget;
 
 	private void InitializeComponent()
 	{
@@ -1507,7 +1505,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.packageList = new System.Windows.Forms.ListView();
 		this.payloadList = new System.Windows.Forms.ListView();
 		this.presetList = new System.Windows.Forms.ListView();
-		this.presetsList = new System.Windows.Forms.ListView();
 		this.resultList = new System.Windows.Forms.ListView();
 		this.secondaryListView = new System.Windows.Forms.ListView();
 		this.sessionTextures = new System.Windows.Forms.ListView();
@@ -1715,7 +1712,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.navigationTree = new System.Windows.Forms.TreeView();
 		this.nodeTree = new System.Windows.Forms.TreeView();
 		this.pageTree = new System.Windows.Forms.TreeView();
-		this.trTarget = new System.Windows.Forms.TreeView();
 		this.components.Add(this.mBurner);
 		this.mainTabs.SuspendLayout();
 		this.SuspendLayout();
@@ -1728,7 +1724,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 			this.driverResultList, this.entryList, this.featureListView, this.fileList, this.groupList, this.hotfixListView,
 			this.imageListView, this.integrationAddonsList, this.itemsListView, this.lAddonsListview, this.lbDriverList, this.lCustomizationsListview,
 			this.lstFiles, this.lvDrivers, this.lvEntries, this.lvItems, this.lvOEMFiles, this.packageList,
-			this.payloadList, this.presetList, this.presetsList, this.resultList, this.secondaryListView, this.sessionTextures,
+			this.payloadList, this.presetList, this.resultList, this.secondaryListView, this.sessionTextures,
 			this.unattendFileList, this.unattendListBox, this.wuLst,
 		})
 		{
@@ -1744,10 +1740,10 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 			this.bhe, this.chkTreeGeneralTweak, this.compList, this.driverResultList, this.entryList, this.featureListView,
 			this.fileList, this.groupList, this.hotfixListView, this.imageListView, this.integrationAddonsList, this.itemsListView,
 			this.lAddonsListview, this.lbDriverList, this.lCustomizationsListview, this.lstFiles, this.lvDrivers, this.lvEntries,
-			this.lvItems, this.lvOEMFiles, this.packageList, this.payloadList, this.presetList, this.presetsList,
+			this.lvItems, this.lvOEMFiles, this.packageList, this.payloadList, this.presetList,
 			this.resultList, this.secondaryListView, this.sessionTextures, this.unattendFileList, this.unattendListBox,
 			this.wuLst, this.detailsGrid, this.optionsGrid, this.propertyGrid, this.unattendPropertyGrid, this.bfq,
-			this.navigationTree, this.nodeTree, this.pageTree, this.trTarget,
+			this.navigationTree, this.nodeTree, this.pageTree,
 		})
 			box.Size = new Size(360, 160);
 		// Columns that the code sizes or reads by index.
@@ -1838,7 +1834,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 			this.presetButton, this.propertiesButton, this.renameButton, this.searchButton, this.discOptionCheck1, this.discOptionCheck2,
 			this.discOptionCheck3, this.firstSettingCheck, this.searchOptionCheck, this.secondSettingCheck, this.countLimitCombo, this.discModeCombo,
 			this.discSpeedCombo, this.screenSizeCombo, this.sourceTypeCombo, this.componentStatusLabel, this.nodeInfoLabel, this.helpLink2,
-			this.presetsList, this.widthSource, this.widthTarget, this.componentInfoBox, this.discDeviceBox, this.nameFilterBox,
+			this.widthSource, this.widthTarget, this.componentInfoBox, this.discDeviceBox, this.nameFilterBox,
 			this.searchTextBox, this.selectionBox, this.nodeTree,
 		});
 		// tpProcess
@@ -1908,7 +1904,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 			this.numMiscValue, this.numTo, this.numVer, this.rbIntegrateNU, this.txtBootIso, this.txtExtraPath,
 			this.txtIsoComment, this.txtIsoFile, this.txtIsoNote, this.txtIsoTitle, this.txtOscdimIsoName, this.txtProdKey,
 			this.txtProdName, this.txtProdOrg, this.txtRunOnce, this.txtRunOnFirstBoot, this.txtSetupDir, this.txtUserName,
-			this.trTarget,
 		});
 		// tpUnattended
 		PlaceControls(this.tpUnattended, new Control[] {

@@ -82,10 +82,10 @@ public sealed partial class MainForm : Form
 
 	// Paths and texts; empty until a slice sets them.
 	static string sourcesDir = string.Empty, workingPath = string.Empty,
-		targetPath = string.Empty, destination = string.Empty, presetsPath = string.Empty,
-		presetsDirectory = string.Empty, tRoot = string.Empty, nLiteBin = string.Empty, dataDir = string.Empty,
+		targetPath = string.Empty, destination = string.Empty,
+		tRoot = string.Empty, nLiteBin = string.Empty, dataDir = string.Empty,
 		cabOutputDir = string.Empty, app = string.Empty, temp1 = string.Empty,
-		titlePrefix = string.Empty, presetPrefix = string.Empty, programTitle = string.Empty,
+		titlePrefix = string.Empty, programTitle = string.Empty,
 		detailText = string.Empty, discModeValue = string.Empty, strPackageFolder = string.Empty,
 		builtinPresetDirectory = string.Empty, cmdPromptPath = string.Empty, toolPath = string.Empty,
 		toolWorkingFolder = string.Empty, helpFilePath = string.Empty, defaultTitle = string.Empty,
@@ -102,7 +102,7 @@ public sealed partial class MainForm : Form
 		userOptionSetting = string.Empty, userListSetting = string.Empty, scriptValue = string.Empty,
 		mStatusPrefix = string.Empty, sourceLabel = string.Empty, nBase = string.Empty, dir = string.Empty,
 		defaultFolderName = string.Empty;
-	string presetFolder = string.Empty, appTitle = string.Empty, defaultLocale = string.Empty,
+	string appTitle = string.Empty, defaultLocale = string.Empty,
 		defaultLocaleName = string.Empty, systemLocale = string.Empty, systemLocaleName = string.Empty,
 		primaryLanguage = string.Empty, secondaryLanguage = string.Empty, primaryLanguageGroup = string.Empty;
 
@@ -140,7 +140,6 @@ public sealed partial class MainForm : Form
 		requiredItems = new StringCollection(), restoredFolders = new StringCollection(),
 		selectedEntries = new StringCollection(), selectedItems = new StringCollection(),
 		skipFiles = new StringCollection(), skippedFiles = new StringCollection(),
-		listRemoved = new StringCollection(), listSelected = new StringCollection(),
 		customEntries = new StringCollection(), allSetupStrings = new StringCollection(),
 		removalFileListIn = new StringCollection(), removalFileListOut = new StringCollection(),
 		delFiles = new StringCollection(), codecEntries = new StringCollection(),

@@ -45,6 +45,25 @@ public sealed partial class MainForm : Form
 	// reads them as selectionOverrides; nothing else fills or reads either name.
 	StringCollection pickedItems => selectionOverrides;
 
+	// The presets folder. MainForm.cs creates dataFolder at start and keeps dataFolderPrefix, with its
+	// separator, for names to be appended, and nothing else reads it; the preset slices append
+	// name + suffix to it under these names and MainForm.18 scans the folder itself.
+	static ref string presetsPath => ref dataFolderPrefix;
+	static ref string presetPrefix => ref dataFolderPrefix;
+	ref string presetFolder => ref dataFolderPrefix;
+	static ref string presetsDirectory => ref dataFolder;
+	// The preset list: MainForm.18 fills presetsList from that scan, and its Delete/Ctrl+A keys
+	// (MainForm.20) and the load, export and delete handlers (MainForm.19) act on presetList.
+	ListView presetsList => presetList;
+	// The driver source and filter lists: SaveSession writes listSelected/listRemoved under the
+	// two headers whose presence makes ApplyProfile reload driverSourceList/driverFilterList.
+	static ref StringCollection listSelected => ref driverSourceList;
+	static ref StringCollection listRemoved => ref driverFilterList;
+
+	// The summary tree: the load sequence (MainForm.16) fills bfq with an empty node 0 and label
+	// nodes 1 to 6; SaveSession writes labels 1 to 4 of it under this name.
+	TreeView trTarget => bfq;
+
 	// ignoreCase (MainForm.cs) is the one declared StringComparison; the slices pass it under these names.
 	internal static StringComparison aic { get { return ignoreCase; } }
 	static StringComparison ignoreCaseComparison { get { return ignoreCase; } }
