@@ -2272,6 +2272,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.mBurner.OnEraseDone += this.ReportVerifyStatus;
 		this.mBurner.OnWriteDone += this.ReportVerifyResult;
 		this.mBurner.OnVerifyDone += this.ReportDiscStatus;
+		this.mBurner.OnSmartReferencesGenDone += this.BurnAfterReferences;
 		//
 		// MainForm
 		//

@@ -65,7 +65,7 @@ public sealed partial class MainForm : Form
 		do_encKey, do_MUI, doAddonsV, doFScheck, driverOption, fileListEnabled, forceReplace, GUIEnabled,
 		iDetailsRefreshing, iNameInvalid, includeSecondaryFolders, iNoneEntryHidden,
 		inVersionSection, iPathInvalid, isInUBack, keepSettings, levelChanged, lzxFix, mergeSubfolders,
-		mGenerateReferences, miscExtraEnabled, modeFlag, nt, olderFileUsed, Optimize, optionOne, optionTwo,
+		miscExtraEnabled, modeFlag, nt, olderFileUsed, Optimize, optionOne, optionTwo,
 		optionThree, optionFour, optionFive, optionSix, optionSeven, optionEight, optionNine, optionTen,
 		optionEleven, optionTwelve, optionThirteen, optionFiftyFour, optionFiftyFive, optionEightAvailable,
 		optionThreeDisabled, oscdimgCab, packageApplied, platformFlag, prepFactory, preserveSetupFiles, processed,
@@ -111,7 +111,7 @@ public sealed partial class MainForm : Form
 
 	// Counters and indexes.
 	static int driverComponentIndex, imageIndex, selectedImageIndex, lAddonsListview_Columnindex, lastNodeIndex,
-		levelValue, mProgressStep, radioAction, sourceLanguageCode;
+		levelValue, mProgressStep, sourceLanguageCode;
 
 	// Lists.
 	static StringCollection addedEntryKeys = new StringCollection(), alwaysEULA = new StringCollection(),

@@ -167,6 +167,20 @@ public sealed partial class MainForm : Form
 	}
 	#endregion
 
+	#region Burn
+	/// <summary>
+	/// StartBurn ends methods 0 and 2 (and an erase before a burn) at GenerateSmartReferences; the
+	/// engine's end of it goes on to BurnDisc, the only way to its cases 0 and 2.
+	/// </summary>
+	void BurnAfterReferences(bool failed, long savedBytes)
+	{
+		if (failed)
+			RestoreControls();
+		else
+			BurnDisc();
+	}
+	#endregion
+
 	#region Threaded UI setters
 	/// <summary>
 	/// Sets the value of the control of that name (a check box is ticked for a value other than

@@ -119,6 +119,10 @@ public sealed partial class MainForm : Form
 	// mode 2 writes the image file, which both delete when the job fails.
 	ref int mOutputMode => ref burnMethod;
 	ref string mISOFile => ref burnImageFilename;
+	// RestoreControls skips the unlock for mode 2, as CancelBurn does; and after an erase that StartBurn
+	// runs before a burn (eraseBeforeBurn), the erase's end goes on to the references and the burn.
+	ref int radioAction => ref burnMethod;
+	ref bool mGenerateReferences => ref eraseBeforeBurn;
 	// The Windows folder, written between the same keys as winDir (MainForm.9:97).
 	static string anx => windowsDirectory;
 
