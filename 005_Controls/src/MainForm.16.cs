@@ -504,6 +504,9 @@ public sealed partial class MainForm : Form
 		// The lists in awo and awq are passed by ref to biz, which may replace them.
 		this.biz(ref this.awo);
 		this.biz(ref this.awq);
+		// The options grid's bag is named by the texts just loaded: it is built here, so it holds the
+		// defaults the presets are saved against and the spec the options page reads (MainForm.20:247).
+		this.PopulateOptionsGrid();
 		// Input is enabled again and the cursor restored only at the very end. An exception
 		// anywhere above would leave aud disabled and the wait cursor showing.
 		this.aud.Enabled = true;

@@ -642,7 +642,7 @@ public sealed partial class MainForm : Form
 				// If the loaded folder text does not match the text of navigation node 5, the
 				// method returns at once. The remaining switches are then ignored, including the
 				// check for unrecognized arguments.
-				if (!sourcePathTextBox.Text.Equals(((LabelProvider)navigationTree.Nodes[5]).Value))
+				if (!sourcePathTextBox.Text.Equals(((LabelProvider)bfq.Nodes[5]).Value))
 					return;
 			}
 			// skip pe

@@ -99,9 +99,9 @@ public sealed partial class MainForm : Form
     /// </summary>
     private void ValidateNavigation(object a, AppInfo.ExitEventArgs b)
     {
-        if ((this.wizard.CurrentPage() == 1) && this.sourcePathBox.CanFocus)
+        if ((this.wizard.CurrentPage() == 1) && this.sourcePathTextBox.CanFocus)
         {
-            if ((this.sourceInfo == null) || !this.sourcePathBox.Text.Equals(((LabelProvider)this.pageTree.Nodes[5]).Value))
+            if ((this.sourceInfo == null) || !this.sourcePathTextBox.Text.Equals(((LabelProvider)this.bfq.Nodes[5]).Value))
             {
                 b.SetResult(0);
                 this.ApplySourceSelection(false);

@@ -796,7 +796,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 	private System.Windows.Forms.TextBox outputBox;
 	private System.Windows.Forms.TextBox searchTextBox;
 	private System.Windows.Forms.TextBox selectionBox;
-	private System.Windows.Forms.TextBox sourcePathBox;
 	private System.Windows.Forms.TextBox sourcePathTextBox;
 	private System.Windows.Forms.TextBox txtBootIso;
 	private System.Windows.Forms.TextBox txtBuild;
@@ -855,9 +854,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 	private System.Windows.Forms.ToolStripMenuItem versionMenuItem;
 	private System.Windows.Forms.ToolStripMenuItem warningMenuItem;
 	private System.Windows.Forms.TreeView bfq;
-	private System.Windows.Forms.TreeView navigationTree;
 	private System.Windows.Forms.TreeView nodeTree;
-	private System.Windows.Forms.TreeView pageTree;
 
 	private void InitializeComponent()
 	{
@@ -1650,7 +1647,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.outputBox = new System.Windows.Forms.TextBox();
 		this.searchTextBox = new System.Windows.Forms.TextBox();
 		this.selectionBox = new System.Windows.Forms.TextBox();
-		this.sourcePathBox = new System.Windows.Forms.TextBox();
 		this.sourcePathTextBox = new System.Windows.Forms.TextBox();
 		this.txtBootIso = new System.Windows.Forms.TextBox();
 		this.txtBuild = new System.Windows.Forms.TextBox();
@@ -1709,9 +1705,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.versionMenuItem = new System.Windows.Forms.ToolStripMenuItem();
 		this.warningMenuItem = new System.Windows.Forms.ToolStripMenuItem();
 		this.bfq = new System.Windows.Forms.TreeView();
-		this.navigationTree = new System.Windows.Forms.TreeView();
 		this.nodeTree = new System.Windows.Forms.TreeView();
-		this.pageTree = new System.Windows.Forms.TreeView();
 		this.components.Add(this.mBurner);
 		this.mainTabs.SuspendLayout();
 		this.SuspendLayout();
@@ -1743,7 +1737,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 			this.lvItems, this.lvOEMFiles, this.packageList, this.payloadList, this.presetList,
 			this.resultList, this.secondaryListView, this.sessionTextures, this.unattendFileList, this.unattendListBox,
 			this.wuLst, this.detailsGrid, this.optionsGrid, this.propertyGrid, this.unattendPropertyGrid, this.bfq,
-			this.navigationTree, this.nodeTree, this.pageTree,
+			this.nodeTree,
 		})
 			box.Size = new Size(360, 160);
 		// Columns that the code sizes or reads by index.
@@ -1768,6 +1762,9 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.payloadList.AllowDrop = true;
 		this.presetList.AllowDrop = true;
 		this.compRawPass.PasswordChar = this.compCryptPass.PasswordChar = '*';
+		// Item slots for the starting choices PopulateOptionsGrid selects (MainForm.2:453).
+		this.optionComboBox1.Items.AddRange(new object[] { string.Empty, string.Empty });
+		this.optionComboBox2.Items.Add(string.Empty);
 		//
 		// Menus
 		//
@@ -1821,7 +1818,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		PlaceControls(this.tpSource, new Control[] {
 			this.updateButton, this.firstOptionCheck, this.secondOptionCheck, this.detailLevelCombo, this.logLevelCombo, this.selectionCombo,
 			this.sourcePathCombo, this.titleLabel, this.itemsListView, this.secondaryListView, this.integrateButton, this.infoPanel,
-			this.nameBox, this.sourcePathTextBox, this.navigationTree,
+			this.nameBox, this.sourcePathTextBox,
 		});
 		// tpComponents
 		PlaceControls(this.tpComponents, new Control[] {
@@ -1864,7 +1861,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 			this.entryList, this.groupList, this.packageList, this.payloadList, this.iconPanel1, this.iconPanel2,
 			this.iconPanel3, this.iconPanel4, this.detailsGrid, this.entryBox, this.keyBox1, this.keyBox2,
 			this.keyBox3, this.keyBox4, this.keyBox5, this.linkedControlA, this.linkedControlB, this.linkedControlC,
-			this.nextFieldBox, this.sourcePathBox, this.pageTree,
+			this.nextFieldBox,
 		});
 		// tpApplications
 		PlaceControls(this.tpApplications, new Control[] {

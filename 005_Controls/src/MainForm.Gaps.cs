@@ -55,7 +55,7 @@ public sealed partial class MainForm : Form
 			return;
 		sourcePath = folder.TrimEnd('\\', '/');
 		sourceInfo = new DirectoryInfo(sourcePath);
-		((LabelProvider)navigationTree.Nodes[5]).Value = sourcePathTextBox.Text;
+		((LabelProvider)bfq.Nodes[5]).Value = sourcePathTextBox.Text;
 	}
 
 	// MainForm.20's name for the same step.

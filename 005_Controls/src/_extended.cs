@@ -243,7 +243,9 @@ public sealed class CommandLineArgs
 	{
 		_items = new StringDictionary();
 
-		var rgx_keys = new Regex(@"(\s*?)\[(.*)\](\s*?)", RegexOptions.IgnoreCase | RegexOptions.Compiled);
+		// One group only: Split puts every group's capture into the parts, so the spaces' groups made
+		// "[key]value" five parts, which no case below takes; now it gives "", key, value.
+		var rgx_keys = new Regex(@"\s*?\[(.*)\]\s*?", RegexOptions.IgnoreCase | RegexOptions.Compiled);
 		var rgx_strt = new Regex(@"(^[=;].*$)", RegexOptions.IgnoreCase | RegexOptions.Compiled);
 		string key = null; string[] parts;
 		foreach (string itm in items)

@@ -69,6 +69,10 @@ public class MainFormRunTests
 			File.WriteAllText(dir + StringLookup.Get(-1445439731) + list, "");
 			File.WriteAllText(dir + list, "entry1\r\n");
 			typeof(MainForm).GetField("skipConfirmation", Static).SetValue(null, true);
+			// the grid's option that copies the language templates, off as the user may set it
+			string[] table = (string[])MainFormHarness.Get(typeof(MainForm), "textTable");
+			object bag = MainFormHarness.Get(form, "optionSettings");
+			System.ComponentModel.TypeDescriptor.GetProperties(bag)[table[857]].SetValue(bag, table[623]);
 			IntPtr handle = form.Handle; // the run's Invoke calls need it
 			MainFormHarness.Call(form, "OnStartClicked", form, EventArgs.Empty);
 			var worker = (Thread)MainFormHarness.Get(form, "workerThread");
@@ -79,7 +83,7 @@ public class MainFormRunTests
 			// RunUpdate's end: marker gone, list written back, summary shown, wizard free again
 			Assert.False(File.Exists(dir + StringLookup.btg(-1445407719)));
 			Assert.Equal("entry1", File.ReadAllText(dir + list).Trim());
-			Assert.StartsWith(((string[])MainFormHarness.Get(typeof(MainForm), "textTable"))[113], C<Control>(form, "lMessage").Text);
+			Assert.StartsWith(table[113], C<Control>(form, "lMessage").Text);
 			Assert.False(C<Gui.Wizard>(form, "wizard").Busy);
 			Assert.False(C<Control>(form, "progressPanel").Enabled);
 		}
