@@ -24,7 +24,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 	private System.Windows.Forms.Button btnOptionBrowse;
 	private System.Windows.Forms.Button btnPatchBrowse;
 	private System.Windows.Forms.Button btnPatchLoad;
-	private System.Windows.Forms.Button btnProcess;
 	private System.Windows.Forms.Button btnUseDefault;
 	private System.Windows.Forms.Button burnButton;
 	private System.Windows.Forms.Button checkAllButton;
@@ -320,9 +319,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 	private System.Windows.Forms.GroupBox deviceOptionsGroup;
 	private System.Windows.Forms.GroupBox grpExtras;
 	private System.Windows.Forms.GroupBox imageOptionsGroup;
-	private System.Windows.Forms.GroupBox optionsControl;
-	private System.Windows.Forms.GroupBox sourceControl;
-	private System.Windows.Forms.GroupBox targetControl;
 	private Gui.DetailPanel busyAnimation;
 	private Gui.DetailPanel detailPanel;
 	private Gui.ProgressPanel compressProgressPanel;
@@ -597,7 +593,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 	private System.Windows.Forms.Label lblStatus;
 	private System.Windows.Forms.Label lblUpgradeHint;
 	private System.Windows.Forms.Label lblVersion;
-	private System.Windows.Forms.Label lMessage;
 	private System.Windows.Forms.Label nextFieldLabel;
 	private System.Windows.Forms.Label nodeInfoLabel;
 	private System.Windows.Forms.Label presetLabel;
@@ -875,7 +870,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.btnOptionBrowse = new System.Windows.Forms.Button();
 		this.btnPatchBrowse = new System.Windows.Forms.Button();
 		this.btnPatchLoad = new System.Windows.Forms.Button();
-		this.btnProcess = new System.Windows.Forms.Button();
 		this.btnUseDefault = new System.Windows.Forms.Button();
 		this.burnButton = new System.Windows.Forms.Button();
 		this.checkAllButton = new System.Windows.Forms.Button();
@@ -1171,9 +1165,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.deviceOptionsGroup = new System.Windows.Forms.GroupBox();
 		this.grpExtras = new System.Windows.Forms.GroupBox();
 		this.imageOptionsGroup = new System.Windows.Forms.GroupBox();
-		this.optionsControl = new System.Windows.Forms.GroupBox();
-		this.sourceControl = new System.Windows.Forms.GroupBox();
-		this.targetControl = new System.Windows.Forms.GroupBox();
 		this.busyAnimation = new Gui.DetailPanel();
 		this.detailPanel = new Gui.DetailPanel();
 		this.compressProgressPanel = new Gui.ProgressPanel();
@@ -1448,7 +1439,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.lblStatus = new System.Windows.Forms.Label();
 		this.lblUpgradeHint = new System.Windows.Forms.Label();
 		this.lblVersion = new System.Windows.Forms.Label();
-		this.lMessage = new System.Windows.Forms.Label();
 		this.nextFieldLabel = new System.Windows.Forms.Label();
 		this.nodeInfoLabel = new System.Windows.Forms.Label();
 		this.presetLabel = new System.Windows.Forms.Label();
@@ -1759,6 +1749,9 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.sourceModeComboBox.Items.Add(string.Empty);
 		// MainForm.21's driver source combo lists the added driver files after two fixed entries.
 		this.cbDriverSource.Items.AddRange(new object[] { string.Empty, string.Empty });
+		// StartBurn passes speed 0 for the speed combo's first entry, the one nothing else fills.
+		this.speedSelect.Items.Add(string.Empty);
+		this.speedSelect.SelectedIndex = 0;
 		this.payloadList.AllowDrop = true;
 		this.presetList.AllowDrop = true;
 		this.compRawPass.PasswordChar = this.compCryptPass.PasswordChar = '*';
@@ -1838,7 +1831,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		PlaceControls(this.tpProcess, new Control[] {
 			this.chkExtra, this.chkFormatOption, this.cmbBackups, this.cmbBootType, this.cmbFormat, this.cmbImage,
 			this.cmbInteg, this.cmbLevel, this.cmbMode, this.cmbPriority, this.cmbSourceSelect, this.cmbTargetSelect,
-			this.cmbVersion, this.grpExtras, this.optionsControl, this.sourceControl, this.targetControl, this.fileProgress,
+			this.cmbVersion, this.grpExtras, this.fileProgress,
 			this.lblBootType, this.lblBootUnavailable, this.lblCopyStatus, this.lblInfo, this.lblLevel,
 			this.lblNodeInfo, this.lblUpgradeHint, this.fileList, this.optionPanelBottom, this.optionPanelMiddle, this.optionPanelTop,
 			this.optionsPanel, this.propertyGrid, this.txtBuild,
@@ -2010,8 +2003,8 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		});
 		// processPage
 		PlaceControls(this.processPage, new Control[] {
-			this.btnAction, this.btnProcess, this.detailPanel, this.copyProgress, this.progressPanel, this.lastPath,
-			this.lblResult, this.lMessage, this.helpLink, this.statusPanel, this.txtOutput,
+			this.btnAction, this.detailPanel, this.copyProgress, this.progressPanel, this.lastPath,
+			this.lblResult, this.helpLink, this.statusPanel, this.txtOutput,
 		});
 		// optionsPage
 		PlaceControls(this.optionsPage, new Control[] {
@@ -2033,13 +2026,13 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.tvStruct.MouseMove += this.OnTreeMouseMove;
 		this.tvStruct.MouseEnter += this.FocusTree;
 		this.processPage.Leave += this.OnPanelClosed;
+		this.processPage.Enter += this.OnStartClicked;
 		this.processPage.Enter += this.OnPanelShown;
 		this.optionsPage.Leave += this.HideOptionPanels;
 		this.Load += this.HandleLoadClick;
 		this.Load += this.OnFormLoad;
 		this.Shown += this.RefreshAfterLoad;
 		this.Shown += delegate { this.ProcessCommandLine(); };
-		this.btnProcess.Click += this.OnStartClicked;
 		this.chkComponents.CheckedChanged += this.OnOptionsChanged;
 		this.chkSettings.CheckedChanged += this.OnOptionsChanged;
 		this.chkTweaks.CheckedChanged += this.OnOptionsChanged;

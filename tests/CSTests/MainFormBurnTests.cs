@@ -41,10 +41,14 @@ public class MainFormBurnTests
 		Set(form, "burnImageFilename", iso);
 		MCDBControl burner = (MCDBControl)MainFormHarness.Get(form, "mBurner");
 		burner.InsertDir(StringLookup.Get(-1445232955), dir, StringLookup.Get(-1445455101), true, false);
+		string[] labels = (string[])MainFormHarness.Get(typeof(MainForm), "textTable");
+		// as StartBurn leaves the burn button while the job runs
+		Button button = (Button)MainFormHarness.Get(form, "burnButton");
+		button.Text = labels[34];
+		button.Enabled = false;
 		AbsentSteps.Reached.Clear();
 		burner.GenerateSmartReferences();
 
-		string[] labels = (string[])MainFormHarness.Get(typeof(MainForm), "textTable");
 		string done = labels[368] + StringLookup.GetString(-1445439494) + iso;
 		Assert.StartsWith(done, Wait(form, done));
 		var ls = Process.Start(new ProcessStartInfo("xorriso", "-indev \"" + iso + "\" -find /") { RedirectStandardOutput = true, RedirectStandardError = true, UseShellExecute = false });
@@ -52,6 +56,7 @@ public class MainFormBurnTests
 		ls.WaitForExit();
 		Assert.True(listing.Contains("/" + StringLookup.Get(-1445232955) + "/" + StringLookup.Get(-1445455101)), listing);
 		Assert.False(AbsentSteps.Reached.Contains("ResetDeviceState"));
+		Assert.True(button.Enabled && button.Text == labels[33]);
 		form.Dispose();
 		File.Delete(iso);
 		Directory.Delete(dir, true);

@@ -74,7 +74,9 @@ public class MainFormRunTests
 			object bag = MainFormHarness.Get(form, "optionSettings");
 			System.ComponentModel.TypeDescriptor.GetProperties(bag)[table[857]].SetValue(bag, table[623]);
 			IntPtr handle = form.Handle; // the run's Invoke calls need it
-			MainFormHarness.Call(form, "OnStartClicked", form, EventArgs.Empty);
+			// entering the wizard's last page, the process page, starts the run
+			var wizard = C<Gui.Wizard>(form, "wizard");
+			wizard.GoToPage(wizard.ContentPanel.Controls.Count - 1);
 			var worker = (Thread)MainFormHarness.Get(form, "workerThread");
 			Assert.NotEqual(Thread.CurrentThread, worker);
 			for (int i = 0; i < 600 && worker.IsAlive; i++) { Application.DoEvents(); Thread.Sleep(50); }
@@ -104,6 +106,7 @@ public class MainFormRunTests
 			MainFormHarness.Call(form, "HandleLoadClick", form, EventArgs.Empty);
 			MainForm.aoj = dir;
 			C<CheckBox>(form, "firstSettingCheck").Checked = true;
+			typeof(MainForm).GetField("processing", Static).SetValue(null, true); // the run is over
 			// Next on the wizard's last page raises ExitRequested, which the designer joins to OnExitRequested
 			var wizard = C<Gui.Wizard>(form, "wizard");
 			wizard.GoToPage(wizard.ContentPanel.Controls.Count - 1);

@@ -60,6 +60,9 @@ namespace Gui
 
 		public void GoToPage(int n)
 		{
+			bool changed = n != page;
+			WizardPage left = changed && page < ContentPanel.Controls.Count ? ContentPanel.Controls[page] as WizardPage : null;
+			if (left != null) left.Raise(false);
 			previousPage = page;
 			page = n;
 			for (int i = 0; i < ContentPanel.Controls.Count; i++)
@@ -68,6 +71,7 @@ namespace Gui
 			titleLabel.Text = shown == null ? string.Empty : shown.Title;
 			descriptionLabel.Text = shown == null ? string.Empty : shown.Description;
 			UpdateButtons();
+			if (shown != null && changed) shown.Raise(true);
 		}
 		public void c(int n) {GoToPage(n);}
 

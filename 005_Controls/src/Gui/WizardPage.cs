@@ -1,3 +1,4 @@
+using System;
 using System.Windows.Forms;
 
 namespace Gui
@@ -14,5 +15,13 @@ namespace Gui
 
 		public void b(string title) {Title = title;}
 		public void c(string description) {Description = description;}
+
+		/// <summary>
+		/// A page's Enter and Leave mean that the wizard shows it and moves on from it, once per page
+		/// change; the focus moving in or out of the page raises neither.
+		/// </summary>
+		internal void Raise(bool shown) {if (shown) base.OnEnter(EventArgs.Empty); else base.OnLeave(EventArgs.Empty);}
+		protected override void OnEnter(EventArgs e) {}
+		protected override void OnLeave(EventArgs e) {}
 	}
 }
