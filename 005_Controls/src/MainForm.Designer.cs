@@ -816,7 +816,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 	private System.Windows.Forms.TextBox txtVolumeLabel;
 	private System.Windows.Forms.TextBox unattendPathTextBox;
 	private System.Windows.Forms.Timer elapsedTimer;
-	private System.Windows.Forms.Timer timerPing;
 	private System.Windows.Forms.ToolStripComboBox trayCombo;
 	private System.Windows.Forms.ToolStripMenuItem aboutDialogMenuItem;
 	private System.Windows.Forms.ToolStripMenuItem aboutMenuItem;
@@ -1662,7 +1661,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.txtVolumeLabel = new System.Windows.Forms.TextBox();
 		this.unattendPathTextBox = new System.Windows.Forms.TextBox();
 		this.elapsedTimer = new System.Windows.Forms.Timer(this.components);
-		this.timerPing = new System.Windows.Forms.Timer(this.components);
 		this.trayCombo = new System.Windows.Forms.ToolStripComboBox();
 		this.aboutDialogMenuItem = new System.Windows.Forms.ToolStripMenuItem();
 		this.aboutMenuItem = new System.Windows.Forms.ToolStripMenuItem();

@@ -120,14 +120,15 @@ public sealed partial class MainForm : Form
 	ref int mOutputMode => ref burnMethod;
 	ref string mISOFile => ref burnImageFilename;
 	// The burn page. RestoreControls (MainForm.15) ends a burn job: it gives btnProcess the
-	// method's button text (1578, 33, 1579) back and enables it, sets lMessage to
+	// method's button text (1578, 33, 1579) back and enables it, stops timerPing, sets lMessage to
 	// status 1542 and enables the three option groups; StartBurn and CancelBurn (MainForm.14) set
-	// the same button (text 34 while a job runs), statuses 1544/1547 and groups under these names.
+	// the same button (text 34 while a job runs), statuses 1544/1547, timer and groups under these names.
 	Button btnProcess => burnButton;
 	Label lMessage => statusLabel;
 	GroupBox sourceControl => burnOptionsGroup;
 	GroupBox optionsControl => imageOptionsGroup;
 	GroupBox targetControl => deviceOptionsGroup;
+	Timer timerPing => elapsedTimer;
 	// RestoreControls skips the unlock for mode 2, as CancelBurn does; and after an erase that StartBurn
 	// runs before a burn (eraseBeforeBurn), the erase's end goes on to the references and the burn.
 	ref int radioAction => ref burnMethod;

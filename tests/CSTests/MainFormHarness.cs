@@ -18,6 +18,9 @@ static class MainFormHarness
 	public static MainForm Create()
 	{
 		var form = (MainForm)FormatterServices.GetUninitializedObject(typeof(MainForm));
+		// Mono may move a young object while the reflected constructor below still writes through
+		// its old address; a collection first moves it to the heap that doesn't move.
+		GC.Collect();
 		typeof(Form).GetConstructor(Type.EmptyTypes).Invoke(form, null);
 		foreach (FieldInfo field in typeof(MainForm).GetFields(All & ~BindingFlags.Static | BindingFlags.DeclaredOnly))
 		{
