@@ -210,7 +210,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 	private System.Windows.Forms.ComboBox bdc;
 	private System.Windows.Forms.ComboBox bex;
 	private System.Windows.Forms.ComboBox bey;
-	private System.Windows.Forms.ComboBox bfb;
 	private System.Windows.Forms.ComboBox bfh;
 	private System.Windows.Forms.ComboBox bfl;
 	private System.Windows.Forms.ComboBox bfs;
@@ -238,7 +237,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 	private System.Windows.Forms.ComboBox cmbFormat;
 	private System.Windows.Forms.ComboBox cmbFwEv;
 	private System.Windows.Forms.ComboBox cmbHost;
-	private System.Windows.Forms.ComboBox cmbImage;
 	private System.Windows.Forms.ComboBox cmbInteg;
 	private System.Windows.Forms.ComboBox cmbIntegrateLevel;
 	private System.Windows.Forms.ComboBox cmbIsoArch;
@@ -1055,7 +1053,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.bdc = new System.Windows.Forms.ComboBox();
 		this.bex = new System.Windows.Forms.ComboBox();
 		this.bey = new System.Windows.Forms.ComboBox();
-		this.bfb = new System.Windows.Forms.ComboBox();
 		this.bfh = new System.Windows.Forms.ComboBox();
 		this.bfl = new System.Windows.Forms.ComboBox();
 		this.bfs = new System.Windows.Forms.ComboBox();
@@ -1083,7 +1080,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.cmbFormat = new System.Windows.Forms.ComboBox();
 		this.cmbFwEv = new System.Windows.Forms.ComboBox();
 		this.cmbHost = new System.Windows.Forms.ComboBox();
-		this.cmbImage = new System.Windows.Forms.ComboBox();
 		this.cmbInteg = new System.Windows.Forms.ComboBox();
 		this.cmbIntegrateLevel = new System.Windows.Forms.ComboBox();
 		this.cmbIsoArch = new System.Windows.Forms.ComboBox();
@@ -1827,7 +1823,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		});
 		// tpProcess
 		PlaceControls(this.tpProcess, new Control[] {
-			this.chkExtra, this.chkFormatOption, this.cmbBackups, this.cmbBootType, this.cmbFormat, this.cmbImage,
+			this.chkExtra, this.chkFormatOption, this.cmbBackups, this.cmbBootType, this.cmbFormat, 
 			this.cmbInteg, this.cmbLevel, this.cmbMode, this.cmbPriority, this.cmbSourceSelect, this.cmbTargetSelect,
 			this.cmbVersion, this.grpExtras, this.fileProgress,
 			this.lblBootType, this.lblBootUnavailable, this.lblCopyStatus, this.lblInfo, this.lblLevel,
@@ -1939,7 +1935,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 			this.bby, this.bew, this.bim, this.biv, this.atc, this.ate,
 			this.atg, this.awb, this.awo, this.awq, this.aws, this.axa,
 			this.axn, this.bca, this.bcf, this.bex, this.bey,
-			this.bfb, this.bfh, this.bfl, this.bfs, this.bfu, this.bfv,
+			this.bfh, this.bfl, this.bfs, this.bfu, this.bfv,
 			this.bii, this.axy, this.axs, this.bbk, this.axf,
 			this.axg, this.bbq, this.bcd, this.bdv, this.biu, this.asv,
 			this.asx, this.asz, this.avv, this.axh, this.axi, this.axj,

@@ -96,7 +96,7 @@ public sealed partial class MainForm : Form
 		integMode = string.Empty, alternateSource = string.Empty, alternateTarget = string.Empty,
 		defaultSource = string.Empty, defaultTarget = string.Empty, preferredComboValue = string.Empty,
 		defaultComboValue = string.Empty, fallbackComboValue = string.Empty, originalBuild = string.Empty,
-		NoneVersion = string.Empty, specialNodeText = string.Empty, productDescription = string.Empty,
+		specialNodeText = string.Empty, productDescription = string.Empty,
 		osDescription = string.Empty, secondaryEntry = string.Empty, primaryEntry = string.Empty,
 		hotFixW7 = string.Empty, vServicePack = string.Empty, scriptSetting = string.Empty,
 		userOptionSetting = string.Empty, userListSetting = string.Empty, scriptValue = string.Empty,
@@ -150,8 +150,12 @@ public sealed partial class MainForm : Form
 	static string[] entryLines, itemSnapshot;
 	static System.Collections.Specialized.StringDictionary backupFiles = new StringDictionary();
 
-	// Versions of the loaded source and target; set when a source is read.
-	Version sourceVersion;
+	// The "no version" text: GetFileVersions (MainForm.9:831-835) sets a file's version from
+	// GetFileVersion, which gives new Version(defaultVersion) for a file without one (MainForm.cs:202-214),
+	// and its product version from new Version(NoneVersion); DecideFileCopy then takes "both NoneVersion"
+	// as a file without versions.
+	static string NoneVersion => defaultVersion;
+	// The version of the loaded source and target; set when a source is read.
 	static Version targetBuild;
 	internal static Version currentVersion;
 	static Version systemVersion = Environment.OSVersion.Version;

@@ -119,6 +119,12 @@ public sealed partial class MainForm : Form
 	// mode 2 writes the image file, which both delete when the job fails.
 	ref int mOutputMode => ref burnMethod;
 	ref string mISOFile => ref burnImageFilename;
+	// The image combo: two fixed entries, then textTable[1435] at index 2 when RefreshUi adds it
+	// (MainForm.15:658-670), then the added files. MainForm.21 selects, reads and removes entries of
+	// cbDriverSource, and MainForm.15 (cmbImage) and MainForm.12 (bfb) read the pick, with the same
+	// offset of 2 or 3.
+	ComboBox cmbImage => cbDriverSource;
+	ComboBox bfb => cbDriverSource;
 	// The burn page. RestoreControls (MainForm.15) ends a burn job: it gives btnProcess the
 	// method's button text (1578, 33, 1579) back and enables it, stops timerPing, sets lMessage to
 	// status 1542 and enables the three option groups; StartBurn and CancelBurn (MainForm.14) set

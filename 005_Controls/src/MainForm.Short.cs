@@ -20,6 +20,9 @@ public sealed partial class MainForm : Form
 	// The version of the loaded source: MainForm.13:890 packs the folder key -1445424115 under the
 	// source when apb >= apd, where MainForm.19:635 allows it when targetBuild >= buildLevel2.
 	static Version apb => targetBuild;
+	// MainForm.10 splits sources into below / between / above versionBoundary1 and 2 (knownVersion1
+	// and 7) by sourceVersion, as MainForm.11:666 splits them by apb against apc and api, the same two.
+	Version sourceVersion => targetBuild;
 	// The nine short names between apb and apl (apc..apk) are the nine knownVersions, in order.
 	static Version apc => knownVersion1;
 	static Version apd => knownVersion2;
@@ -165,11 +168,22 @@ public sealed partial class MainForm : Form
 	static EntryListViewItem aqw;
 	static FileEntry aqc;
 	static string anj = string.Empty, ank = string.Empty, aqt = string.Empty, anb = string.Empty,
-		anq = string.Empty, anr = string.Empty, aop = string.Empty, aos = string.Empty, aou = string.Empty,
+		anq = string.Empty, aop = string.Empty, aos = string.Empty, aou = string.Empty,
 		apa = string.Empty, aqu = string.Empty;
 	static bool aha, ahk, ahx, ahy, agi, agj, agr, agv, aqx, ahg, aht, agz, ahz, aho, ahm, ahc, apn, ahs,
-		ahn, ahl, ahh, ahf, ahe, ahd, ahb, agy, agx, agw, agt, agq, agm;
-	static int afv, aqv, afr, afz, aqb;
+		ahn, ahl, ahh, ahf, ahe, ahd, ahb, agy, agx, agw, agt, agq;
+	static int afv, aqv, afz;
+	// The file list as OnStartClicked (MainForm.15:388-393) copies it for the worker: RunUpdate
+	// (MainForm.13:49) tests agm && afr > 0 and counts one step per afm entry, the list's items.
+	static bool agm => fileListEnabled;
+	int afr => fileListCount;
+	// WriteSettingsFile (MainForm.12:41-47) matches aqb against a file entry's index when the image
+	// combo's SelectedIndex > 1; OnStartClicked (MainForm.15:369-374) keeps that pick, less the
+	// combo's two or three leading entries (amz[1435] at index 2, as aqx tests), as selectedImageIndex.
+	static int aqb => selectedImageIndex;
+	// MainForm.11:396 tests a queued file's FileDescription.Trim().StartsWith(anr) or its path's
+	// suffix -1445430290, the test ApplyOptions (MainForm.6:31) makes with productDescription.
+	static string anr => productDescription;
 	static double aga, agb, apv, apw;
 	static string[] aeq = new string[0];
 	static System.Collections.Specialized.StringCollection ait = new System.Collections.Specialized.StringCollection(),

@@ -73,6 +73,10 @@ public class MainFormRunTests
 			string[] table = (string[])MainFormHarness.Get(typeof(MainForm), "textTable");
 			object bag = MainFormHarness.Get(form, "optionSettings");
 			System.ComponentModel.TypeDescriptor.GetProperties(bag)[table[857]].SetValue(bag, table[623]);
+			// one file in the (enabled) file list and its box ticked: the run takes the file list's branch
+			C<ListView>(form, "fileList").Items.Add((ListViewItem)Activator.CreateInstance(typeof(MainForm).Assembly.GetType("FileEntry"), "f", dir + "f"));
+			C<CheckBox>(form, "aui").Checked = true;
+			AbsentSteps.Reached.Clear();
 			IntPtr handle = form.Handle; // the run's Invoke calls need it
 			// entering the wizard's last page, the process page, starts the run
 			var wizard = C<Gui.Wizard>(form, "wizard");
@@ -88,6 +92,7 @@ public class MainFormRunTests
 			Assert.StartsWith(table[113], C<Control>(form, "lMessage").Text);
 			Assert.False(C<Gui.Wizard>(form, "wizard").Busy);
 			Assert.False(C<Control>(form, "progressPanel").Enabled);
+			Assert.True(AbsentSteps.Reached.Contains("bkc"));
 		}
 		finally { Environment.CurrentDirectory = cwd; form.Dispose(); }
 		Directory.Delete(dir, true);
