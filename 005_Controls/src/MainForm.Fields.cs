@@ -155,7 +155,8 @@ public sealed partial class MainForm : Form
 	// and its product version from new Version(NoneVersion); DecideFileCopy then takes "both NoneVersion"
 	// as a file without versions.
 	static string NoneVersion => defaultVersion;
-	// The version of the loaded source and target; set when a source is read.
+	// The version of the loaded source and target: the slices gate on it, but none reads it from a
+	// source (README, "005 steps in no file"), so it stays null.
 	static Version targetBuild;
 	internal static Version currentVersion;
 	static Version systemVersion = Environment.OSVersion.Version;
