@@ -82,8 +82,8 @@ public sealed partial class MainForm : Form
 
 	// Paths and texts; empty until a slice sets them.
 	static string sourcesDir = string.Empty, workingPath = string.Empty,
-		targetPath = string.Empty, destination = string.Empty,
-		tRoot = string.Empty, nLiteBin = string.Empty, dataDir = string.Empty,
+		destination = string.Empty,
+		nLiteBin = string.Empty, dataDir = string.Empty,
 		cabOutputDir = string.Empty, app = string.Empty, temp1 = string.Empty,
 		titlePrefix = string.Empty, programTitle = string.Empty,
 		detailText = string.Empty, discModeValue = string.Empty, strPackageFolder = string.Empty,

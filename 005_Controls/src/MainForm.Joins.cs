@@ -52,6 +52,11 @@ public sealed partial class MainForm : Form
 	static ref string presetPrefix => ref dataFolderPrefix;
 	ref string presetFolder => ref dataFolderPrefix;
 	static ref string presetsDirectory => ref dataFolder;
+	// The run's own preset, textTable[450]: OnStartClicked (MainForm.15) moves aside targetPath + that
+	// name + each suffix SaveSession writes after presetPrefix + name, then saves it (PrepareTarget);
+	// MainForm.6 copies it from tRoot + the same names, "tRoot must already end with" a separator.
+	static ref string targetPath => ref dataFolderPrefix;
+	static ref string tRoot => ref dataFolderPrefix;
 	// The preset list: MainForm.18 fills presetsList from that scan, and its Delete/Ctrl+A keys
 	// (MainForm.20) and the load, export and delete handlers (MainForm.19) act on presetList.
 	ListView presetsList => presetList;

@@ -246,6 +246,10 @@ public sealed partial class MainForm : Form
 
 	// The preset menu and list name SaveSession and ApplyProfile so.
 	void SavePreset(string name) { SaveSession(name); }
+	// OnStartClicked (MainForm.15) first moves aside the files named textTable[450] + each of the
+	// two suffixes SaveSession writes after a preset's name, then calls PrepareTarget(textTable[450]);
+	// MainForm.6 copies those two files of the presets folder (tRoot) into the result.
+	void PrepareTarget(string name) { SaveSession(name); }
 	void ApplyPreset(string name, int loadObject) { ApplyProfile(name, loadObject, false); }
 	void LoadPreset(string name, int loadObject) { ApplyProfile(name, loadObject, false); }
 	void LoadPreset(string name, int loadObject, bool builtin) { ApplyProfile(name, loadObject, builtin); }

@@ -46,7 +46,6 @@ public sealed partial class MainForm
 	internal static void ApplyRegistryEntry(string entry) { AbsentSteps.Reached.Add("ApplyRegistryEntry"); }
 	void AddFolderToSortList(string folder, bool flag1, bool flag2) { AbsentSteps.Reached.Add("AddFolderToSortList"); }
 	void ResetDeviceState() { AbsentSteps.Reached.Add("ResetDeviceState"); }
-	void PrepareTarget(string target) { AbsentSteps.Reached.Add("PrepareTarget"); }
 	void UpdateFeatureFlags() { AbsentSteps.Reached.Add("UpdateFeatureFlags"); }
 	void RunSearch(bool flag) { AbsentSteps.Reached.Add("RunSearch"); }
 	void RefreshSection() { AbsentSteps.Reached.Add("RefreshSection"); }

@@ -77,6 +77,8 @@ public class MainFormRunTests
 			C<ListView>(form, "fileList").Items.Add((ListViewItem)Activator.CreateInstance(typeof(MainForm).Assembly.GetType("FileEntry"), "f", dir + "f"));
 			C<CheckBox>(form, "aui").Checked = true;
 			AbsentSteps.Reached.Clear();
+			string preset = (string)MainFormHarness.Get(typeof(MainForm), "dataFolderPrefix") + table[450], main = preset + StringLookup.Get(-1445447072);
+			File.Delete(main); File.Delete(preset += StringLookup.Get(-1445433574));
 			IntPtr handle = form.Handle; // the run's Invoke calls need it
 			// entering the wizard's last page, the process page, starts the run
 			var wizard = C<Gui.Wizard>(form, "wizard");
@@ -93,6 +95,9 @@ public class MainFormRunTests
 			Assert.False(C<Gui.Wizard>(form, "wizard").Busy);
 			Assert.False(C<Control>(form, "progressPanel").Enabled);
 			Assert.True(AbsentSteps.Reached.Contains("bkc"));
+			// the start saved the session as the run's own preset (PrepareTarget = SaveSession)
+			Assert.True(File.Exists(preset) && File.Exists(main));
+			File.Delete(main); File.Delete(preset);
 		}
 		finally { Environment.CurrentDirectory = cwd; form.Dispose(); }
 		Directory.Delete(dir, true);
