@@ -1714,7 +1714,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 			this.azd, this.componentTree, this.featureTree, this.trTask,
 			this.tvDrivers, this.codecListBox, this.lbDriverComponent, this.lbDriverFilter, this.lbDriverListFilterType,
 			this.lbLanguages, this.lbolDriverListFilteringMethod, this.lbOsWinVer, this.addonListView, this.asm, this.atransinst,
-			this.atw, this.axs, this.ayv, this.bbk, this.bbl, 
+			this.atw, this.axs, this.ayv, this.bbk, this.bbl,
 			this.bhe, this.chkTreeGeneralTweak, this.compList, this.driverResultList, this.entryList, this.featureListView,
 			this.fileList, this.groupList, this.hotfixListView, this.imageListView, this.integrationAddonsList, this.itemsListView,
 			this.lAddonsListview, this.lbDriverList, this.lCustomizationsListview, this.lstFiles, this.lvDrivers, this.lvEntries,
@@ -1823,7 +1823,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		});
 		// tpProcess
 		PlaceControls(this.tpProcess, new Control[] {
-			this.chkExtra, this.chkFormatOption, this.cmbBackups, this.cmbBootType, this.cmbFormat, 
+			this.chkExtra, this.chkFormatOption, this.cmbBackups, this.cmbBootType, this.cmbFormat,
 			this.cmbInteg, this.cmbLevel, this.cmbMode, this.cmbPriority, this.cmbSourceSelect, this.cmbTargetSelect,
 			this.cmbVersion, this.grpExtras, this.fileProgress,
 			this.lblBootType, this.lblBootUnavailable, this.lblCopyStatus, this.lblInfo, this.lblLevel,
@@ -1895,7 +1895,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 			this.nativeCheckBox5, this.nativeCheckBox6, this.nativeCheckBox7, this.nativeCheckBox8, this.nativeCheckBox9, this.unattendCheckBox1,
 			this.unattendCheckBox10, this.unattendCheckBox11, this.unattendCheckBox2, this.unattendCheckBox3, this.unattendCheckBox4, this.unattendCheckBox5,
 			this.unattendCheckBox6, this.unattendCheckBox7, this.unattendCheckBox8, this.unattendCheckBox9, this.autologonComboBox1, this.autologonComboBox2,
-			this.autologonUserComboBox, this.optionComboBox1, this.optionComboBox2, this.optionComboBox3, this.optionComboBox4, 
+			this.autologonUserComboBox, this.optionComboBox1, this.optionComboBox2, this.optionComboBox3, this.optionComboBox4,
 			this.sourceModeComboBox, this.unattendComboBox1, this.unattendComboBox10, this.unattendComboBox11, this.unattendComboBox12, this.unattendComboBox13,
 			this.unattendComboBox14, this.unattendComboBox15, this.unattendComboBox16, this.unattendComboBox17, this.unattendComboBox2, this.unattendComboBox3,
 			this.unattendComboBox4, this.unattendComboBox5, this.unattendComboBox6, this.unattendComboBox7, this.unattendComboBox8, this.unattendComboBox9,

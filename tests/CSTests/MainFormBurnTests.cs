@@ -13,8 +13,7 @@ public class MainFormBurnTests
 {
 	static MainForm Form(int method)
 	{
-		MainForm form = MainFormHarness.Create();
-		MainFormHarness.Call(form, "HandleLoadClick", form, EventArgs.Empty);
+		MainForm form = MainFormHarness.Loaded();
 		Set(form, "burnMethod", method);
 		return form;
 	}

@@ -7,7 +7,7 @@ using System.Windows.Forms;
 
 // MainForm's constructor runs the start check first, and nobody can pass it. The jobs are tried
 // behind it: the form is made without its constructor, its own fields get empty values (arrays a slot per string-table entry), then
-// InitializeComponent and the load sequence run as the program's Load event runs them.
+// InitializeComponent; Loaded() runs the load sequence as the program's Load event runs it.
 static class MainFormHarness
 {
 	const BindingFlags All = BindingFlags.Instance | BindingFlags.Static | BindingFlags.Public | BindingFlags.NonPublic;
@@ -31,6 +31,14 @@ static class MainFormHarness
 				field.SetValue(form, Activator.CreateInstance(field.FieldType));
 		}
 		Call(form, "InitializeComponent");
+		return form;
+	}
+
+	// The form as the program's Load event leaves it: the string table read and pushed onto the controls.
+	public static MainForm Loaded()
+	{
+		MainForm form = Create();
+		Call(form, "HandleLoadClick", form, EventArgs.Empty);
 		return form;
 	}
 

@@ -20,8 +20,7 @@ public class MainFormIntegrateTests
 	[Fact]
 	public void InstallPackageReadsTheInfEntriesAndExpandsThePackageFileIntoTheWorkingFolder()
 	{
-		MainForm form = MainFormHarness.Create();
-		MainFormHarness.Call(form, "HandleLoadClick", form, EventArgs.Empty);
+		MainForm form = MainFormHarness.Loaded();
 		// The run invokes onto the shown form's thread, so the form needs its window.
 		Assert.NotEqual(IntPtr.Zero, form.Handle);
 		string root = Path.Combine(Path.GetTempPath(), "integ-" + Path.GetRandomFileName());
@@ -70,8 +69,7 @@ public class MainFormIntegrateTests
 	[Fact]
 	public void AddedDriverIsOfferedAsSourceAndShowsItsComponentsAndFilters()
 	{
-		MainForm form = MainFormHarness.Create();
-		MainFormHarness.Call(form, "HandleLoadClick", form, EventArgs.Empty);
+		MainForm form = MainFormHarness.Loaded();
 		string root = Path.Combine(Path.GetTempPath(), "drv-" + Path.GetRandomFileName());
 		Directory.CreateDirectory(root);
 		// A driver file whose string table names it (5000), its components (1000...) and filters (4000...).

@@ -7,17 +7,10 @@ using Xunit;
 
 public class MainFormOptionsTests
 {
-	static MainForm Start()
-	{
-		MainForm form = MainFormHarness.Create();
-		MainFormHarness.Call(form, "HandleLoadClick", form, EventArgs.Empty);
-		return form;
-	}
-
 	[Fact]
 	public void GridEditReachesTheSettingTheRunReadsAndReloadRestoresTheDefault()
 	{
-		MainForm form = Start();
+		MainForm form = MainFormHarness.Loaded();
 		string[] texts = (string[])MainFormHarness.Get(typeof(MainForm), "textTable");
 		MainFormHarness.Call(form, "ShowSelectedObjectProperties", form, EventArgs.Empty);
 		object bag = ((PropertyGrid)MainFormHarness.Get(form, "optionsGrid")).SelectedObject;
@@ -38,7 +31,7 @@ public class MainFormOptionsTests
 		string path = Path.GetTempFileName();
 		file.SetValue(null, path);
 		FieldInfo option = typeof(MainForm).GetField("optionThirteen", BindingFlags.Static | BindingFlags.NonPublic);
-		MainForm form = Start();
+		MainForm form = MainFormHarness.Loaded();
 		try
 		{
 			// As the dialog's OK stores a ticked, enabled box (MainForm.18:957).

@@ -16,9 +16,7 @@ public class MainFormPresetTests
 	{
 		Set("dataFolder", Directory.CreateDirectory(folder).FullName);
 		Set("dataFolderPrefix", folder + Path.DirectorySeparatorChar);
-		MainForm form = MainFormHarness.Create();
-		MainFormHarness.Call(form, "HandleLoadClick", form, EventArgs.Empty);
-		return form;
+		return MainFormHarness.Loaded();
 	}
 
 	[Fact]

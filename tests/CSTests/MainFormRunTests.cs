@@ -17,8 +17,7 @@ public class MainFormRunTests
 		Directory.CreateDirectory(dir);
 		MainForm.aoj = MainForm.anw = dir;
 		Environment.CurrentDirectory = dir;
-		MainForm form = MainFormHarness.Create();
-		MainFormHarness.Call(form, "HandleLoadClick", form, EventArgs.Empty);
+		MainForm form = MainFormHarness.Loaded();
 		typeof(MainForm).GetField("targetBuild", Static).SetValue(null, new Version(5, 1, 2600));
 		return form;
 	}
@@ -74,7 +73,7 @@ public class MainFormRunTests
 			object bag = MainFormHarness.Get(form, "optionSettings");
 			System.ComponentModel.TypeDescriptor.GetProperties(bag)[table[857]].SetValue(bag, table[623]);
 			// one file in the (enabled) file list and its box ticked: the run takes the file list's branch
-			C<ListView>(form, "fileList").Items.Add((ListViewItem)Activator.CreateInstance(typeof(MainForm).Assembly.GetType("FileEntry"), "f", dir + "f"));
+			C<ListView>(form, "fileList").Items.Add(new FileEntry("f", dir + "f"));
 			C<CheckBox>(form, "aui").Checked = true;
 			AbsentSteps.Reached.Clear();
 			string preset = (string)MainFormHarness.Get(typeof(MainForm), "dataFolderPrefix") + table[450], main = preset + StringLookup.Get(-1445447072);

@@ -10,8 +10,7 @@ public class MainFormSourceTests
 	{
 		string folder = Path.Combine(Path.GetTempPath(), "src-" + Path.GetRandomFileName());
 		Directory.CreateDirectory(folder);
-		MainForm form = MainFormHarness.Create();
-		MainFormHarness.Call(form, "HandleLoadClick", form, EventArgs.Empty);
+		MainForm form = MainFormHarness.Loaded();
 		// As Program.Main keeps them: the source switch with the folder, no other switch (no box).
 		MainForm.KeepCommandLine(new[] { "[" + StringLookup.Get(-1445246196) + "]" + folder });
 		try

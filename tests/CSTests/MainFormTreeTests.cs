@@ -14,8 +14,7 @@ public class MainFormTreeTests
 		// The marker file HasFile looks for before LoadCatalog offers the component (MainForm.3:983).
 		File.WriteAllText(folder + StringLookup.Get(-1445439731) + StringLookup.Get(-1445314209), string.Empty);
 		MainForm.sourcePath = folder;
-		MainForm form = MainFormHarness.Create();
-		MainFormHarness.Call(form, "HandleLoadClick", form, EventArgs.Empty);
+		MainForm form = MainFormHarness.Loaded();
 
 		MainFormHarness.Call(form, "LoadCatalog");
 
