@@ -687,8 +687,8 @@ public sealed partial class MainForm : Form {
                         }
                         RemoveBlankLines(ref infLines);
                         diskNames.Clear();
-                        // The section is set only around these four AddFileEntry calls and then
-                        // reset to empty. Later entries therefore do not inherit it.
+                        // The status line shows languageStrings[1591] only while these four
+                        // sections are added, and is cleared after them.
                         SetCurrentSection(languageStrings[1591]);
                         foreach (string entry in GetFilteredSectionLines(ref infLines, StringLookup.Get(-1445422023), StringLookup.Get(-1445422050))) { AddFileEntry(entry, 4); }
                         foreach (string entry in GetFilteredSectionLines(ref infLines, StringLookup.Get(-1445422080), string.Empty)) { AddFileEntry(entry, 4); }

@@ -98,8 +98,7 @@ public sealed partial class MainForm : Form
 		defaultComboValue = string.Empty, fallbackComboValue = string.Empty, originalBuild = string.Empty,
 		specialNodeText = string.Empty, productDescription = string.Empty,
 		osDescription = string.Empty, secondaryEntry = string.Empty, primaryEntry = string.Empty,
-		hotFixW7 = string.Empty, vServicePack = string.Empty, scriptSetting = string.Empty,
-		userOptionSetting = string.Empty, userListSetting = string.Empty, scriptValue = string.Empty,
+		hotFixW7 = string.Empty, vServicePack = string.Empty, scriptValue = string.Empty,
 		mStatusPrefix = string.Empty, sourceLabel = string.Empty, nBase = string.Empty, dir = string.Empty,
 		defaultFolderName = string.Empty;
 	string appTitle = string.Empty, defaultLocale = string.Empty,

@@ -166,6 +166,46 @@ public sealed partial class MainForm : Form
 	// HasMatchingFile (MainForm.18) is called HasFile in MainForm.3 and bxn in the short-named slices.
 	bool HasFile(string a) { return HasMatchingFile(a); }
 	internal static bool bxn(string a) { return HasMatchingFile(a); }
+
+	// The three callers of BuildFileList2 each follow it with a loop handing one path and a flag
+	// to an add step: OnAddFilesClick (MainForm.18) to AddFileToList, OnFileDrop (payloadList's
+	// drop, MainForm.20) to AddDroppedPath with the same true, and ApplyProfile's add-on section
+	// (MainForm.5) to AddAddon with false. The snapshot is only of use to the step that checks new
+	// paths against it, so the three are one step.
+	void AddDroppedPath(string path, bool flag) { AddFileToList(path, flag); }
+	void AddAddon(string name, bool flag) { AddFileToList(name, flag); }
+
+	// LoadNewTweakDefaults (MainForm.4:523-527) takes each default from the settings list that the
+	// run later writes the same option back to, under the same key:
+	// key -1445434063 with apl's [56] into aie's line (MainForm.13:674-681),
+	// key -1445434077 with AppResources' [68] into aik's line (MainForm.8:71-73; ail's too, at :111,
+	// when its file is there), key -1445434106 with apl's [1022] into aip (MainForm.7:775-780);
+	// apl, AppResources and Nt are all optionsBag.
+	static ref StringCollection userListSetting => ref aie;
+	static ref StringCollection userOptionSetting => ref aik;
+	static ref StringCollection scriptSetting => ref aip;
+
+	// MainForm.9:686-691 put a line into a section of the file lists, with the section keys
+	// -1445417558 and -1445417535 that MainForm.13:137-138 pass to biz (= AddSectionEntry) for aif
+	// and aie, and at the same point: right after a new file was put into the source
+	// (ApplyPendingFile, MainForm.9:681; bxy, MainForm.13:135).
+	static void MergeSection(string line, ref StringCollection list, string section) { AddSectionEntry(line, ref list, section); }
+
+	// DeleteMatchingFiles (MainForm.2:399) asks the packed partner (name less its last character,
+	// or whole name, + suffix -1445446493) which file it holds, as ApplyPendingFile
+	// (MainForm.9:152-172) builds the same packed name and compares GetCabinetFileName of it.
+	static string GetReferencedFileName(string file) { return GetCabinetFileName(file); }
+
+	// ExtractAndIntegrate's two package branches (MainForm.10:745-840) follow component texts[187]
+	// (its name in the progress text), whose action is ClearSystemLogs (MainForm.3:570,
+	// ConfigUtil.2:402), and blank the setup lines of keys -1445309183 and -1445309015, which
+	// ClearSystemLogs removes as entry groups; the key both branches pass here, -1445309201, is one
+	// more group ClearSystemLogs hands to RemoveEntryGroup beside those.
+	void ReportStatus(string section) { ConfigUtil.RemoveEntryGroup(section); }
+	// A string-table text before a step and string.Empty after it (MainForm.10:692-697): the status
+	// line, as byx(amz[867]) ... byx(String.Empty) around RunTool (MainForm.11:119-121) and
+	// SetStatusText(elems[867]) ... SetStatusText(string.Empty) (MainForm.14:523, 590).
+	void SetCurrentSection(string text) { SetStatusText(text); }
 }
 
 namespace App.Controls

@@ -1,5 +1,4 @@
 using System.Collections.Specialized;
-using System.IO;
 
 // STAND-IN for the steps of MainForm and ConfigUtil that the slices call but that no file of the
 // first commit holds, and whose work neither their callers nor any other slice shows (README, "005
@@ -30,19 +29,12 @@ public sealed partial class MainForm
 	static bool ShouldSkipPackage(ref string package) { AbsentSteps.Reached.Add("ShouldSkipPackage"); return false; }
 	static bool IsFileSkipped(string file) { AbsentSteps.Reached.Add("IsFileSkipped"); return false; }
 	bool ConfirmProceed() { AbsentSteps.Reached.Add("ConfirmProceed"); return true; }
-	static string GetReferencedFileName(string file) { AbsentSteps.Reached.Add("GetReferencedFileName"); return string.Empty; }
-	static string ReadSetting(ref string setting, string key) { AbsentSteps.Reached.Add("ReadSetting"); return string.Empty; }
-	static string ReadPathSetting(ref string setting, string key) { AbsentSteps.Reached.Add("ReadPathSetting"); return string.Empty; }
 	void LoadPathSetting(ref string setting) { AbsentSteps.Reached.Add("LoadPathSetting"); }
-	bool CopyPackageFiles(string package, DirectoryInfo source, string target) { AbsentSteps.Reached.Add("CopyPackageFiles"); return false; }
 	static void MergeEntries(string file, ref StringCollection list) { AbsentSteps.Reached.Add("MergeEntries"); }
-	static void MergeSection(string file, ref StringCollection list, string section) { AbsentSteps.Reached.Add("MergeSection"); }
 	static void MarkComponent(string name, bool flag) { AbsentSteps.Reached.Add("MarkComponent"); }
 	void PrepareAlternateFolder(string folder) { AbsentSteps.Reached.Add("PrepareAlternateFolder"); }
 	void IntegrateFolder(string folder) { AbsentSteps.Reached.Add("IntegrateFolder"); }
-	void ReportStatus(string text) { AbsentSteps.Reached.Add("ReportStatus"); }
 	static void ResetFileState(string file, bool flag) { AbsentSteps.Reached.Add("ResetFileState"); }
-	static void SetCurrentSection(string section) { AbsentSteps.Reached.Add("SetCurrentSection"); }
 	internal static void ApplyRegistryEntry(string entry) { AbsentSteps.Reached.Add("ApplyRegistryEntry"); }
 	void AddFolderToSortList(string folder, bool flag1, bool flag2) { AbsentSteps.Reached.Add("AddFolderToSortList"); }
 	void ResetDeviceState() { AbsentSteps.Reached.Add("ResetDeviceState"); }
@@ -50,11 +42,7 @@ public sealed partial class MainForm
 	void RunSearch(bool flag) { AbsentSteps.Reached.Add("RunSearch"); }
 	void RefreshSection() { AbsentSteps.Reached.Add("RefreshSection"); }
 	void ImportPackage(string package) { AbsentSteps.Reached.Add("ImportPackage"); }
-	void AddPackage(string package, bool flag, string text) { AbsentSteps.Reached.Add("AddPackage"); }
-	void AddDroppedPath(string path, bool flag) { AbsentSteps.Reached.Add("AddDroppedPath"); }
-	void AddFileToList(string file, bool flag) { AbsentSteps.Reached.Add("AddFileToList"); }
 	void AddHotfix(string name, bool flag, string text) { AbsentSteps.Reached.Add("AddHotfix"); }
-	void AddAddon(string name, bool flag) { AbsentSteps.Reached.Add("AddAddon"); }
 	void UpdateAutologonState() { AbsentSteps.Reached.Add("UpdateAutologonState"); }
 	void ApplyAutologonMode() { AbsentSteps.Reached.Add("ApplyAutologonMode"); }
 	void UpdateSourceButtons() { AbsentSteps.Reached.Add("UpdateSourceButtons"); }

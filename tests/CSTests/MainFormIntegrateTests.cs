@@ -34,6 +34,9 @@ public class MainFormIntegrateTests
 		File.WriteAllText(source + StringLookup.Get(-1445439731) + inf, "");
 		File.WriteAllText(source + StringLookup.Get(-1445439731) + payload, "");
 		string package = MakePackage(root, inf, payload);
+		// After the copy the run stages the files of this package folder (MainForm.10:875), which
+		// it lists without testing that it is there.
+		File.AppendAllText(package, "mkdir -p \"$d/" + StringLookup.Get(-1445413829).Replace('\\', '/') + "\"\n");
 		string temp = Path.Combine(root, "t") + Path.DirectorySeparatorChar;
 
 		bool done = (bool)MainFormHarness.Call(form, "InstallPackage", new[] { "KB1", package }, 0, temp, true);
@@ -43,9 +46,8 @@ public class MainFormIntegrateTests
 		Assert.False(Directory.Exists(temp));
 		Assert.Equal(1, ((Gui.ProgressPanel)MainFormHarness.Get(form, "progressPanel")).GetProgress());
 		Assert.True(((ListBox)MainFormHarness.Get(form, "aun")).Items.Contains("KB1"));
-		// The copy into the source is a step no file holds (AbsentSteps): it reports failure.
-		Assert.False(done);
-		Assert.True(AbsentSteps.Reached.Contains("CopyPackageFiles"));
+		// The copy into the source (CopyPackageFiles) went through.
+		Assert.True(done);
 		MainForm.sourcePath = MainForm.workingFolder = string.Empty;
 		form.Dispose();
 		Directory.Delete(root, true);
