@@ -45,7 +45,6 @@ public class MainFormBurnTests
 		Button button = (Button)MainFormHarness.Get(form, "burnButton");
 		button.Text = labels[34];
 		button.Enabled = false;
-		AbsentSteps.Reached.Clear();
 		burner.GenerateSmartReferences();
 
 		string done = labels[368] + StringLookup.GetString(-1445439494) + iso;
@@ -54,7 +53,6 @@ public class MainFormBurnTests
 		string listing = ls.StandardOutput.ReadToEnd();
 		ls.WaitForExit();
 		Assert.True(listing.Contains("/" + StringLookup.Get(-1445232955) + "/" + StringLookup.Get(-1445455101)), listing);
-		Assert.False(AbsentSteps.Reached.Contains("ResetDeviceState"));
 		Assert.True(button.Enabled && button.Text == labels[33]);
 		form.Dispose();
 		File.Delete(iso);

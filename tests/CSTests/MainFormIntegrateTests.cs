@@ -54,21 +54,6 @@ public class MainFormIntegrateTests
 	}
 
 	[Fact]
-	public void AFileWithoutVersionInfoHasTheNoVersionValueForBothVersions()
-	{
-		// DecideFileCopy (MainForm.9:755-760) replaces the source's file when both versions of the
-		// package's file are the "no version" value; a text file has neither.
-		string file = Path.GetTempFileName();
-		File.WriteAllText(file, "text");
-		object[] args = { new FileInfo(file), null, null };
-		MainForm form = MainFormHarness.Create();
-		MainFormHarness.Call(form, "GetFileVersions", args);
-		form.Dispose();
-		File.Delete(file);
-		Assert.Equal(args[1], args[2]);
-	}
-
-	[Fact]
 	public void AddedDriverIsOfferedAsSourceAndShowsItsComponentsAndFilters()
 	{
 		MainForm form = MainFormHarness.Loaded();

@@ -1,4 +1,5 @@
 using System;
+using System.Collections.Specialized;
 using System.ComponentModel;
 using System.IO;
 using System.Reflection;
@@ -7,20 +8,39 @@ using Xunit;
 
 public class MainFormOptionsTests
 {
+	// The reload takes each default from the list the run writes it back to: texts[1022]'s from aip's
+	// line under its key (MainForm.7:780), blank without that line.
 	[Fact]
 	public void GridEditReachesTheSettingTheRunReadsAndReloadRestoresTheDefault()
 	{
+		StringCollection aip = (StringCollection)MainFormHarness.Get(typeof(MainForm), "aip");
+		string[] kept = new string[aip.Count];
+		aip.CopyTo(kept, 0);
+		aip.Clear();
 		MainForm form = MainFormHarness.Loaded();
-		string[] texts = (string[])MainFormHarness.Get(typeof(MainForm), "textTable");
-		MainFormHarness.Call(form, "ShowSelectedObjectProperties", form, EventArgs.Empty);
-		object bag = ((PropertyGrid)MainFormHarness.Get(form, "optionsGrid")).SelectedObject;
-		Assert.Same(MainFormHarness.Get(form, "optionSettings"), bag);
-		// The grid writes a row's value through the bag's property descriptor.
-		TypeDescriptor.GetProperties(bag)[texts[1486]].SetValue(bag, texts[802]);
-		Assert.True((bool)MainFormHarness.Call(form, "IsFlaggedProperty", bag, texts[1486]));
-		MainFormHarness.Call(form, "OnRefreshClicked", form, EventArgs.Empty);
-		Assert.Equal(texts[623], TypeDescriptor.GetProperties(bag)[texts[1486]].GetValue(bag));
-		form.Dispose();
+		try
+		{
+			string[] texts = (string[])MainFormHarness.Get(typeof(MainForm), "textTable");
+			MainFormHarness.Call(form, "ShowSelectedObjectProperties", form, EventArgs.Empty);
+			object bag = ((PropertyGrid)MainFormHarness.Get(form, "optionsGrid")).SelectedObject;
+			Assert.Same(MainFormHarness.Get(form, "optionSettings"), bag);
+			Assert.Equal(string.Empty, TypeDescriptor.GetProperties(bag)[texts[1022]].GetValue(bag));
+			// The grid writes a row's value through the bag's property descriptor.
+			TypeDescriptor.GetProperties(bag)[texts[1486]].SetValue(bag, texts[802]);
+			Assert.True((bool)MainFormHarness.Call(form, "IsFlaggedProperty", bag, texts[1486]));
+			string quote = StringLookup.Get(-1445330342);
+			aip.Add(StringLookup.Get(-1445434106) + MainFormHarness.Get(typeof(MainForm), "agf") + " \"" + quote + "\"");
+			MainFormHarness.Call(form, "OnRefreshClicked", form, EventArgs.Empty);
+			Assert.Equal(texts[623], TypeDescriptor.GetProperties(bag)[texts[1486]].GetValue(bag));
+			Assert.Equal(quote, TypeDescriptor.GetProperties(bag)[texts[1022]].GetValue(bag));
+			Assert.Equal(quote, MainFormHarness.Get(typeof(MainForm), "scriptValue"));
+		}
+		finally
+		{
+			aip.Clear();
+			aip.AddRange(kept);
+			form.Dispose();
+		}
 	}
 
 	[Fact]

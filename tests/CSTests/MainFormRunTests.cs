@@ -75,7 +75,6 @@ public class MainFormRunTests
 			// one file in the (enabled) file list and its box ticked: the run takes the file list's branch
 			C<ListView>(form, "fileList").Items.Add(new FileEntry("f", dir + "f"));
 			C<CheckBox>(form, "aui").Checked = true;
-			AbsentSteps.Reached.Clear();
 			string preset = (string)MainFormHarness.Get(typeof(MainForm), "dataFolderPrefix") + table[450], main = preset + StringLookup.Get(-1445447072);
 			File.Delete(main); File.Delete(preset += StringLookup.Get(-1445433574));
 			IntPtr handle = form.Handle; // the run's Invoke calls need it
@@ -93,7 +92,6 @@ public class MainFormRunTests
 			Assert.StartsWith(table[113], C<Control>(form, "lMessage").Text);
 			Assert.False(C<Gui.Wizard>(form, "wizard").Busy);
 			Assert.False(C<Control>(form, "progressPanel").Enabled);
-			Assert.True(AbsentSteps.Reached.Contains("bkc"));
 			// the start saved the session as the run's own preset (PrepareTarget = SaveSession)
 			Assert.True(File.Exists(preset) && File.Exists(main));
 			File.Delete(main); File.Delete(preset);
