@@ -114,6 +114,9 @@ Public Class Plugin
     End Function
 
     Public Function ExportParameters() As System.Xml.XmlElement
+        ' Export writes the module's fields, which only ReadValues fills from the stored settings
+        ' (the service's TimerStart reads them, the tray reads nothing before its export).
+        CallPlugin("ReadValues")
         Return CallPlugin("Export")
     End Function
 End Class

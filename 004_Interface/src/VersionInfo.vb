@@ -19,6 +19,13 @@ Public Class VersionInfo
         Main.OpenBrowser("http://healthmonitor.example/donate")
     End Sub
 
+    ''' <summary>
+    ''' Clicking the link opens the address it shows (the new release's, from CheckForUpdate).
+    ''' </summary>
+    Private Sub LinkLabel1_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
+        Main.OpenBrowser(LinkLabel1.Text)
+    End Sub
+
     Private Sub PictureBox2_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox2.MouseEnter
         ' This cursor belongs to the picture box, so the hand shows only while the pointer is over
         ' it.

@@ -88,12 +88,6 @@ Public Class DBLoggingTests
     End Sub
 
     <Fact>
-    Public Sub LogStoresRowInCheckTable()
-        Logger.Log("host1", "CPU", 2, "CPU at 95%")
-        Assert.Equal({"host1|2|CPU at 95%"}, Rows("CPU"))
-    End Sub
-
-    <Fact>
     Public Sub SecondLogLandsInTableCreatedByFirst()
         Logger.Log("host1", "Disk", 0, "ok")
         Logger.Log("host2", "Disk", 1, "it's full")

@@ -120,6 +120,11 @@ Public Class InterfaceTests
             Dim shown As VersionInfo = Application.OpenForms.OfType(Of VersionInfo).Single()
             Assert.Equal("Version2.5", shown.Version.Text)
             Assert.Equal("Faster checks" & vbNewLine & "Fixes", shown.TextBox1.Text)
+            ' Clicking the release's link hands its address to the browser (stand-in: browser.log).
+            Dim browserLog As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "browser.log")
+            Dim logged As Integer = If(IO.File.Exists(browserLog), IO.File.ReadAllLines(browserLog).Length, 0)
+            GetType(LinkLabel).GetMethod("OnLinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(shown.LinkLabel1, {New LinkLabelLinkClickedEventArgs(shown.LinkLabel1.Links(0))})
+            Assert.EndsWith(" http://127.0.0.1/download", IO.File.ReadAllLines(browserLog).Skip(logged).Single())
             shown.Close()
 
             IO.File.WriteAllText(page, ReleasePage("1.0"))

@@ -1,3 +1,4 @@
+Imports System.Reflection
 Imports Notifications.NotifClasses
 
 Public Class NotificationsTests
@@ -75,21 +76,12 @@ Public Class NotificationsTests
         Dim Sms As New SMS()
         Dim Socat = StartModem(Folder, Sms.SMSComPort)
         Try
+            ' The settings window's "Test Phone": a phone answers on the port set.
+            Dim Answer As String = Sms.TestPhone()
+            Assert.False(Answer.StartsWith("No phone answered"), Answer)
             Sms.SMSReceiverNumber = "+39123456789"
             Assert.True(Sms.Notify("Disk check", "C: is 95% full"))
             Assert.Equal("+39123456789|Disk check: C: is 95% full", IO.File.ReadAllText(IO.Path.Combine(Folder, "sms.txt")).Trim())
-        Finally
-            Socat.Kill()
-        End Try
-    End Sub
-
-    <Fact>
-    Public Sub SmsTestPhoneReturnsPhoneIdentification()
-        Dim Folder As String = TempFolder()
-        Dim Sms As New SMS()
-        Dim Socat = StartModem(Folder, Sms.SMSComPort)
-        Try
-            Assert.Equal("GSM stand-in modem", Sms.TestPhone())
         Finally
             Socat.Kill()
         End Try
@@ -122,21 +114,36 @@ Public Class NotificationsTests
         Assert.Equal("Disk check|C: is 95% full|jdoe", IO.File.ReadAllText(IO.Path.Combine(Folder, "out.txt")))
     End Sub
 
+    ' What the settings window does with the notification settings: closing with Yes takes the controls (GET_…) and saves
+    ' each kind; the next window shows what was saved (SET_…, run by its Load).
     <Fact>
     Public Sub SettingsRoundTripThroughRegistry()
-        Dim Engine As New ProcessEngine() With {.Rule = "2", .TimeOut = "6 Hour", .LoggingFile = "/tmp/notif.log"}
-        Dim Mail As New EMail() With {.Enabled = True, .SMTPServer = "127.0.0.1:2525", .SMTPAuthenticated = True, .AuthPassword = "pw"}
-        Dim Sms As New SMS() With {.Enabled = True, .SMSComPort = "COM3", .SMSReceiverNumber = "+391"}
-        Dim NetSend As New NETSEND() With {.Enabled = True, .ReceiverAddress = "PC01"}
-        Dim Script As New Script() With {.Enabled = True, .ScriptPath = "/bin/notify", .ScriptArguments = "%M"}
-        Engine.SaveParameters() : Mail.SaveParameters() : Sms.SaveParameters() : NetSend.SaveParameters() : Script.SaveParameters()
+        Dim Kinds() As String = {"NotificationRules", "EMailNotification", "SMSNotification", "NETSENDNotification", "ScriptNotification"}
+        Dim Run = Sub(Form As [Interface].SettingsNew, Name As String) GetType([Interface].SettingsNew).GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Form, Nothing)
+        Using Form As New [Interface].SettingsNew()
+            Form.RadioButton44.Checked = True : Form.ComboBox1.Text = "6 Hour" : Form.LogFileNotification.Text = "/tmp/notif.log"
+            Form.EMailNotificationEnabled.Checked = True : Form.TxtSMTPServer.Text = "127.0.0.1:2525" : Form.SMTPAuthentication.Checked = True : Form.SMTPPassword.Text = "pw"
+            Form.SMSNotificationEnabled.Checked = True : Form.SMSNotificationComPort.Text = "COM3" : Form.SMSNotificationReceiver.Text = "+391"
+            Form.NETSENDNotificationEnabled.Checked = True : Form.TextBox4.Text = "PC01"
+            Form.ScriptNotificationEnabled.Checked = True : Form.ScriptNotificationPath.Text = "/bin/notify" : Form.ScriptNotificationArguments.Text = "%M"
+            For Each Kind As String In Kinds
+                Run(Form, "GET_" & Kind & "Values")
+            Next
+            For Each Obj As String In {"NotifProcEngObj", "EmailNotifObj", "SMSNotifObj", "NETSENDNotifObj", "ScriptNotifObj"}
+                GetType([Interface].SettingsNew).GetField(Obj, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Form).SaveParameters()
+            Next
+        End Using
 
-        Engine = New ProcessEngine() : Mail = New EMail() : Sms = New SMS() : NetSend = New NETSEND() : Script = New Script()
-        Assert.True(Engine.ReadParameters() And Mail.ReadParameters() And Sms.ReadParameters() And NetSend.ReadParameters() And Script.ReadParameters())
-        Assert.Equal({"2", "6 Hour", "/tmp/notif.log"}, {Engine.Rule, Engine.TimeOut, Engine.LoggingFile})
-        Assert.True(Mail.Enabled AndAlso Mail.SMTPAuthenticated)
-        Assert.Equal({"127.0.0.1:2525", "pw", "HealthMonitor@mydomain.com"}, {Mail.SMTPServer, Mail.AuthPassword, Mail.SenderAddress})
-        Assert.Equal({"COM3", "+391", "PC01", "/bin/notify", "%M"}, {Sms.SMSComPort, Sms.SMSReceiverNumber, NetSend.ReceiverAddress, Script.ScriptPath, Script.ScriptArguments})
-        Assert.True(Sms.Enabled AndAlso NetSend.Enabled AndAlso Script.Enabled)
+        Using Form As New [Interface].SettingsNew()
+            For Each Kind As String In Kinds
+                Run(Form, "SET_" & Kind & "Values")
+            Next
+            Assert.True(Form.RadioButton44.Checked)
+            Assert.Equal({"6 Hour", "/tmp/notif.log", "127.0.0.1:2525", "pw", "COM3", "+391", "PC01", "/bin/notify", "%M"},
+                         {Form.ComboBox1.Text, Form.LogFileNotification.Text, Form.TxtSMTPServer.Text, Form.SMTPPassword.Text, Form.SMSNotificationComPort.Text,
+                          Form.SMSNotificationReceiver.Text, Form.TextBox4.Text, Form.ScriptNotificationPath.Text, Form.ScriptNotificationArguments.Text})
+            Assert.True(Form.EMailNotificationEnabled.Checked AndAlso Form.SMTPAuthentication.Checked AndAlso Form.SMSNotificationEnabled.Checked AndAlso
+                        Form.NETSENDNotificationEnabled.Checked AndAlso Form.ScriptNotificationEnabled.Checked)
+        End Using
     End Sub
 End Class

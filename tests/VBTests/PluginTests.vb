@@ -1,5 +1,6 @@
 Imports System.IO
 Imports System.Threading
+Imports Microsoft.Win32
 Imports PluginMGMT
 
 ' The plug-in logs and notifies through the program that started the process (its entry assembly),
@@ -93,6 +94,16 @@ Public Class PluginTests
         Assert.True(p.ImportParameters(Settings(50)))
         Assert.False(p.ImportParameters(Settings(70, Omit:="CheckType")))
         Assert.Equal("50", p.ExportParameters().SelectSingleNode("CheckThreshold").InnerText)
+
+        ' Stored as Configure's WriteValues stores them (text under the check's key): a fresh
+        ' program's export holds these, not what the module last held.
+        Using key As RegistryKey = Registry.LocalMachine.CreateSubKey("SOFTWARE\HealthMonitor\Check\CheckCPU")
+            For Each v As String() In {({"CheckSeconds", "900"}), ({"CheckEnabled", "False"}), ({"Hostname", "stored-host"}), ({"CheckThreshold", "75"})}
+                key.SetValue(v(0), v(1))
+            Next
+        End Using
+        Dim export As XmlElement = CheckCPU().ExportParameters()
+        Assert.Equal({"900", "False", "stored-host", "75"}, {"CheckSeconds", "CheckEnabled", "Hostname", "CheckThreshold"}.Select(Function(n) export.SelectSingleNode(n).InnerText))
     End Sub
 
     ' The plug-in's own timer runs the check non-interactively; the service's ProcessNotification
