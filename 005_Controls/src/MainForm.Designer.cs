@@ -613,7 +613,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 	private System.Windows.Forms.ListBox lbLanguages;
 	private System.Windows.Forms.ListBox lbolDriverListFilteringMethod;
 	private System.Windows.Forms.ListBox lbOsWinVer;
-	private System.Windows.Forms.ListView addonListView;
 	private System.Windows.Forms.ListView asm;
 	private System.Windows.Forms.ListView atransinst;
 	private System.Windows.Forms.ListView atw;
@@ -629,7 +628,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 	private System.Windows.Forms.ListView featureListView;
 	private System.Windows.Forms.ListView fileList;
 	private System.Windows.Forms.ListView groupList;
-	private System.Windows.Forms.ListView hotfixListView;
 	private System.Windows.Forms.ListView imageListView;
 	private System.Windows.Forms.ListView integrationAddonsList;
 	private System.Windows.Forms.ListView itemsListView;
@@ -637,8 +635,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 	private System.Windows.Forms.ListView lbDriverList;
 	private System.Windows.Forms.ListView lCustomizationsListview;
 	private System.Windows.Forms.ListView lstFiles;
-	private System.Windows.Forms.ListView lvDrivers;
-	private System.Windows.Forms.ListView lvEntries;
 	private System.Windows.Forms.ListView lvItems;
 	private System.Windows.Forms.ListView lvOEMFiles;
 	private System.Windows.Forms.ListView packageList;
@@ -649,7 +645,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 	private System.Windows.Forms.ListView sessionTextures;
 	private System.Windows.Forms.ListView unattendFileList;
 	private System.Windows.Forms.ListView unattendListBox;
-	private System.Windows.Forms.ListView wuLst;
 	private LorbeZo.MCDBControl mBurner;
 	private MenuButton integrateButton;
 	private System.Windows.Forms.MenuItem entryMenuItem1;
@@ -1456,7 +1451,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.lbLanguages = new System.Windows.Forms.ListBox();
 		this.lbolDriverListFilteringMethod = new System.Windows.Forms.ListBox();
 		this.lbOsWinVer = new System.Windows.Forms.ListBox();
-		this.addonListView = new System.Windows.Forms.ListView();
 		this.asm = new System.Windows.Forms.ListView();
 		this.atransinst = new System.Windows.Forms.ListView();
 		this.atw = new System.Windows.Forms.ListView();
@@ -1472,7 +1466,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.featureListView = new System.Windows.Forms.ListView();
 		this.fileList = new System.Windows.Forms.ListView();
 		this.groupList = new System.Windows.Forms.ListView();
-		this.hotfixListView = new System.Windows.Forms.ListView();
 		this.imageListView = new System.Windows.Forms.ListView();
 		this.integrationAddonsList = new System.Windows.Forms.ListView();
 		this.itemsListView = new System.Windows.Forms.ListView();
@@ -1480,8 +1473,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.lbDriverList = new System.Windows.Forms.ListView();
 		this.lCustomizationsListview = new System.Windows.Forms.ListView();
 		this.lstFiles = new System.Windows.Forms.ListView();
-		this.lvDrivers = new System.Windows.Forms.ListView();
-		this.lvEntries = new System.Windows.Forms.ListView();
 		this.lvItems = new System.Windows.Forms.ListView();
 		this.lvOEMFiles = new System.Windows.Forms.ListView();
 		this.packageList = new System.Windows.Forms.ListView();
@@ -1492,7 +1483,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.sessionTextures = new System.Windows.Forms.ListView();
 		this.unattendFileList = new System.Windows.Forms.ListView();
 		this.unattendListBox = new System.Windows.Forms.ListView();
-		this.wuLst = new System.Windows.Forms.ListView();
 		this.mBurner = new LorbeZo.MCDBControl();
 		this.integrateButton = new MenuButton();
 		this.entryMenuItem1 = new System.Windows.Forms.MenuItem();
@@ -1697,13 +1687,13 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		// Lists, trees and grids: details view with whole-row selection, and a larger size.
 		//
 		foreach (ListView list in new ListView[] {
-			this.addonListView, this.asm, this.atransinst, this.atw, this.axs, this.ayv,
+			this.asm, this.atransinst, this.atw, this.axs, this.ayv,
 			this.bbk, this.bbl, this.bhe, this.chkTreeGeneralTweak, this.compList,
-			this.driverResultList, this.entryList, this.featureListView, this.fileList, this.groupList, this.hotfixListView,
+			this.driverResultList, this.entryList, this.featureListView, this.fileList, this.groupList,
 			this.imageListView, this.integrationAddonsList, this.itemsListView, this.lAddonsListview, this.lbDriverList, this.lCustomizationsListview,
-			this.lstFiles, this.lvDrivers, this.lvEntries, this.lvItems, this.lvOEMFiles, this.packageList,
+			this.lstFiles, this.lvItems, this.lvOEMFiles, this.packageList,
 			this.payloadList, this.presetList, this.resultList, this.secondaryListView, this.sessionTextures,
-			this.unattendFileList, this.unattendListBox, this.wuLst,
+			this.unattendFileList, this.unattendListBox,
 		})
 		{
 			list.View = View.Details;
@@ -1713,14 +1703,14 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		foreach (Control box in new Control[] {
 			this.azd, this.componentTree, this.featureTree, this.trTask,
 			this.tvDrivers, this.codecListBox, this.lbDriverComponent, this.lbDriverFilter, this.lbDriverListFilterType,
-			this.lbLanguages, this.lbolDriverListFilteringMethod, this.lbOsWinVer, this.addonListView, this.asm, this.atransinst,
+			this.lbLanguages, this.lbolDriverListFilteringMethod, this.lbOsWinVer, this.asm, this.atransinst,
 			this.atw, this.axs, this.ayv, this.bbk, this.bbl,
 			this.bhe, this.chkTreeGeneralTweak, this.compList, this.driverResultList, this.entryList, this.featureListView,
-			this.fileList, this.groupList, this.hotfixListView, this.imageListView, this.integrationAddonsList, this.itemsListView,
-			this.lAddonsListview, this.lbDriverList, this.lCustomizationsListview, this.lstFiles, this.lvDrivers, this.lvEntries,
+			this.fileList, this.groupList, this.imageListView, this.integrationAddonsList, this.itemsListView,
+			this.lAddonsListview, this.lbDriverList, this.lCustomizationsListview, this.lstFiles,
 			this.lvItems, this.lvOEMFiles, this.packageList, this.payloadList, this.presetList,
 			this.resultList, this.secondaryListView, this.sessionTextures, this.unattendFileList, this.unattendListBox,
-			this.wuLst, this.detailsGrid, this.optionsGrid, this.propertyGrid, this.unattendPropertyGrid, this.bfq,
+			this.detailsGrid, this.optionsGrid, this.propertyGrid, this.unattendPropertyGrid, this.bfq,
 			this.nodeTree,
 		})
 			box.Size = new Size(360, 160);
@@ -1752,6 +1742,14 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		// Item slots for the starting choices PopulateOptionsGrid selects (MainForm.2:453).
 		this.optionComboBox1.Items.AddRange(new object[] { string.Empty, string.Empty });
 		this.optionComboBox2.Items.Add(string.Empty);
+		// Item slots for the choices ApplyProfile resets by index (MainForm.5:339-349, 388-431, 502, 698-717); nothing else fills them.
+		foreach (ComboBox box in new ComboBox[] {
+			this.unattendComboBox2, this.unattendComboBox3, this.unattendComboBox4, this.unattendComboBox5, this.unattendComboBox6, this.unattendComboBox7,
+			this.unattendComboBox8, this.unattendComboBox9, this.unattendComboBox10, this.unattendComboBox11, this.unattendComboBox12, this.unattendComboBox13,
+			this.unattendComboBox14, this.unattendComboBox15, this.autologonComboBox1, this.autologonComboBox2 })
+			box.Items.AddRange(new object[] { string.Empty, string.Empty });
+		this.unattendComboBox14.Items.Add(string.Empty);
+		this.unattendComboBox15.Items.AddRange(new object[] { string.Empty, string.Empty, string.Empty, string.Empty });
 		//
 		// Menus
 		//
@@ -1883,8 +1881,8 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 			this.cmbIsoIndex, this.cmbIsoLanguage, this.cmbIsoOrg, this.cmbMiscIndexA, this.cmbMiscIndexB, this.cmbMiscItemA,
 			this.cmbMiscItemB, this.cmbMiscItemC, this.cmbMiscModeB, this.cmbModeA, this.cmbModeB, this.cmbModeC,
 			this.cmbRes, this.cmbUserName, this.cmoTargetDest, this.token, this.trTask,
-			this.lblVersion, this.lbLanguages, this.chkTreeGeneralTweak, this.lstFiles, this.lvDrivers, this.lvEntries,
-			this.lvItems, this.lvOEMFiles, this.wuLst, this.numExtraValue, this.numIndex, this.numIsoVerColor,
+			this.lblVersion, this.lbLanguages, this.chkTreeGeneralTweak, this.lstFiles,
+			this.lvItems, this.lvOEMFiles, this.numExtraValue, this.numIndex, this.numIsoVerColor,
 			this.numMiscValue, this.numTo, this.numVer, this.rbIntegrateNU, this.txtBootIso, this.txtExtraPath,
 			this.txtIsoComment, this.txtIsoFile, this.txtIsoNote, this.txtIsoTitle, this.txtOscdimIsoName, this.txtProdKey,
 			this.txtProdName, this.txtProdOrg, this.txtRunOnce, this.txtRunOnFirstBoot, this.txtSetupDir, this.txtUserName,
@@ -1899,7 +1897,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 			this.sourceModeComboBox, this.unattendComboBox1, this.unattendComboBox10, this.unattendComboBox11, this.unattendComboBox12, this.unattendComboBox13,
 			this.unattendComboBox14, this.unattendComboBox15, this.unattendComboBox16, this.unattendComboBox17, this.unattendComboBox2, this.unattendComboBox3,
 			this.unattendComboBox4, this.unattendComboBox5, this.unattendComboBox6, this.unattendComboBox7, this.unattendComboBox8, this.unattendComboBox9,
-			this.presetLabel, this.codecListBox, this.addonListView, this.featureListView, this.hotfixListView, this.imageListView,
+			this.presetLabel, this.codecListBox, this.featureListView, this.imageListView,
 			this.unattendFileList, this.unattendListBox, this.optionNumeric, this.unattendNumeric1, this.unattendNumeric2,
 			this.unattendNumeric3, this.unattendNumeric4, this.unattendNumeric5, this.mainPanel, this.unattendPropertyGrid, this.autologonTextBox,
 			this.customLabelTextBox, this.optionTextBox1, this.optionTextBox10, this.optionTextBox11, this.optionTextBox2, this.optionTextBox3,

@@ -155,8 +155,9 @@ public sealed partial class MainForm : Form
 	// as a file without versions.
 	static string NoneVersion => defaultVersion;
 	// The version of the loaded source and target: the slices gate on it, but none reads it from a
-	// source (README, "005 steps in no file"), so it stays null.
-	static Version targetBuild;
+	// source (README, "005 steps in no file"), so it keeps the "no version" value, defaultVersion's
+	// text (read here by its key, since MainForm.cs's initializer may run after this one).
+	static Version targetBuild = new Version(StringLookup.Get(-1445246544));
 	internal static Version currentVersion;
 	static Version systemVersion = Environment.OSVersion.Version;
 

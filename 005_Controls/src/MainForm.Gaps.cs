@@ -47,6 +47,10 @@ public sealed partial class MainForm : Form
 	/// Takes the folder typed in sourcePathTextBox as the source: sourcePath, sourceInfo and the
 	/// navigation node 5 (whose value the callers compare with the typed text) follow it. A folder
 	/// that does not exist changes nothing. Both callers pass false; none shows what true means.
+	/// The source is also the working folder: the slices test workingFolder + name and then read
+	/// the bare name (LoadAllSettings), and copy a file to sourcePath + separator + name before
+	/// reading it bare (CopyFileWithFallback), so bare names are read in the source's folder.
+	/// LoadAllSettings then loads its lists and profile texts, which the pinned accounts take.
 	/// </summary>
 	void LoadSourceFolder(bool unused)
 	{
@@ -56,6 +60,11 @@ public sealed partial class MainForm : Form
 		sourcePath = folder.TrimEnd('\\', '/');
 		sourceInfo = new DirectoryInfo(sourcePath);
 		((LabelProvider)bfq.Nodes[5]).Value = sourcePathTextBox.Text;
+		workingFolder = sourcePath + Path.DirectorySeparatorChar;
+		Environment.CurrentDirectory = sourcePath;
+		LoadAllSettings();
+		if (sourceListView.Items.Count < 2)
+			UpdateSourceButtons();
 	}
 
 	// MainForm.20's name for the same step.

@@ -32,6 +32,9 @@ public sealed partial class MainForm : Form
 	ListView bdl => compList;
 	ComboBox sourceComboBox => compParent;
 	ComboBox bdx => compParent;
+	// SaveSession (MainForm.4) writes lvEntries' items into the preset's side file as the nine
+	// fields, in the order, that ApplyProfile reads back into sourceListView.
+	ListView lvEntries => compList;
 	static ref bool hideFirstSource => ref iNoneEntryHidden;
 
 	// The component tree LoadCatalog fills (MainForm.3): the run reads its categories texts[373],
@@ -174,6 +177,23 @@ public sealed partial class MainForm : Form
 	// paths against it, so the three are one step.
 	void AddDroppedPath(string path, bool flag) { AddFileToList(path, flag); }
 	void AddAddon(string name, bool flag) { AddFileToList(name, flag); }
+	// ApplyProfile clears addonListView, takes the snapshot of payloadList (BuildFileList2) and adds
+	// the add-on lines to payloadList: the list it clears is the one it refills.
+	ListView addonListView => payloadList;
+	// SaveSession writes the same section from wuLst: the inverted first flag, three flags, then
+	// each PayloadListItem's path (MainForm.4:389-402), what ApplyProfile reads back here.
+	ListView wuLst => payloadList;
+	// ApplyProfile clears hotfixListView and then adds each hotfix line through AddHotfix(name,
+	// flag, text), the call slot of AddPackage; AddFileByPath (MainForm.20) lists packages in
+	// packageList the same way, once through AddPackage and, when the companion file is beside the
+	// package, through ImportPackage. The companion is in place before that call, so listing the
+	// package is all that is left; no reader shows what the flag changes.
+	ListView hotfixListView => packageList;
+	// SaveSession writes lvDrivers' ListEntry items as name, separator, value (MainForm.4:378-386),
+	// the line ApplyProfile splits into AddHotfix's name and value; packageList is the list of them.
+	ListView lvDrivers => packageList;
+	void AddHotfix(string name, bool flag, string text) { AddPackage(name, flag, text); }
+	void ImportPackage(string package) { AddPackage(package, true, string.Empty); }
 
 	// LoadNewTweakDefaults (MainForm.4:523-527) takes each default from the settings list that the
 	// run later writes the same option back to, under the same key:

@@ -32,4 +32,24 @@ public sealed partial class MainForm : Form
 	{
 		packageList.Items.Add(new ListEntry(package, string.Empty, text));
 	}
+
+	/// <summary>
+	/// Puts back the two pinned "folder" entries the accounts list always starts with, when fewer
+	/// than two were loaded: positions 0 and 1, titled textTable[50] and [1433] (the titles
+	/// WriteSettingsFile and the title check take as unchanged), with the key and flags
+	/// CreateNewEntry gives a new entry. Only position 0's title is offered in sourceComboBox, after
+	/// its fixed first entry, and only while hideFirstSource is clear, as ApplyProfile offers them.
+	/// </summary>
+	void UpdateSourceButtons()
+	{
+		if (sourceComboBox.Items.Count == 0)
+			sourceComboBox.Items.Add(textTable[594]);
+		for (int i = sourceListView.Items.Count; i < 2; i++)
+		{
+			EntryListViewItem entry = new EntryListViewItem(textTable[1443], textTable[i == 0 ? 50 : 1433], string.Empty, string.Empty, string.Empty, true, true, false, true, true);
+			sourceListView.Items.Add(entry);
+			if (i == 0 && !hideFirstSource)
+				sourceComboBox.Items.Add(entry.Title());
+		}
+	}
 }

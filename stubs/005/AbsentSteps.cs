@@ -41,11 +41,8 @@ public sealed partial class MainForm
 	void UpdateFeatureFlags() { AbsentSteps.Reached.Add("UpdateFeatureFlags"); }
 	void RunSearch(bool flag) { AbsentSteps.Reached.Add("RunSearch"); }
 	void RefreshSection() { AbsentSteps.Reached.Add("RefreshSection"); }
-	void ImportPackage(string package) { AbsentSteps.Reached.Add("ImportPackage"); }
-	void AddHotfix(string name, bool flag, string text) { AbsentSteps.Reached.Add("AddHotfix"); }
 	void UpdateAutologonState() { AbsentSteps.Reached.Add("UpdateAutologonState"); }
 	void ApplyAutologonMode() { AbsentSteps.Reached.Add("ApplyAutologonMode"); }
-	void UpdateSourceButtons() { AbsentSteps.Reached.Add("UpdateSourceButtons"); }
 	void runSysprepCheck() { AbsentSteps.Reached.Add("runSysprepCheck"); }
 }
 

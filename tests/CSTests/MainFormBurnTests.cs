@@ -7,8 +7,9 @@ using System.Windows.Forms;
 using LorbeZo;
 using Xunit;
 
-// Each burnMethod of StartBurn asks first (0 and 3 a question box, 1 and 2 a file dialog), so the
-// jobs run from the state StartBurn leaves after the user's answer: its last engine call.
+// Each burnMethod of StartBurn asks first (0 and 3 a question box, 1 and 2 a file dialog); the
+// image method is run from the burn button with its dialog answered, the others from the state
+// StartBurn leaves after the user's answer: its last engine call.
 public class MainFormBurnTests
 {
 	static MainForm Form(int method)
@@ -30,29 +31,33 @@ public class MainFormBurnTests
 		return progress.Text;
 	}
 
+	// The image method from the burn button, the image's file named in its dialog: the source's tree
+	// is written to it when the references are done, and the button is free again.
 	[Fact]
-	public void ImageMethodWritesTheTreeToTheChosenFileWhenReferencesAreDone()
+	public void ImageMethodWritesTheSourceTreeToTheFileNamedInItsDialog()
 	{
-		string dir = Path.Combine(Path.GetTempPath(), "burn-" + Path.GetRandomFileName()), iso = dir + ".iso";
+		string dir = Path.Combine(Path.GetTempPath(), "burn-" + Path.GetRandomFileName()), iso = dir + StringLookup.Get(-1445387745);
 		Directory.CreateDirectory(dir);
-		File.WriteAllText(Path.Combine(dir, StringLookup.Get(-1445455101)), "data");
+		File.WriteAllText(Path.Combine(dir, "data.bin"), "data");
 		MainForm form = Form(2);
-		Set(form, "burnImageFilename", iso);
-		MCDBControl burner = (MCDBControl)MainFormHarness.Get(form, "mBurner");
-		burner.InsertDir(StringLookup.Get(-1445232955), dir, StringLookup.Get(-1445455101), true, false);
+		MainForm.sourcePath = dir;
 		string[] labels = (string[])MainFormHarness.Get(typeof(MainForm), "textTable");
-		// as StartBurn leaves the burn button while the job runs
+		// the engine's own image, not an outside tool: selectedMode (no slice sets it) at labels[549]
+		typeof(MainForm).GetField("selectedMode", BindingFlags.Static | BindingFlags.NonPublic).SetValue(null, labels[549]);
 		Button button = (Button)MainFormHarness.Get(form, "burnButton");
-		button.Text = labels[34];
-		button.Enabled = false;
-		burner.GenerateSmartReferences();
+		try
+		{
+			MainFormHarness.Accept(iso);
+			MainFormHarness.Call(form, "StartBurn", button, EventArgs.Empty);
 
-		string done = labels[368] + StringLookup.GetString(-1445439494) + iso;
-		Assert.StartsWith(done, Wait(form, done));
+			string done = labels[368] + StringLookup.GetString(-1445439494) + iso;
+			Assert.StartsWith(done, Wait(form, done));
+		}
+		finally { MainForm.sourcePath = string.Empty; typeof(MainForm).GetField("selectedMode", BindingFlags.Static | BindingFlags.NonPublic).SetValue(null, string.Empty); }
 		var ls = Process.Start(new ProcessStartInfo("xorriso", "-indev \"" + iso + "\" -find /") { RedirectStandardOutput = true, RedirectStandardError = true, UseShellExecute = false });
 		string listing = ls.StandardOutput.ReadToEnd();
 		ls.WaitForExit();
-		Assert.True(listing.Contains("/" + StringLookup.Get(-1445232955) + "/" + StringLookup.Get(-1445455101)), listing);
+		Assert.True(listing.Contains("/" + StringLookup.Get(-1445232955) + "/data.bin"), listing);
 		Assert.True(button.Enabled && button.Text == labels[33]);
 		form.Dispose();
 		File.Delete(iso);

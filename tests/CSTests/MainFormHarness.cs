@@ -1,9 +1,15 @@
 using System;
 using System.Collections;
+using System.Collections.Generic;
 using System.Collections.Specialized;
+using System.IO;
+using System.Linq;
 using System.Reflection;
 using System.Runtime.Serialization;
+using System.Threading;
 using System.Windows.Forms;
+using Xunit;
+using Timer = System.Windows.Forms.Timer;
 
 // MainForm's constructor runs the start check first, and nobody can pass it. The jobs are tried
 // behind it: the form is made without its constructor, its own fields get empty values (arrays a slot per string-table entry), then
@@ -27,8 +33,10 @@ static class MainFormHarness
 			if (field.GetValue(form) != null) continue;
 			if (field.FieldType == typeof(string)) field.SetValue(form, string.Empty);
 			else if (field.FieldType.IsArray) field.SetValue(form, Array.CreateInstance(field.FieldType.GetElementType(), TableSize));
-			else if (field.FieldType == typeof(StringCollection) || field.FieldType == typeof(ArrayList) || field.FieldType == typeof(Hashtable) || field.FieldType == typeof(PropertyBag))
+			else if (field.FieldType == typeof(StringCollection) || field.FieldType == typeof(ArrayList) || field.FieldType == typeof(Hashtable) || field.FieldType == typeof(PropertyBag) || field.FieldType == typeof(MainForm.PowerObserver))
 				field.SetValue(form, Activator.CreateInstance(field.FieldType));
+			// The name checks' patterns are made of hidden texts; in the jobs they match no name.
+			else if (field.FieldType == typeof(System.Text.RegularExpressions.Regex)) field.SetValue(form, new System.Text.RegularExpressions.Regex("(?!)"));
 		}
 		Call(form, "InitializeComponent");
 		return form;
@@ -40,6 +48,54 @@ static class MainFormHarness
 		MainForm form = Create();
 		Call(form, "HandleLoadClick", form, EventArgs.Empty);
 		return form;
+	}
+
+	// A source folder as the source load takes one: it holds the profile file LoadAllSettings looks
+	// for first (else the program ends). It has a parent folder of its own, the one to delete: the
+	// source's subfolder key (-1445439731) is a placeholder, so what the code finds "under" it sits
+	// beside the folder.
+	public static string NewSource()
+	{
+		string folder = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "src-" + Path.GetRandomFileName(), "source")).FullName;
+		File.WriteAllText(Path.Combine(folder, StringLookup.btg(-1445320164)), string.Empty);
+		return folder;
+	}
+
+	// The source loaded from its button (OnUpdateClick): a file of the folder picked in the dialog,
+	// then the load thread it starts, which hands the folder to the form's thread.
+	public static void LoadSource(MainForm form, string folder)
+	{
+		Assert.NotEqual(IntPtr.Zero, form.Handle);
+		Accept(Path.Combine(folder, StringLookup.btg(-1445320164)));
+		Call(form, "OnUpdateClick", form, EventArgs.Empty);
+		var load = (Thread)Get(form, "MainProcess");
+		while (load.IsAlive) { Application.DoEvents(); Thread.Sleep(20); }
+		Application.DoEvents();
+	}
+
+	// Answers the next dialogs, one per name, the way a user accepts them: the name typed into the
+	// dialog's name box (a file dialog's editable combo, else its first text box) where one is given,
+	// then its accept button.
+	public static void Accept(params string[] names)
+	{
+		var queue = new Queue<string>(names.Length == 0 ? new string[] { null } : names);
+		Form answered = null;
+		var timer = new Timer { Interval = 100 };
+		timer.Tick += delegate
+		{
+			Form dialog = Application.OpenForms.Cast<Form>().LastOrDefault(f => f.Modal && f != answered);
+			if (dialog == null) return;
+			answered = dialog;
+			string name = queue.Dequeue();
+			if (queue.Count == 0) timer.Dispose();
+			if (name != null)
+			{
+				Control box = dialog.Controls.OfType<ComboBox>().FirstOrDefault(c => c.GetType() == typeof(ComboBox) && c.DropDownStyle == ComboBoxStyle.DropDown);
+				(box ?? dialog.Controls.OfType<TextBox>().First()).Text = name;
+			}
+			((Button)dialog.AcceptButton).PerformClick();
+		};
+		timer.Start();
 	}
 
 	public static object Call(object target, string name, params object[] args)

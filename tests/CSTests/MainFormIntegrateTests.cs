@@ -53,6 +53,29 @@ public class MainFormIntegrateTests
 		Directory.Delete(root, true);
 	}
 
+	// A package picked from its button, with the companion file beside its folder (its folder's path
+	// and the companion's name): listed; a second one from the same folder is refused.
+	[Fact]
+	public void PickedPackageWithItsCompanionIsListedOncePerFolder()
+	{
+		MainForm form = MainFormHarness.Loaded();
+		string root = Path.Combine(Path.GetTempPath(), "pkg-" + Path.GetRandomFileName()), folder = Path.Combine(root, "pkg");
+		Directory.CreateDirectory(folder);
+		File.WriteAllText(folder + StringLookup.Get(-1445401427), "");
+		File.WriteAllText(Path.Combine(folder, "a.inf"), "");
+		File.WriteAllText(Path.Combine(folder, "b.inf"), "");
+		MainFormHarness.Accept(Path.Combine(folder, "a.inf"));
+		MainFormHarness.Call(form, "OnAddFileClicked", form, EventArgs.Empty);
+		// the second one is refused with a message, which is answered too
+		MainFormHarness.Accept(Path.Combine(folder, "b.inf"), null);
+		MainFormHarness.Call(form, "OnAddFileClicked", form, EventArgs.Empty);
+
+		ListView packages = (ListView)MainFormHarness.Get(form, "packageList");
+		Assert.Equal(Path.Combine(folder, "a.inf"), packages.Items.Count == 1 ? packages.Items[0].Text : null);
+		form.Dispose();
+		Directory.Delete(root, true);
+	}
+
 	[Fact]
 	public void AddedDriverIsOfferedAsSourceAndShowsItsComponentsAndFilters()
 	{

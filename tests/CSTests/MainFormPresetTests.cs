@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Specialized;
 using System.IO;
+using System.Linq;
 using System.Reflection;
 using System.Windows.Forms;
 using Xunit;
@@ -11,63 +12,91 @@ public class MainFormPresetTests
 
 	static void Set(string field, string value) { typeof(MainForm).GetField(field, BindingFlags.Static | BindingFlags.NonPublic).SetValue(null, value); }
 
-	// The program's data folder (MainForm.cs, made at start) set to a temp folder, then the load sequence.
-	static MainForm Start(string folder)
+	// A section's header line as GetFilteredSectionLines finds it.
+	static string Section(int key) { return StringLookup.Get(-1445322295) + StringLookup.Get(key) + StringLookup.Get(-1445281426); }
+
+	// The program's data folder (MainForm.cs, made at start) set to a temp folder, the load sequence,
+	// and a source loaded, as the wizard has one before its presets page.
+	static MainForm Start(string folder, string source)
 	{
 		Set("dataFolder", Directory.CreateDirectory(folder).FullName);
 		Set("dataFolderPrefix", folder + Path.DirectorySeparatorChar);
-		return MainFormHarness.Loaded();
+		MainForm form = MainFormHarness.Loaded();
+		MainFormHarness.LoadSource(form, source);
+		return form;
 	}
 
+	// Each step from its own control, its dialog answered: save under a name, the list shows it,
+	// open (apply), rename, export, delete, and import the exported copy.
 	[Fact]
-	public void SavedSessionKeepsTheDriverSourcesAppliesAndRenamesAsAPair()
+	public void SavedPresetIsListedAppliedRenamedExportedDeletedAndImported()
 	{
-		string folder = Path.Combine(Path.GetTempPath(), "presets-" + Path.GetRandomFileName());
-		MainForm form = Start(folder);
-		((StringCollection)MainFormHarness.Get(typeof(MainForm), "driverSourceList")).Add(" Src ");
+		string folder = Path.Combine(Path.GetTempPath(), "presets-" + Path.GetRandomFileName()), export = folder + "-export";
+		string source = MainFormHarness.NewSource(), cwd = Environment.CurrentDirectory;
+		MainForm form = Start(folder, source);
+		ListView list = (ListView)MainFormHarness.Get(form, "presetList");
+		Assert.NotEqual(IntPtr.Zero, list.Handle); // as shown: its selection lives in its window
+		try
+		{
+			((StringCollection)MainFormHarness.Get(typeof(MainForm), "driverSourceList")).Add(" Src ");
+			ListView accounts = (ListView)MainFormHarness.Get(form, "compList");
+			MainFormHarness.Call(form, "OnAddClick", form, EventArgs.Empty);
+			MainFormHarness.Accept("first");
+			MainFormHarness.Call(form, "OnRenameProfileClick", form, EventArgs.Empty);
 
-		MainFormHarness.Call(form, "SavePreset", "first");
+			string[] lines = File.ReadAllLines(Path.Combine(folder, "first" + Main));
+			Assert.Equal("src", lines[Array.IndexOf(lines, StringLookup.Get(-1445435548)) + 1]);
+			Assert.Equal("first", list.Items.Count == 1 ? list.Items[0].Text : null);
+			// the side file holds the accounts, the added one after the two pinned ones
+			Assert.StartsWith(accounts.Items[2].Text + StringLookup.Get(-1445459727), File.ReadAllLines(Path.Combine(folder, "first" + Side)).Last());
 
-		string[] lines = File.ReadAllLines(Path.Combine(folder, "first" + Main));
-		Assert.Equal("src", lines[Array.IndexOf(lines, StringLookup.Get(-1445435548)) + 1]);
-		// The preset menu's components part, applied in a fresh form over an (empty) source folder.
-		MainForm fresh = Start(folder);
-		Set("sourcePath", Directory.CreateDirectory(folder + "-source").FullName);
-		MainFormHarness.Call(fresh, "ApplyPreset", "first", 1);
-		Set("sourcePath", string.Empty);
-		Assert.EndsWith("first", ((Control)MainFormHarness.Get(fresh, "presetLabel")).Text);
+			list.Items[0].Selected = true;
+			MainFormHarness.Call(form, "OnOpenSelectedClick", form, EventArgs.Empty);
+			Assert.EndsWith("first", ((Control)MainFormHarness.Get(form, "presetLabel")).Text);
 
-		MainFormHarness.Call(form, "RenameFolder", "first", "second");
+			list.Items[0].Selected = true;
+			MainFormHarness.Accept("second");
+			MainFormHarness.Call(form, "OnRenameClicked", form, EventArgs.Empty);
+			Assert.Equal(new[] { "second" + Main, "second" + Side }, Array.ConvertAll(Directory.GetFiles(folder), f => Path.GetFileName(f)).OrderBy(f => f != "second" + Main));
 
-		Assert.True(File.Exists(Path.Combine(folder, "second" + Main)) && File.Exists(Path.Combine(folder, "second" + Side)));
-		Assert.Equal(2, Directory.GetFiles(folder).Length);
-		fresh.Dispose();
-		form.Dispose();
-		Directory.Delete(folder, true);
-		Directory.Delete(folder + "-source");
-	}
+			Directory.CreateDirectory(export);
+			list.Items[0].Selected = true;
+			MainFormHarness.Accept(Path.Combine(export, "mine"));
+			MainFormHarness.Call(form, "OnExportSelectedFile", form, EventArgs.Empty);
+			Assert.True(File.Exists(Path.Combine(export, "mine" + Main)) && File.Exists(Path.Combine(export, "mine" + Side)));
 
-	[Fact]
-	public void ImportedPresetIsCopiedIntoTheFolderAndItsAccountsApplied()
-	{
-		string folder = Path.Combine(Path.GetTempPath(), "presets-" + Path.GetRandomFileName());
-		string file = Path.Combine(Directory.CreateDirectory(folder + "-import").FullName, "mine" + Main);
-		string name = Path.GetFileNameWithoutExtension(file);
-		File.WriteAllText(file, string.Empty);
-		// The accounts section as GetFilteredSectionLines finds it, with one line of the nine fields ApplyProfile splits.
-		File.WriteAllLines(Path.Combine(folder + "-import", name + Side), new[] {
-			StringLookup.Get(-1445322295) + StringLookup.Get(-1445434867) + StringLookup.Get(-1445281426),
-			"Admin|path|source|False|key|target|False|True|False" });
-		MainForm form = Start(folder);
+			list.Items[0].Selected = true;
+			MainFormHarness.Accept();
+			MainFormHarness.Call(form, "OnDeleteClick", form, EventArgs.Empty);
+			Assert.Empty(Directory.GetFiles(folder));
+			Assert.Empty(list.Items);
 
-		MainFormHarness.Call(form, "CopyIntoFolder", file);
-
-		Assert.True(File.Exists(Path.Combine(folder, "mine" + Main)) && File.Exists(Path.Combine(folder, name + Side)));
-		ListView accounts = (ListView)MainFormHarness.Get(form, "compList");
-		Assert.Equal("Admin", ((EntryListViewItem)accounts.Items[0]).Title());
-		Assert.True(accounts.Items.Count == 1 && accounts.Items[0].Selected);
-		form.Dispose();
-		Directory.Delete(folder, true);
-		Directory.Delete(folder + "-import", true);
+			MainFormHarness.Accept(Path.Combine(export, "mine" + Main));
+			// The accounts section as ApplyProfile finds it (GetFilteredSectionLines), with one line of the nine fields.
+			File.AppendAllLines(Path.Combine(export, "mine" + Side), new[] {
+				Section(-1445434867),
+				"Admin|path|source|False|key|target|False|True|False" }, System.Text.Encoding.Unicode);
+			// and a hotfix and an add-on section, as ApplyProfile finds them
+			File.AppendAllLines(Path.Combine(export, "mine" + Main), new[] {
+				Section(-1445431557), "kb1," + StringLookup.Get(-1445431575), Section(-1445431588), "/tmp/addons/pack.cab" }, System.Text.Encoding.Unicode);
+			MainFormHarness.Call(form, "OnImportFileClick", form, EventArgs.Empty);
+			Assert.Equal("mine", list.Items.Count == 1 ? list.Items[0].Text : null);
+			Assert.True(File.Exists(Path.Combine(folder, "mine" + Side)));
+			// the import applies the preset: its account first, then the pinned second one
+			Assert.Equal("Admin", ((EntryListViewItem)accounts.Items[0]).Title());
+			Assert.True(accounts.Items.Count == 2 && accounts.Items[0].Selected);
+			// its hotfix in the package list, its add-on in the update list the run reads
+			Assert.Equal("kb1", ((ListView)MainFormHarness.Get(form, "packageList")).Items.Cast<ListViewItem>().Single().Text);
+			Assert.Equal("pack.cab", ((ListView)MainFormHarness.Get(form, "payloadList")).Items.Cast<ListViewItem>().Single().Text);
+		}
+		finally
+		{
+			Environment.CurrentDirectory = cwd;
+			MainForm.sourcePath = MainForm.workingFolder = string.Empty;
+			form.Dispose();
+			Directory.Delete(Path.GetDirectoryName(source), true);
+			Directory.Delete(folder, true);
+			if (Directory.Exists(export)) Directory.Delete(export, true);
+		}
 	}
 }
