@@ -2022,6 +2022,9 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.processPage.Enter += this.OnPanelShown;
 		this.optionsPage.Leave += this.HideOptionPanels;
 		this.Load += this.HandleLoadClick;
+		// OnFormLoad's preset menu (mode 6) lists the presetNames of the last scan of the presets
+		// folder, so the scan runs first.
+		this.Load += delegate { this.ReloadRecentMenus(); };
 		this.Load += this.OnFormLoad;
 		this.Shown += this.RefreshAfterLoad;
 		this.Shown += delegate { this.ProcessCommandLine(); };

@@ -42,11 +42,12 @@ static class MainFormHarness
 		return form;
 	}
 
-	// The form as the program's Load event leaves it: the string table read and pushed onto the controls.
+	// The form as the program's Load event leaves it: the string table read and pushed onto the
+	// controls, the presets folder scanned, the lists set up (OnFormLoad).
 	public static MainForm Loaded()
 	{
 		MainForm form = Create();
-		Call(form, "HandleLoadClick", form, EventArgs.Empty);
+		Call(form, "OnLoad", EventArgs.Empty);
 		return form;
 	}
 

@@ -47,6 +47,9 @@ public class MainFormPresetTests
 			string[] lines = File.ReadAllLines(Path.Combine(folder, "first" + Main));
 			Assert.Equal("src", lines[Array.IndexOf(lines, StringLookup.Get(-1445435548)) + 1]);
 			Assert.Equal("first", list.Items.Count == 1 ? list.Items[0].Text : null);
+			// a program started later lists it too
+			using (MainForm later = MainFormHarness.Loaded())
+				Assert.Equal("first", ((ListView)MainFormHarness.Get(later, "presetList")).Items.Cast<ListViewItem>().Single().Text);
 			// the side file holds the accounts, the added one after the two pinned ones
 			Assert.StartsWith(accounts.Items[2].Text + StringLookup.Get(-1445459727), File.ReadAllLines(Path.Combine(folder, "first" + Side)).Last());
 
