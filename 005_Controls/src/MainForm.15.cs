@@ -379,7 +379,7 @@ public sealed partial class MainForm : Form
 			entryLines = new string[entryList.Items.Count];
 			for (int index = 0; index < entryList.Items.Count; index++)
 			{
-				ListEntry entry = (ListEntry)entryList.Items[index];
+				ListEntry2 entry = (ListEntry2)entryList.Items[index];
 				entryLines[index] = entry.Text + StringLookup.Get(-1445459727) + entry.GetCategory().ToLowerInvariant() + StringLookup.Get(-1445459727) + entry.GetValue().ToLowerInvariant();
 			}
 		}

@@ -60,13 +60,16 @@ public sealed partial class MainForm : Form
 	}
 
 	/// <summary>
-	/// Reads the lines of a text file, in its own encoding, onto the end of list; lowerCase and
-	/// trimLines lower-case and trim each line. Nothing is added when the file is missing.
+	/// Reads the lines of a text file, in its own encoding, into list in place of what it held (the
+	/// run saves lists and reads them back after a tool or step changed the file, MainForm.11:54-68,
+	/// 13:83-89); lowerCase and trimLines lower-case and trim each line. A missing file leaves the
+	/// list as it is.
 	/// </summary>
 	public static void ProcessList(string filename, ref StringCollection list, bool lowerCase, bool trimLines)
 	{
 		if (!File.Exists(filename))
 			return;
+		list.Clear();
 		using (StreamReader reader = new StreamReader(filename, DetectEncoding(filename)))
 		{
 			string line;
