@@ -74,7 +74,6 @@ public class MainFormPresetTests
 			Assert.Empty(Directory.GetFiles(folder));
 			Assert.Empty(list.Items);
 
-			MainFormHarness.Accept(Path.Combine(export, "mine" + Main));
 			// The accounts section as ApplyProfile finds it (GetFilteredSectionLines), with one line of the nine fields.
 			File.AppendAllLines(Path.Combine(export, "mine" + Side), new[] {
 				Section(-1445434867),
@@ -82,6 +81,7 @@ public class MainFormPresetTests
 			// and a hotfix and an add-on section, as ApplyProfile finds them
 			File.AppendAllLines(Path.Combine(export, "mine" + Main), new[] {
 				Section(-1445431557), "kb1," + StringLookup.Get(-1445431575), Section(-1445431588), "/tmp/addons/pack.cab" }, System.Text.Encoding.Unicode);
+			MainFormHarness.Accept(Path.Combine(export, "mine" + Main));
 			MainFormHarness.Call(form, "OnImportFileClick", form, EventArgs.Empty);
 			Assert.Equal("mine", list.Items.Count == 1 ? list.Items[0].Text : null);
 			Assert.True(File.Exists(Path.Combine(folder, "mine" + Side)));
