@@ -507,6 +507,14 @@ public sealed partial class MainForm : Form
 		// The options grid's bag is named by the texts just loaded: it is built here, so it holds the
 		// defaults the presets are saved against and the spec the options page reads (MainForm.20:247).
 		this.PopulateOptionsGrid();
+		// The burn page's methods take the titles their jobs ask under (StartBurn), and the burn
+		// button the checked one's text. The image is the program's own, the default entry [549].
+		this.burnTreeRadioButton.Text = this.amz[1578];
+		this.burnImageRadioButton.Text = this.amz[1604];
+		this.writeImageRadioButton.Text = this.amz[80];
+		this.eraseRadioButton.Text = this.amz[1579];
+		this.OnBurnMethodChanged(this.burnOptionsGroup.Controls[this.burnMethod], EventArgs.Empty);
+		selectedMode = this.amz[549];
 		// Input is enabled again and the cursor restored only at the very end. An exception
 		// anywhere above would leave aud disabled and the wait cursor showing.
 		this.aud.Enabled = true;

@@ -697,6 +697,10 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 	private System.Windows.Forms.PropertyGrid optionsGrid;
 	private System.Windows.Forms.PropertyGrid propertyGrid;
 	private System.Windows.Forms.PropertyGrid unattendPropertyGrid;
+	private System.Windows.Forms.RadioButton burnTreeRadioButton;
+	private System.Windows.Forms.RadioButton burnImageRadioButton;
+	private System.Windows.Forms.RadioButton writeImageRadioButton;
+	private System.Windows.Forms.RadioButton eraseRadioButton;
 	private System.Windows.Forms.RadioButton rbADDriverFilter;
 	private System.Windows.Forms.RadioButton rbIntegrateNU;
 	private System.Windows.Forms.RadioButton rbNewDriverFilter;
@@ -1535,6 +1539,10 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.optionsGrid = new System.Windows.Forms.PropertyGrid();
 		this.propertyGrid = new System.Windows.Forms.PropertyGrid();
 		this.unattendPropertyGrid = new System.Windows.Forms.PropertyGrid();
+		this.burnTreeRadioButton = new System.Windows.Forms.RadioButton();
+		this.burnImageRadioButton = new System.Windows.Forms.RadioButton();
+		this.writeImageRadioButton = new System.Windows.Forms.RadioButton();
+		this.eraseRadioButton = new System.Windows.Forms.RadioButton();
 		this.rbADDriverFilter = new System.Windows.Forms.RadioButton();
 		this.rbIntegrateNU = new System.Windows.Forms.RadioButton();
 		this.rbNewDriverFilter = new System.Windows.Forms.RadioButton();
@@ -1909,6 +1917,16 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 			this.cbxAddFiles, this.cbxSysprep, this.chkAddonsV, this.chkFileCheck, this.cbxMode, this.cbxMuiLoc,
 			this.tvDrivers, this.atransinst,
 		});
+		// burnOptionsGroup: the burn methods, in burnMethod's order; the first is checked.
+		RadioButton[] burnMethods = { this.burnTreeRadioButton, this.burnImageRadioButton, this.writeImageRadioButton, this.eraseRadioButton };
+		for (int i = 0; i < burnMethods.Length; i++)
+		{
+			burnMethods[i].Location = new Point(8, 16 + 24 * i);
+			burnMethods[i].CheckedChanged += this.OnBurnMethodChanged;
+			this.burnOptionsGroup.Controls.Add(burnMethods[i]);
+		}
+		this.burnTreeRadioButton.Checked = true;
+		this.burnOptionsGroup.Height = 120;
 		// tpBurn
 		PlaceControls(this.tpBurn, new Control[] {
 			this.btnCancel, this.burnButton, this.chkVerify, this.optionCheckBox, this.quickEraseCheckBox, this.testWriteCheckBox,

@@ -252,4 +252,19 @@ public sealed partial class MainForm : Form
 		return File.Exists(path) || Directory.Exists(path);
 	}
 	#endregion
+
+	#region Burn page
+	/// <summary>
+	/// The burn page's method buttons, in burnMethod's order (0 burn the tree, 1 burn an image file,
+	/// 2 write an image file, 3 erase): the checked one sets burnMethod, and the burn button takes
+	/// the text RestoreControls gives it for that method.
+	/// </summary>
+	void OnBurnMethodChanged(object sender, EventArgs e)
+	{
+		RadioButton button = (RadioButton)sender;
+		if (!button.Checked) return;
+		burnMethod = burnOptionsGroup.Controls.IndexOf(button);
+		burnButton.Text = elems[burnMethod == 2 ? 33 : burnMethod == 3 ? 1579 : 1578];
+	}
+	#endregion
 }

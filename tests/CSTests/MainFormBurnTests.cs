@@ -31,37 +31,62 @@ public class MainFormBurnTests
 		return progress.Text;
 	}
 
-	// The image method from the burn button, the image's file named in its dialog: the source's tree
-	// is written to it when the references are done, and the button is free again.
+	// A method checked on the burn page, then the burn button clicked.
+	static void Click(MainForm form, string method)
+	{
+		((RadioButton)MainFormHarness.Get(form, method)).Checked = true;
+		MainFormHarness.Call(MainFormHarness.Get(form, "burnButton"), "OnClick", EventArgs.Empty);
+	}
+
+	// "Write an image file" from its button, the image's file named in its dialog: the boot image and
+	// the source's tree are written to it when the references are done, and the button is free again.
 	[Fact]
 	public void ImageMethodWritesTheSourceTreeToTheFileNamedInItsDialog()
 	{
 		string dir = Path.Combine(Path.GetTempPath(), "burn-" + Path.GetRandomFileName()), iso = dir + StringLookup.Get(-1445387745);
 		Directory.CreateDirectory(dir);
 		File.WriteAllText(Path.Combine(dir, "data.bin"), "data");
-		MainForm form = Form(2);
+		MainForm form = MainFormHarness.Loaded();
 		MainForm.sourcePath = dir;
 		string[] labels = (string[])MainFormHarness.Get(typeof(MainForm), "textTable");
-		// the engine's own image, not an outside tool: selectedMode (no slice sets it) at labels[549]
-		typeof(MainForm).GetField("selectedMode", BindingFlags.Static | BindingFlags.NonPublic).SetValue(null, labels[549]);
-		Button button = (Button)MainFormHarness.Get(form, "burnButton");
 		try
 		{
 			MainFormHarness.Accept(iso);
-			MainFormHarness.Call(form, "StartBurn", button, EventArgs.Empty);
+			Click(form, "writeImageRadioButton");
 
 			string done = labels[368] + StringLookup.GetString(-1445439494) + iso;
 			Assert.StartsWith(done, Wait(form, done));
 		}
-		finally { MainForm.sourcePath = string.Empty; typeof(MainForm).GetField("selectedMode", BindingFlags.Static | BindingFlags.NonPublic).SetValue(null, string.Empty); }
+		finally { MainForm.sourcePath = string.Empty; }
 		var ls = Process.Start(new ProcessStartInfo("xorriso", "-indev \"" + iso + "\" -find /") { RedirectStandardOutput = true, RedirectStandardError = true, UseShellExecute = false });
-		string listing = ls.StandardOutput.ReadToEnd();
+		string listing = ls.StandardOutput.ReadToEnd() + ls.StandardError.ReadToEnd();
 		ls.WaitForExit();
-		Assert.True(listing.Contains("/" + StringLookup.Get(-1445232955) + "/data.bin"), listing);
+		Assert.True(listing.Contains("/" + StringLookup.Get(-1445232955) + "/data.bin") && listing.Contains("Boot record  : El Torito"), listing);
+		Button button = (Button)MainFormHarness.Get(form, "burnButton");
 		Assert.True(button.Enabled && button.Text == labels[33]);
 		form.Dispose();
 		File.Delete(iso);
 		Directory.Delete(dir, true);
+	}
+
+	// "Erase" from its button, its question answered: the disc file is blanked.
+	[Fact]
+	public void EraseMethodBlanksTheDisc()
+	{
+		string disc = Path.GetTempFileName();
+		File.WriteAllText(disc, "old session");
+		Environment.SetEnvironmentVariable("MCDB_DISC", disc);
+		MainForm form = MainFormHarness.Loaded();
+		MainFormHarness.Accept();
+		Click(form, "eraseRadioButton");
+
+		string[] labels = (string[])MainFormHarness.Get(typeof(MainForm), "textTable");
+		Assert.Equal(labels[1593], Wait(form, labels[1593]));
+		Assert.Equal(0, new FileInfo(disc).Length);
+		Assert.Equal(labels[1579], ((Button)MainFormHarness.Get(form, "burnButton")).Text);
+		form.Dispose();
+		Environment.SetEnvironmentVariable("MCDB_DISC", null);
+		File.Delete(disc);
 	}
 
 	[Fact]
