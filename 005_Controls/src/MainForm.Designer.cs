@@ -390,7 +390,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 	private System.Windows.Forms.ListBox aun;
 	private System.Windows.Forms.Label auo;
 	private System.Windows.Forms.Label aup;
-	private System.Windows.Forms.CheckBox auq;
 	private System.Windows.Forms.Label auw;
 	private System.Windows.Forms.Label auy;
 	private System.Windows.Forms.Label avd;
@@ -1232,7 +1231,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.aun = new System.Windows.Forms.ListBox();
 		this.auo = new System.Windows.Forms.Label();
 		this.aup = new System.Windows.Forms.Label();
-		this.auq = new System.Windows.Forms.CheckBox();
 		this.auw = new System.Windows.Forms.Label();
 		this.auy = new System.Windows.Forms.Label();
 		this.avd = new System.Windows.Forms.Label();
@@ -1961,7 +1959,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		// tpSlice13
 		PlaceControls(this.tpSlice13, new Control[] {
 			this.aue, this.auh, this.aui, this.auj, this.auk, this.ayo,
-			this.bcg, this.asg, this.aup, this.auq, this.avf, this.bhv,
+			this.bcg, this.asg, this.aup, this.avf, this.bhv,
 			this.atw, this.ayv, this.bfq,
 		});
 		// tpSlice16

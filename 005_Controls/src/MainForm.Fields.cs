@@ -99,7 +99,7 @@ public sealed partial class MainForm : Form
 		specialNodeText = string.Empty, productDescription = string.Empty,
 		osDescription = string.Empty, secondaryEntry = string.Empty, primaryEntry = string.Empty,
 		hotFixW7 = string.Empty, vServicePack = string.Empty, scriptValue = string.Empty,
-		mStatusPrefix = string.Empty, sourceLabel = string.Empty, nBase = string.Empty, dir = string.Empty,
+		mStatusPrefix = string.Empty, sourceLabel = string.Empty, dir = string.Empty,
 		defaultFolderName = string.Empty;
 	string appTitle = string.Empty, defaultLocale = string.Empty,
 		defaultLocaleName = string.Empty, systemLocale = string.Empty, systemLocaleName = string.Empty,

@@ -147,6 +147,14 @@ public sealed partial class MainForm : Form
 	// runs before a burn (eraseBeforeBurn), the erase's end goes on to the references and the burn.
 	ref int radioAction => ref burnMethod;
 	ref bool mGenerateReferences => ref eraseBeforeBurn;
+	// The task page's "Integrate" box: RunUpdate (MainForm.13) runs the update queue only while auq is
+	// checked, and chkIntegrate is read only by OnOptionsChanged's "is any task ticked" test (MainForm.15).
+	ref CheckBox auq => ref chkIntegrate;
+	// ApplyOptions (MainForm.6) copies the run's own preset (textTable[450]) from tRoot, the presets
+	// folder, to nBase + separator + the same names, after moving files of those names there aside. So
+	// nBase is a folder stored without its separator, as sourcePath is, and not the presets folder (the
+	// move would take the template away before the copy); the folder the run works on is the source.
+	internal static ref string nBase => ref sourcePath;
 	// The Windows folder, written between the same keys as winDir (MainForm.9:97).
 	static string anx => windowsDirectory;
 

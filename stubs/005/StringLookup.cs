@@ -8,6 +8,7 @@
 // - the preset files' suffix, which the preset list cuts off again with GetFileNameWithoutExtension:
 //   one extension, "." and the placeholder's numbers joined by "-"; the preset folder's search
 //   pattern and the preset dialogs' filter match that suffix;
+// - the separator of the program's own "text|path" list lines, which the readers split on '|': "|";
 // - a search pattern whose hits the code only lists, reads or adds (none deletes, renames or skips
 //   them): a bare wildcard. Search patterns whose hits are deleted, renamed or left out keep the
 //   placeholder, which matches only a file of that name.
@@ -15,6 +16,7 @@ public static class StringLookup
 {
 	const int PresetSuffix = -1445447072, PresetPattern = -1445027191, PresetFilter = -1445023983;
 	static readonly int[] Filters = { -1445416226, -1445386771, -1445026390, -1445024026, -1445023986, -1445024503, -1445024306, -1445024869 };
+	const int FieldSeparator = -1445459727;
 	static readonly int[] Wildcards = { -1445455101, -1445024410 };
 
 	public static string Get(int key)
@@ -25,6 +27,7 @@ public static class StringLookup
 		if (key == PresetPattern) return "*" + Get(PresetSuffix);
 		if (key == PresetFilter) return placeholder + "|*" + Get(PresetSuffix);
 		if (System.Array.IndexOf(Filters, key) >= 0) return placeholder + "|*";
+		if (key == FieldSeparator) return "|";
 		if (System.Array.IndexOf(Wildcards, key) >= 0) return "*";
 		return placeholder;
 	}

@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Specialized;
 using System.IO;
+using System.Linq;
 using System.Reflection;
 using System.Threading;
 using System.Windows.Forms;
@@ -18,6 +19,7 @@ public class MainFormRunTests
 	public void RunFromAFreshFormWritesTheAnswerFileAndTheListsTheSourceLoaded()
 	{
 		string dir = MainFormHarness.NewSource(), cwd = Environment.CurrentDirectory, profile = StringLookup.btg(-1445320164), list = StringLookup.Get(-1445420710);
+		string patch = Path.Combine(Path.GetDirectoryName(dir), "p" + StringLookup.btg(-1445404389) + StringLookup.btg(-1445447072));
 		string[] table = (string[])MainFormHarness.Get(typeof(MainForm), "textTable");
 		// the profile's section the answer file's accounts go into
 		File.WriteAllText(Path.Combine(dir, profile), "[" + StringLookup.btg(-1445419479) + "]\r\n");
@@ -46,9 +48,13 @@ public class MainFormRunTests
 			foreach (string box in new[] { "atc", "ate", "atg" }) C<ComboBox>(form, box).SelectedIndex = C<ComboBox>(form, box).Items.Add(box == "ate" ? "1024x768" : table[549]);
 			C<CheckBox>(form, "chkSettings").Checked = true;
 			typeof(MainForm).GetField("skipConfirmation", Static).SetValue(null, true);
-			// the grid's option that copies the language templates, off as the user may set it
-			object bag = MainFormHarness.Get(form, "optionSettings");
-			System.ComponentModel.TypeDescriptor.GetProperties(bag)[table[857]].SetValue(bag, table[623]);
+			// "Integrate" ticked, and an update package of the user's, a one-file patch, added from the update list's button
+			File.WriteAllText(patch, "patch");
+			// the package list's file the source holds, as the run's update pass expects
+			File.WriteAllText(Path.Combine(dir, StringLookup.btg(-1445412874)), "");
+			C<CheckBox>(form, "chkIntegrate").Checked = true;
+			MainFormHarness.Accept(patch);
+			MainFormHarness.Call(form, "OnAddFilesClick", form, EventArgs.Empty);
 			// one file in the (enabled) file list and its box ticked: the run takes the file list's branch
 			C<ListView>(form, "fileList").Items.Add(new FileEntry("f", Path.Combine(dir, "f")));
 			C<CheckBox>(form, "aui").Checked = true;
@@ -72,6 +78,11 @@ public class MainFormRunTests
 			// the start saved the session as the run's own preset (PrepareTarget = SaveSession)
 			Assert.True(File.Exists(preset) && File.Exists(main));
 			File.Delete(main); File.Delete(preset);
+			// the patch put into the source and listed as done; the run's preset copied into the source, not the root
+			Assert.Equal("patch", File.ReadAllText(Path.Combine(dir, Path.GetFileName(patch))));
+			Assert.Equal(new object[] { Path.GetFileName(patch) }, C<ListBox>(form, "aun").Items.Cast<object>());
+			string copy = table[450] + StringLookup.Get(-1445447072);
+			Assert.True(File.Exists(Path.Combine(dir, copy)) && !File.Exists(Path.DirectorySeparatorChar + copy));
 		}
 		finally { aip.Clear(); Environment.CurrentDirectory = cwd; MainForm.sourcePath = MainForm.workingFolder = string.Empty; form.Dispose(); }
 		// the answer file: the pinned accounts, the name, the product key boxes, the screen settings

@@ -31,6 +31,9 @@ public class MainFormTreeTests
 		Assert.Equal(new[] { string.Empty, "kept=1" }, MainForm.entrySC.Cast<string>());
 		Assert.Equal(new[] { "kept" }, MainForm.primaryEntries.Cast<string>());
 
+		// "Check all" ticks every component, not only the top nodes.
+		MainFormHarness.Call(MainFormHarness.Get(form, "checkAllNodesButton"), "OnClick", EventArgs.Empty);
+		Assert.All(tree.Nodes.Cast<TreeNode>().SelectMany(c => c.Nodes.Cast<TreeNode>()), n => Assert.Equal(NodeKind.NodeCheckState.Checked, tree.GetCheckState(n)));
 		MainForm.entrySC.Clear(); MainForm.primaryEntries.Clear(); MainForm.sourcePath = string.Empty;
 		form.Dispose();
 		Directory.Delete(folder, true);

@@ -39,14 +39,7 @@ namespace Gui
 		public NodeKind.NodeCheckState GetStatus(TreeNode node) {return GetCheckState(node);}
 		public NodeKind.NodeCheckState bzp(TreeNode node) {return GetCheckState(node);}
 
-		/// <summary>
-		/// Sets this node alone, then brings its parents in line.
-		/// </summary>
-		public void SetCheckState(TreeNode node, NodeKind.NodeCheckState state)
-		{
-			Store(node, state);
-			UpdateParents(node);
-		}
+		public void SetCheckState(TreeNode node, NodeKind.NodeCheckState state) {SetNodeState(node, state);}
 
 		/// <summary>
 		/// Sets this node and every node below it, then brings its parents in line.
