@@ -53,10 +53,10 @@ public sealed partial class MainForm : Form
     {
         // The snapshot is taken before the new files are added, so it holds only the items already
         // in the list. Each entry is the text, a separator and the lower-cased payload.
-        itemSnapshot = new string[itemList.Items.Count];
-        for (var a = 0; a < itemList.Items.Count; a++)
+        itemSnapshot = new string[payloadList.Items.Count];
+        for (var a = 0; a < payloadList.Items.Count; a++)
         {
-            var b = (PayloadListItem)itemList.Items[a];
+            var b = (PayloadListItem)payloadList.Items[a];
             itemSnapshot[a] = b.Text + StringLookup.Get(-1445459727) + b.Payload().ToLowerInvariant();
             b = null;
         }
@@ -119,8 +119,8 @@ public sealed partial class MainForm : Form
     {
         // Moving works only for a single selection. Down is disabled on the last item and up on
         // the first.
-        moveDownButton.Enabled = moveDownMenuItem.Enabled = (itemList.SelectedItems.Count == 1 && (itemList.SelectedItems[0]).Index < itemList.Items.Count - 1);
-        moveUpButton.Enabled = moveUpMenuItem.Enabled = (itemList.SelectedItems.Count == 1 && (itemList.SelectedItems[0]).Index > 0);
+        moveDownButton.Enabled = moveDownMenuItem.Enabled = (payloadList.SelectedItems.Count == 1 && (payloadList.SelectedItems[0]).Index < payloadList.Items.Count - 1);
+        moveUpButton.Enabled = moveUpMenuItem.Enabled = (payloadList.SelectedItems.Count == 1 && (payloadList.SelectedItems[0]).Index > 0);
     }
 
     /// <summary>

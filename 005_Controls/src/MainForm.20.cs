@@ -150,7 +150,7 @@ public sealed partial class MainForm : Form
             char[] trimChars = new char[] { '"' };
             text = text.Trim(trimChars);
         }
-        this.entryList.Items.Add(text);
+        this.entryList.Items.Add(new ListEntry2(text, text));
         this.entryBox.Text = string.Empty;
     }
 

@@ -139,8 +139,9 @@ public sealed partial class MainForm : Form
 	// Inferred from callers (ConfigUtil.2, beside SetEntryMode): sets the entry's start mode to
 	// 4, the disabled one, when asked.
 	internal static void DisableEntry(string entry, bool disable) { if (disable) SetEntryMode(entry, 4); }
-	// AddFilesFromDialog (MainForm.21) adds the picked files as ScanDirectoryForFiles does, with notices.
-	void AddAddons(string location, bool silentMode) { AddFileIfNew(location, silentMode); }
+	// AddFilesFromDialog (MainForm.21) adds the picked files to the add-ons page's list (payloadList,
+	// MainForm.Joins), as the other adds to it do: the snapshot of the list, then AddFileToList.
+	void AddAddons(string location, bool silentMode) { BuildFileList2(); AddFileToList(location, silentMode); }
 	// MainForm.19's check-all/uncheck-all handlers end with this where MainForm.18's same handlers call RefreshTreeView.
 	void UpdateSelectionSummary() { RefreshTreeView(); }
 	// The full rebuild of the entry list, as OnReloadClick in the same slice does.

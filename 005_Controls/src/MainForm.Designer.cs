@@ -630,9 +630,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 	private System.Windows.Forms.ListView imageListView;
 	private System.Windows.Forms.ListView integrationAddonsList;
 	private System.Windows.Forms.ListView itemsListView;
-	private System.Windows.Forms.ListView lAddonsListview;
 	private System.Windows.Forms.ListView lbDriverList;
-	private System.Windows.Forms.ListView lCustomizationsListview;
 	private System.Windows.Forms.ListView lstFiles;
 	private System.Windows.Forms.ListView lvItems;
 	private System.Windows.Forms.ListView lvOEMFiles;
@@ -1471,9 +1469,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.imageListView = new System.Windows.Forms.ListView();
 		this.integrationAddonsList = new System.Windows.Forms.ListView();
 		this.itemsListView = new System.Windows.Forms.ListView();
-		this.lAddonsListview = new System.Windows.Forms.ListView();
 		this.lbDriverList = new System.Windows.Forms.ListView();
-		this.lCustomizationsListview = new System.Windows.Forms.ListView();
 		this.lstFiles = new System.Windows.Forms.ListView();
 		this.lvItems = new System.Windows.Forms.ListView();
 		this.lvOEMFiles = new System.Windows.Forms.ListView();
@@ -1696,7 +1692,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 			this.asm, this.atransinst, this.atw, this.axs, this.ayv,
 			this.bbk, this.bbl, this.bhe, this.chkTreeGeneralTweak, this.compList,
 			this.driverResultList, this.entryList, this.featureListView, this.fileList, this.groupList,
-			this.imageListView, this.integrationAddonsList, this.itemsListView, this.lAddonsListview, this.lbDriverList, this.lCustomizationsListview,
+			this.imageListView, this.integrationAddonsList, this.itemsListView, this.lbDriverList,
 			this.lstFiles, this.lvItems, this.lvOEMFiles, this.packageList,
 			this.payloadList, this.presetList, this.resultList, this.secondaryListView, this.sessionTextures,
 			this.unattendFileList, this.unattendListBox,
@@ -1713,7 +1709,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 			this.atw, this.axs, this.ayv, this.bbk, this.bbl,
 			this.bhe, this.chkTreeGeneralTweak, this.compList, this.driverResultList, this.entryList, this.featureListView,
 			this.fileList, this.groupList, this.imageListView, this.integrationAddonsList, this.itemsListView,
-			this.lAddonsListview, this.lbDriverList, this.lCustomizationsListview, this.lstFiles,
+			this.lbDriverList, this.lstFiles,
 			this.lvItems, this.lvOEMFiles, this.packageList, this.payloadList, this.presetList,
 			this.resultList, this.secondaryListView, this.sessionTextures, this.unattendFileList, this.unattendListBox,
 			this.detailsGrid, this.optionsGrid, this.propertyGrid, this.unattendPropertyGrid, this.bfq,
@@ -1727,6 +1723,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.resultList.Columns.AddRange(new ColumnHeader[] { new ColumnHeader(), new ColumnHeader(), new ColumnHeader(), new ColumnHeader(), new ColumnHeader(), new ColumnHeader() });
 		this.driverResultList.Columns.AddRange(new ColumnHeader[] { new ColumnHeader() });
 		this.asm.Columns.AddRange(new ColumnHeader[] { new ColumnHeader() });
+		this.payloadList.Columns.AddRange(new ColumnHeader[] { new ColumnHeader() });
 		this.packageList.Columns.AddRange(new ColumnHeader[] { this.packageNameColumn, this.detailsColumn });
 		// Item slots whose texts HandleLoadClick sets by index.
 		this.aws.Items.AddRange(new object[] { string.Empty });
@@ -1768,7 +1765,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.compMenu.Items.Add(this.compDeleteMenuItem);
 		this.compList.ContextMenuStrip = this.compMenu;
 		this.itemMenu.Items.AddRange(new ToolStripItem[] { this.moveUpMenuItem, this.moveDownMenuItem });
-		this.payloadList.ContextMenuStrip = this.itemMenu;
 		// The items of these menus are added when they open (BuildContextMenu, OnContextMenuOpening,
 		// OnListContextMenuOpening, OnFileContextMenuOpening).
 		this.lCustomizationsListview.ContextMenuStrip = this.lCustomizationsContextMenu;
@@ -1849,7 +1845,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 			this.aboutButton, this.addButton, this.addEntryButton, this.addItemButton, this.editEntryButton, this.moveDownButton,
 			this.moveUpButton, this.refreshSectionButton, this.removeEntryButton, this.removeItemButton, this.renamePresetButton, this.trayButton,
 			this.enableCheck, this.mainCombo, this.modeCombo, this.busyStatus, this.busyAnimation, this.nextFieldLabel,
-			this.entryList, this.groupList, this.packageList, this.payloadList, this.iconPanel1, this.iconPanel2,
+			this.entryList, this.groupList, this.packageList, this.iconPanel1, this.iconPanel2,
 			this.iconPanel3, this.iconPanel4, this.detailsGrid, this.entryBox, this.keyBox1, this.keyBox2,
 			this.keyBox3, this.keyBox4, this.keyBox5, this.linkedControlA, this.linkedControlB, this.linkedControlC,
 			this.nextFieldBox,
@@ -1861,7 +1857,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		// tpAddons
 		PlaceControls(this.tpAddons, new Control[] {
 			this.customizationsAddButton, this.customizationsRemoveButton, this.integrationAddonsAdd, this.integrationAddonsRemove, this.scanFolderButton, this.integrationAddonsList,
-			this.lAddonsListview, this.lCustomizationsListview,
+			this.payloadList,
 		});
 		// tpDrivers
 		PlaceControls(this.tpDrivers, new Control[] {
@@ -2025,6 +2021,10 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 			this.compPath, this.compRawPass, this.compRelDescr, this.integrationpassTxt,
 		});
 		this.compDetailsTab.Enabled = false;
+		// What acts on the selected item starts disabled; the lists' selection handlers enable it.
+		this.editEntryButton.Enabled = this.removeEntryButton.Enabled = this.moveUpButton.Enabled = this.moveDownButton.Enabled = false;
+		this.moveUpMenuItem.Enabled = this.moveDownMenuItem.Enabled = this.compDeleteMenuItem.Enabled = false;
+		this.compRemoveButton.Enabled = this.integrationAddonsRemove.Enabled = this.presetActionButton.Enabled = false;
 		//
 		// Events
 		//
@@ -2098,7 +2098,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.addFileMenuItem.Click += this.OnAddFileClicked;
 		this.addFolderMenuItem.Click += this.OnAddFolderClicked;
 		this.addButton.MouseUp += this.OnContextMenuOpening;
-		this.payloadList.SelectedIndexChanged += this.UpdateSelectionDetails;
+		this.itemsListView.SelectedIndexChanged += this.UpdateSelectionDetails;
 		this.payloadList.SelectedIndexChanged += this.UpdateMoveButtons;
 		this.addItemButton.Click += this.OnSwitchToDetails;
 		this.removeItemButton.Click += this.OnClearSelection;

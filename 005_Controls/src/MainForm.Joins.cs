@@ -191,6 +191,12 @@ public sealed partial class MainForm : Form
 	// SaveSession writes the same section from wuLst: the inverted first flag, three flags, then
 	// each PayloadListItem's path (MainForm.4:389-402), what ApplyProfile reads back here.
 	ListView wuLst => payloadList;
+	// The add-ons page (MainForm.21) removes from lCustomizationsListview, reports the MD5 of its
+	// PayloadListItems' paths and builds its menu, and sorts lAddonsListview by column; its add
+	// (AddAddons) is ApplyProfile's AddAddon: the PayloadListItems are the ones AddFileToList puts
+	// into payloadList, the add-ons list.
+	ref ListView lCustomizationsListview => ref payloadList;
+	ListView lAddonsListview => payloadList;
 	// ApplyProfile clears hotfixListView and then adds each hotfix line through AddHotfix(name,
 	// flag, text), the call slot of AddPackage; AddFileByPath (MainForm.20) lists packages in
 	// packageList the same way, once through AddPackage and, when the companion file is beside the

@@ -6,7 +6,7 @@ using System.Windows.Forms;
 public sealed partial class MainForm : Form
 {
 	/// <summary>
-	/// Adds a file to the update list (itemList) as a PayloadListItem that shows its file name and
+	/// Adds a file to the update list (payloadList) as a PayloadListItem that shows its file name and
 	/// keeps its path as the payload, which the run later reads back as "text|path" (MainForm.11).
 	/// The callers run BuildFileList2 just before, so itemSnapshot holds every item already listed
 	/// as text, separator and lower-cased path: a path found there, in any case, is not added twice.
@@ -20,7 +20,7 @@ public sealed partial class MainForm : Form
 			if (item.EndsWith(entry))
 				return;
 		}
-		itemList.Items.Add(new PayloadListItem(file, Path.GetFileName(file)));
+		payloadList.Items.Add(new PayloadListItem(file, Path.GetFileName(file)));
 	}
 
 	/// <summary>

@@ -470,7 +470,8 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 	Color warningColor = Color.FromArgb(220, 0, 40);
 
 	// dedicated collections
-	ref ListView itemList => ref payloadList;
+	// MainForm.20 edits the tweak items (ItemData tags, renumbered as MainForm.2 numbers itemsListView).
+	ref ListView itemList => ref itemsListView;
 	StringCollection secondaryEntries = new StringCollection();
 	StringCollection infLines = new StringCollection();
 	StringCollection keyboardEntries = new StringCollection();

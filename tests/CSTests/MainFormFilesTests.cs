@@ -1,3 +1,8 @@
+using System;
+using System.IO;
+using System.Linq;
+using System.Reflection;
+using System.Security.Cryptography;
 using System.Windows.Forms;
 using Xunit;
 
@@ -20,5 +25,47 @@ public class MainFormFilesTests
 		Assert.Equal("Update.exe", list.Items[0].Text);
 		Assert.Equal("/tmp/Fixes/Update.exe", ((PayloadListItem)list.Items[0]).Payload());
 		form.Dispose();
+	}
+
+	// The add-ons page from its controls: two files added with its add button are listed there; with
+	// both selected, the checksum entry of the list's menu reports each one's MD5, and the remove
+	// button takes the selected one out.
+	[Fact]
+	public void AddonsPageListsItsFilesReportsTheirChecksumsAndRemovesThem()
+	{
+		MainForm form = MainFormHarness.Loaded();
+		ListView list = (ListView)MainFormHarness.Get(form, "lAddonsListview");
+		Assert.NotEqual(IntPtr.Zero, list.Handle);
+		string[] files = { Path.GetTempFileName(), Path.GetTempFileName() };
+		foreach (string file in files)
+		{
+			File.WriteAllText(file, file);
+			MainFormHarness.Accept(file);
+			MainFormHarness.Call(MainFormHarness.Get(form, "customizationsAddButton"), "OnClick", EventArgs.Empty);
+		}
+		Assert.Equal(files.Select(Path.GetFileName), list.Items.Cast<ListViewItem>().Select(i => i.Text));
+
+		foreach (ListViewItem item in list.Items) item.Selected = true;
+		MainFormHarness.Call(list, "OnMouseUp", new MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0));
+		string report = null;
+		var timer = new Timer { Interval = 100 };
+		timer.Tick += delegate
+		{
+			Form box = Application.OpenForms.Cast<Form>().LastOrDefault(f => f.Modal);
+			if (box == null) return;
+			timer.Dispose();
+			report = (string)box.GetType().GetField("msgbox_text", BindingFlags.Instance | BindingFlags.NonPublic).GetValue(box);
+			((Button)box.AcceptButton).PerformClick();
+		};
+		timer.Start();
+		MainFormHarness.Call(((ContextMenuStrip)list.ContextMenuStrip).Items[0], "OnClick", EventArgs.Empty);
+		foreach (string file in files)
+			Assert.True(report.Replace("-", string.Empty).Contains(string.Concat(MD5.Create().ComputeHash(File.ReadAllBytes(file)).Select(b => b.ToString("X2")))), report);
+
+		list.Items[0].Selected = false;
+		MainFormHarness.Call(MainFormHarness.Get(form, "customizationsRemoveButton"), "OnClick", EventArgs.Empty);
+		Assert.Equal(Path.GetFileName(files[0]), list.Items.Cast<ListViewItem>().Single().Text);
+		form.Dispose();
+		foreach (string file in files) File.Delete(file);
 	}
 }

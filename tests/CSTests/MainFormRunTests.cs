@@ -55,6 +55,9 @@ public class MainFormRunTests
 			C<CheckBox>(form, "chkIntegrate").Checked = true;
 			MainFormHarness.Accept(patch);
 			MainFormHarness.Call(form, "OnAddFilesClick", form, EventArgs.Empty);
+			// an entry typed into the entry page's box and added with its button
+			C<Control>(form, "entryBox").Text = "typed";
+			MainFormHarness.Call(C<Button>(form, "addEntryButton"), "OnClick", EventArgs.Empty);
 			// one file in the (enabled) file list and its box ticked: the run takes the file list's branch
 			C<ListView>(form, "fileList").Items.Add(new FileEntry("f", Path.Combine(dir, "f")));
 			C<CheckBox>(form, "aui").Checked = true;
