@@ -1,7 +1,6 @@
 using System;
 using System.IO;
 using System.Linq;
-using System.Reflection;
 using System.Security.Cryptography;
 using System.Windows.Forms;
 using Xunit;
@@ -47,18 +46,9 @@ public class MainFormFilesTests
 
 		foreach (ListViewItem item in list.Items) item.Selected = true;
 		MainFormHarness.Call(list, "OnMouseUp", new MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0));
-		string report = null;
-		var timer = new Timer { Interval = 100 };
-		timer.Tick += delegate
-		{
-			Form box = Application.OpenForms.Cast<Form>().LastOrDefault(f => f.Modal);
-			if (box == null) return;
-			timer.Dispose();
-			report = (string)box.GetType().GetField("msgbox_text", BindingFlags.Instance | BindingFlags.NonPublic).GetValue(box);
-			((Button)box.AcceptButton).PerformClick();
-		};
-		timer.Start();
+		MainFormHarness.Accept();
 		MainFormHarness.Call(((ContextMenuStrip)list.ContextMenuStrip).Items[0], "OnClick", EventArgs.Empty);
+		string report = MainFormHarness.LastMessage;
 		foreach (string file in files)
 			Assert.True(report.Replace("-", string.Empty).Contains(string.Concat(MD5.Create().ComputeHash(File.ReadAllBytes(file)).Select(b => b.ToString("X2")))), report);
 

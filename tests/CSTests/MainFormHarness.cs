@@ -74,6 +74,9 @@ static class MainFormHarness
 		Application.DoEvents();
 	}
 
+	// The text of the last message box Accept answered (Mono's MessageBoxForm keeps it in msgbox_text).
+	public static string LastMessage;
+
 	// Answers the next dialogs, one per name, the way a user accepts them: the name typed into the
 	// dialog's name box (a file dialog's editable combo, else its first text box) where one is given,
 	// then its accept button.
@@ -94,6 +97,8 @@ static class MainFormHarness
 				Control box = dialog.Controls.OfType<ComboBox>().FirstOrDefault(c => c.GetType() == typeof(ComboBox) && c.DropDownStyle == ComboBoxStyle.DropDown);
 				(box ?? dialog.Controls.OfType<TextBox>().First()).Text = name;
 			}
+			FieldInfo message = dialog.GetType().GetField("msgbox_text", BindingFlags.Instance | BindingFlags.NonPublic);
+			if (message != null) LastMessage = (string)message.GetValue(dialog);
 			((Button)dialog.AcceptButton).PerformClick();
 		};
 		timer.Start();
