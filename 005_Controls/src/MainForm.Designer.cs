@@ -66,7 +66,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 	private System.Windows.Forms.Button removeEntryButton;
 	private System.Windows.Forms.Button removeItemButton;
 	private System.Windows.Forms.Button renameButton;
-	private System.Windows.Forms.Button renamePresetButton;
 	private System.Windows.Forms.Button scanFolderButton;
 	private System.Windows.Forms.Button searchButton;
 	private System.Windows.Forms.Button settingsButton;
@@ -309,7 +308,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 	private System.Windows.Forms.ContextMenu presetContextMenu;
 	private System.Windows.Forms.ContextMenuStrip addMenu;
 	private System.Windows.Forms.ContextMenuStrip compMenu;
-	private System.Windows.Forms.ContextMenuStrip itemMenu;
 	private System.Windows.Forms.ContextMenuStrip lCustomizationsContextMenu;
 	private System.Windows.Forms.ContextMenuStrip trayMenu;
 	private GradientLabel busyStatus;
@@ -905,7 +903,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.removeEntryButton = new System.Windows.Forms.Button();
 		this.removeItemButton = new System.Windows.Forms.Button();
 		this.renameButton = new System.Windows.Forms.Button();
-		this.renamePresetButton = new System.Windows.Forms.Button();
 		this.scanFolderButton = new System.Windows.Forms.Button();
 		this.searchButton = new System.Windows.Forms.Button();
 		this.settingsButton = new System.Windows.Forms.Button();
@@ -1148,7 +1145,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.presetContextMenu = new System.Windows.Forms.ContextMenu();
 		this.addMenu = new System.Windows.Forms.ContextMenuStrip();
 		this.compMenu = new System.Windows.Forms.ContextMenuStrip();
-		this.itemMenu = new System.Windows.Forms.ContextMenuStrip();
 		this.lCustomizationsContextMenu = new System.Windows.Forms.ContextMenuStrip();
 		this.trayMenu = new System.Windows.Forms.ContextMenuStrip();
 		this.busyStatus = new GradientLabel();
@@ -1685,6 +1681,14 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.components.Add(this.mBurner);
 		this.mainTabs.SuspendLayout();
 		this.SuspendLayout();
+		// Columns that the code sizes or reads by index.
+		this.entryList.Columns.AddRange(new ColumnHeader[] { new ColumnHeader(), new ColumnHeader() });
+		this.integrationAddonsList.Columns.AddRange(new ColumnHeader[] { new ColumnHeader(), new ColumnHeader() });
+		this.presetList.Columns.AddRange(new ColumnHeader[] { new ColumnHeader(), new ColumnHeader() });
+		this.resultList.Columns.AddRange(new ColumnHeader[] { new ColumnHeader(), new ColumnHeader(), new ColumnHeader(), new ColumnHeader(), new ColumnHeader(), new ColumnHeader() });
+		this.driverResultList.Columns.AddRange(new ColumnHeader[] { new ColumnHeader() });
+		this.asm.Columns.AddRange(new ColumnHeader[] { new ColumnHeader() });
+		this.packageList.Columns.AddRange(new ColumnHeader[] { this.packageNameColumn, this.detailsColumn });
 		//
 		// Lists, trees and grids: details view with whole-row selection, and a larger size.
 		//
@@ -1701,6 +1705,9 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 			list.View = View.Details;
 			list.FullRowSelect = true;
 			list.HideSelection = false;
+			// In details view a list without a column draws none of its items.
+			if (list.Columns.Count == 0)
+				list.Columns.Add(string.Empty, 340);
 		}
 		foreach (Control box in new Control[] {
 			this.azd, this.componentTree, this.featureTree, this.trTask,
@@ -1716,15 +1723,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 			this.nodeTree,
 		})
 			box.Size = new Size(360, 160);
-		// Columns that the code sizes or reads by index.
-		this.entryList.Columns.AddRange(new ColumnHeader[] { new ColumnHeader(), new ColumnHeader() });
-		this.integrationAddonsList.Columns.AddRange(new ColumnHeader[] { new ColumnHeader(), new ColumnHeader() });
-		this.presetList.Columns.AddRange(new ColumnHeader[] { new ColumnHeader(), new ColumnHeader() });
-		this.resultList.Columns.AddRange(new ColumnHeader[] { new ColumnHeader(), new ColumnHeader(), new ColumnHeader(), new ColumnHeader(), new ColumnHeader(), new ColumnHeader() });
-		this.driverResultList.Columns.AddRange(new ColumnHeader[] { new ColumnHeader() });
-		this.asm.Columns.AddRange(new ColumnHeader[] { new ColumnHeader() });
-		this.payloadList.Columns.AddRange(new ColumnHeader[] { new ColumnHeader() });
-		this.packageList.Columns.AddRange(new ColumnHeader[] { this.packageNameColumn, this.detailsColumn });
 		// Item slots whose texts HandleLoadClick sets by index.
 		this.aws.Items.AddRange(new object[] { string.Empty });
 		this.bcs.Items.AddRange(new object[] { string.Empty });
@@ -1764,7 +1762,6 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.trayIcon.ContextMenuStrip = this.trayMenu;
 		this.compMenu.Items.Add(this.compDeleteMenuItem);
 		this.compList.ContextMenuStrip = this.compMenu;
-		this.itemMenu.Items.AddRange(new ToolStripItem[] { this.moveUpMenuItem, this.moveDownMenuItem });
 		// The items of these menus are added when they open (BuildContextMenu, OnContextMenuOpening,
 		// OnListContextMenuOpening, OnFileContextMenuOpening).
 		this.lCustomizationsListview.ContextMenuStrip = this.lCustomizationsContextMenu;
@@ -1804,7 +1801,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		// tpSource
 		PlaceControls(this.tpSource, new Control[] {
 			this.updateButton, this.firstOptionCheck, this.secondOptionCheck, this.detailLevelCombo, this.logLevelCombo, this.selectionCombo,
-			this.sourcePathCombo, this.titleLabel, this.itemsListView, this.secondaryListView, this.integrateButton, this.infoPanel,
+			this.sourcePathCombo, this.titleLabel, this.secondaryListView, this.integrateButton, this.infoPanel,
 			this.nameBox, this.sourcePathTextBox,
 		});
 		// tpComponents
@@ -1843,9 +1840,9 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		// tpSession
 		PlaceControls(this.tpSession, new Control[] {
 			this.aboutButton, this.addButton, this.addEntryButton, this.addItemButton, this.editEntryButton, this.moveDownButton,
-			this.moveUpButton, this.refreshSectionButton, this.removeEntryButton, this.removeItemButton, this.renamePresetButton, this.trayButton,
+			this.moveUpButton, this.refreshSectionButton, this.removeEntryButton, this.removeItemButton, this.trayButton,
 			this.enableCheck, this.mainCombo, this.modeCombo, this.busyStatus, this.busyAnimation, this.nextFieldLabel,
-			this.entryList, this.groupList, this.packageList, this.iconPanel1, this.iconPanel2,
+			this.entryList, this.itemsListView, this.groupList, this.packageList, this.iconPanel1, this.iconPanel2,
 			this.iconPanel3, this.iconPanel4, this.detailsGrid, this.entryBox, this.keyBox1, this.keyBox2,
 			this.keyBox3, this.keyBox4, this.keyBox5, this.linkedControlA, this.linkedControlB, this.linkedControlC,
 			this.nextFieldBox,
@@ -2099,12 +2096,14 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.addFolderMenuItem.Click += this.OnAddFolderClicked;
 		this.addButton.MouseUp += this.OnContextMenuOpening;
 		this.itemsListView.SelectedIndexChanged += this.UpdateSelectionDetails;
+		// Runs once UpdateSelectionDetails has given the grid the selected items; wired to the grid's
+		// SelectedObjectsChanged it would run again on each of its own Refresh() calls.
+		this.itemsListView.SelectedIndexChanged += this.ApplyReadOnlyToSelection;
 		this.payloadList.SelectedIndexChanged += this.UpdateMoveButtons;
 		this.addItemButton.Click += this.OnSwitchToDetails;
 		this.removeItemButton.Click += this.OnClearSelection;
 		this.detailsGrid.PropertyValueChanged += this.OnPropertyChanged;
 		this.detailsGrid.KeyDown += this.OnGridKeyDown;
-		this.detailsGrid.SelectedObjectsChanged += this.ApplyReadOnlyToSelection;
 		this.groupList.Enter += this.OnListFocusChanged;
 		this.payloadList.DragDrop += this.OnFileDrop;
 		this.payloadList.DragEnter += this.OnFileDragEnter;
@@ -2115,7 +2114,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.packageList.Resize += this.OnResize;
 		this.aboutButton.Click += this.OnAboutClicked;
 		this.componentTree.MouseDown += this.OnTreeMouseDown2;
-		this.renamePresetButton.Click += this.OnRenameClicked;
+		this.presetActionButton.Click += this.OnRenameClicked;
 		this.invertFeaturesButton.Click += this.InvertTreeChecks;
 		this.reloadButton.Click += this.OnReloadClick;
 		this.expandFeaturesButton.Click += this.OnExpandAllClick2;
@@ -2174,6 +2173,12 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.customizationsAddButton.Click += this.AddFilesFromDialog;
 		this.aboutMenuItem.Click += this.ShowAbout;
 		this.lCustomizationsListview.MouseUp += this.BuildContextMenu;
+		// The same menu offers the update queue's move entries, which UpdateMoveButtons enables.
+		this.lCustomizationsListview.MouseUp += delegate
+		{
+			if (this.lCustomizationsContextMenu.Items.Count > 0)
+				this.lCustomizationsContextMenu.Items.AddRange(new ToolStripItem[] { this.moveUpMenuItem, this.moveDownMenuItem });
+		};
 		this.compAddButton.Click += this.OnAddClick;
 		this.compRemoveButton.Click += this.DeleteSelectedEntry;
 		this.compDeleteMenuItem.Click += this.DeleteSelectedEntry;

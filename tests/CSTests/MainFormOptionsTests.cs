@@ -2,6 +2,7 @@ using System;
 using System.Collections.Specialized;
 using System.ComponentModel;
 using System.IO;
+using System.Linq;
 using System.Reflection;
 using System.Windows.Forms;
 using Xunit;
@@ -67,5 +68,41 @@ public class MainFormOptionsTests
 			form.Dispose();
 			File.Delete(path);
 		}
+	}
+
+	// The session page's items from its add button: each click lists a new numbered item and selects
+	// it, a selected item shows in detailsGrid, and a value its rule refuses, typed into the grid,
+	// brings the message and is put back (the harness's name patterns match no value).
+	[Fact]
+	public void AddedItemsAreNumberedShownInTheGridAndARefusedValueIsPutBack()
+	{
+		MainForm form = MainFormHarness.Loaded();
+		string[] texts = (string[])MainFormHarness.Get(typeof(MainForm), "textTable");
+		ListView items = (ListView)MainFormHarness.Get(form, "itemsListView");
+		PropertyGrid grid = (PropertyGrid)MainFormHarness.Get(form, "detailsGrid");
+		Assert.NotEqual(IntPtr.Zero, items.Handle);
+		for (int i = 0; i < 3; i++)
+			MainFormHarness.Call(MainFormHarness.Get(form, "addItemButton"), "OnClick", EventArgs.Empty);
+		Assert.Equal(3, items.Items.Count);
+		Assert.StartsWith(texts[1367] + "3", items.Items[2].Text);
+		Assert.Same(items.Items[2].Tag, grid.SelectedObjects.Single());
+
+		items.Items[2].Selected = false;
+		items.Items[0].Selected = true;
+		Assert.Same(items.Items[0].Tag, grid.SelectedObjects.Single());
+		GridItem root = grid.SelectedGridItem;
+		while (root.Parent != null) root = root.Parent;
+		GridItem row = root.GridItems.Cast<GridItem>().SelectMany(g => g.GridItems.Cast<GridItem>().Concat(new[] { g })).First(g => g.Label == texts[1286]);
+		object old = row.Value;
+		// The value typed into the row, then the grid's event with the value it replaced, as the .NET
+		// grid raises it; Mono's grid passes the new value as OldValue.
+		object[] edit = { "x y", null };
+		row.GetType().GetMethod("SetValueCore", BindingFlags.Instance | BindingFlags.Public | BindingFlags.NonPublic).Invoke(row, edit);
+		MainFormHarness.LastMessage = null;
+		MainFormHarness.Accept();
+		MainFormHarness.Call(grid, "OnPropertyValueChanged", new PropertyValueChangedEventArgs(row, old));
+		Assert.NotNull(MainFormHarness.LastMessage);
+		Assert.Equal(old, ((ItemData)items.Items[0].Tag).GetValue(texts[1286]));
+		form.Dispose();
 	}
 }

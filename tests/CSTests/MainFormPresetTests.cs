@@ -57,9 +57,14 @@ public class MainFormPresetTests
 			MainFormHarness.Call(form, "OnOpenSelectedClick", form, EventArgs.Empty);
 			Assert.EndsWith("first", ((Control)MainFormHarness.Get(form, "presetLabel")).Text);
 
+			// the rename button beside the list acts on exactly one selected preset
+			Button rename = (Button)MainFormHarness.Get(form, "presetActionButton");
+			list.Items[0].Selected = false;
+			Assert.False(rename.Enabled);
 			list.Items[0].Selected = true;
+			Assert.True(rename.Enabled && rename.Parent == list.Parent);
 			MainFormHarness.Accept("second");
-			MainFormHarness.Call(form, "OnRenameClicked", form, EventArgs.Empty);
+			MainFormHarness.Call(rename, "OnClick", EventArgs.Empty);
 			Assert.Equal(new[] { "second" + Main, "second" + Side }, Array.ConvertAll(Directory.GetFiles(folder), f => Path.GetFileName(f)).OrderBy(f => f != "second" + Main));
 
 			Directory.CreateDirectory(export);
