@@ -1681,13 +1681,12 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.components.Add(this.mBurner);
 		this.mainTabs.SuspendLayout();
 		this.SuspendLayout();
-		// Columns that the code sizes or reads by index.
+		// The lists whose several columns the code sizes or reads by index; the loop below gives every
+		// other list one (driverResultList and asm, whose first column the code sizes and titles, among them).
 		this.entryList.Columns.AddRange(new ColumnHeader[] { new ColumnHeader(), new ColumnHeader() });
 		this.integrationAddonsList.Columns.AddRange(new ColumnHeader[] { new ColumnHeader(), new ColumnHeader() });
 		this.presetList.Columns.AddRange(new ColumnHeader[] { new ColumnHeader(), new ColumnHeader() });
 		this.resultList.Columns.AddRange(new ColumnHeader[] { new ColumnHeader(), new ColumnHeader(), new ColumnHeader(), new ColumnHeader(), new ColumnHeader(), new ColumnHeader() });
-		this.driverResultList.Columns.AddRange(new ColumnHeader[] { new ColumnHeader() });
-		this.asm.Columns.AddRange(new ColumnHeader[] { new ColumnHeader() });
 		this.packageList.Columns.AddRange(new ColumnHeader[] { this.packageNameColumn, this.detailsColumn });
 		//
 		// Lists, trees and grids: details view with whole-row selection, and a larger size.
