@@ -36,7 +36,10 @@ namespace LorbeZo
 			unsafe private void DestroyStructures()
 			{
 				if (vew != null)
+				{
 					Module1.free(vew);
+					vew = null;
+				}
 			}
 			unsafe public void SetMCDBControl(MCDBControl TheMCDB)
 			{
