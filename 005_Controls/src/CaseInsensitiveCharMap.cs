@@ -22,7 +22,10 @@ public sealed class CaseInsensitiveCharMap : BoyerMooreSearcher
                 {
                     other = char.ToLowerInvariant(c);
                 }
-                map.Add(other, skipTable.Find(c));
+                if (Array.IndexOf(keys, other) < 0)
+                {
+                    map.Add(other, skipTable.Find(c));
+                }
             }
             skipTable = map;
         }
