@@ -243,7 +243,7 @@ public sealed partial class MainForm : Form {
                                         // taken, dropping the separating character in front of it.
                                         // The argument string passed below starts at that
                                         // separating character and is trimmed.
-                                        string commandFile = command.Substring(0, command.IndexOf(StringLookup.Get(-1445232834)) - 1).Trim();
+                                        string commandFile = command.Substring(0, Math.Max(0, command.IndexOf(StringLookup.Get(-1445232834)) - 1)).Trim();
                                         if (File.Exists(tempFolder + StringLookup.Get(-1445423118) + commandFile)) {
                                             if (commandFile.Equals(StringLookup.Get(-1445423130), ignoreCaseComparison) || commandFile.Equals(StringLookup.Get(-1445423150), ignoreCaseComparison)) {
                                                 IntegrateSubPackage(tempFolder + StringLookup.Get(-1445423118) + commandFile, command.Substring(command.IndexOf(StringLookup.Get(-1445232834)) - 1).Trim(), false);
@@ -872,7 +872,9 @@ public sealed partial class MainForm : Form {
                                 DeleteDirectoryForce(packageSubfolder);
                             }
                             infLines.Clear();
-                            foreach (string file in Directory.GetFiles(tempFolder + StringLookup.Get(-1445413829), StringLookup.Get(-1445413833))) { StageFileForUpdate(file); }
+                            if (Directory.Exists(tempFolder + StringLookup.Get(-1445413829))) {
+                                foreach (string file in Directory.GetFiles(tempFolder + StringLookup.Get(-1445413829), StringLookup.Get(-1445413833))) { StageFileForUpdate(file); }
+                            }
                             foreach (string file in Directory.GetFiles(tempFolder, StringLookup.Get(-1445413833))) { StageFileForUpdate(file); }
                             if (File.Exists(tempFolder + StringLookup.Get(-1445402940))) { StageFileForUpdate(tempFolder + StringLookup.Get(-1445402940)); }
                             if (File.Exists(tempFolder + StringLookup.Get(-1445402830))) { StageFileForUpdate(tempFolder + StringLookup.Get(-1445402830)); }
