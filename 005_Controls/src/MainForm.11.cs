@@ -460,7 +460,7 @@ public sealed partial class MainForm : Form
 				dq = afk[i1].Split('|');
 				if (dq[1].Length == 0)
 					continue;
-				if (!IsUpdatePayload(dq[1]))
+				if (!IsUpdatePayload(dq[1]) || dq[0].StartsWith(StringLookup.btg(-1445404207), aic))
 					continue;
 				avo.Invoke(new SetTextDelegate(biz), avo, dq[0]);
 				if (!this.ApplyUpdatePackage(dq[0], dq[1]))
