@@ -337,7 +337,7 @@ public sealed partial class MainForm : Form
                 {
                     tw.WriteLine(StringLookup.btg(-1445398410) + bdv.Value);
                 }
-                else if (semiUnattended && !ok)
+                else if (semiUnattended)
                     tw.WriteLine(StringLookup.btg(-1445398420));
 
                 if (aqw.Target().Length == 0 && semiUnattended != false || aqw != null && aqw.Expanded())
