@@ -378,6 +378,8 @@ public sealed partial class MainForm : Form
                 catch (Exception ex)
                 {
                     MessageBox.Show(this.Owner, ex.Message, StringLookup.Get(-1445455823), MessageBoxButtons.OK, MessageBoxIcon.Error);
+                    DeleteFileIfExists(outCab);
+                    return;
                 }
             }
             else
@@ -467,15 +469,16 @@ public sealed partial class MainForm : Form
     }
 
     /// <summary>
-    /// Ends the extract, copy, recompress cycle. The temporary folder is deleted, so the next
-    /// ExtractToTempFolder starts fresh.
+    /// Ends the extract, copy, recompress cycle. Once the archive exists again the temporary
+    /// folder is deleted, so the next ExtractToTempFolder starts fresh.
     /// </summary>
     public void RecompressTempFolder(string inFolder)
     {
         if (!File.Exists(sourcesDir + inFolder) || !Directory.Exists(moveSrc))
             return;
         CompressDirectory(moveSrc, sourcesDir + inFolder);
-        DeleteDirectoryForce(moveSrc);
+        if (File.Exists(sourcesDir + inFolder))
+            DeleteDirectoryForce(moveSrc);
     }
 
     public void RestoreFolder(string folderName, bool silent)
