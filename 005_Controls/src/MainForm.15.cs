@@ -406,13 +406,16 @@ public sealed partial class MainForm : Form
 				string build = txtBuild.Text.Trim();
 				if (!build.Equals(originalBuild))
 				{
-					// Build text must convert to an integer. The prefix is repeated until the text
-					// has at least six characters.
-					int buildNumber = Convert.ToInt32(build);
-					buildText = buildNumber.ToString(StringLookup.Get(-1445233004));
-					while (buildText.Length < 6)
-						buildText = StringLookup.Get(-1445239099) + buildText;
-					buildChanged = true;
+					// Build text that does not convert to an integer is ignored. The prefix is
+					// repeated until the text has at least six characters.
+					int buildNumber;
+					if (int.TryParse(build, out buildNumber))
+					{
+						buildText = buildNumber.ToString(StringLookup.Get(-1445233004));
+						while (buildText.Length < 6)
+							buildText = StringLookup.Get(-1445239099) + buildText;
+						buildChanged = true;
+					}
 				}
 			}
 			if (cmbLevel.Enabled && cmbLevel.SelectedIndex > 0)
