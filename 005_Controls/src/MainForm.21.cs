@@ -436,7 +436,7 @@ public sealed partial class MainForm : Form
 	{
 		// The index is taken before removal so the selection can move to the item that slides into
 		// this slot, or to the new last item.
-		int i = integrationAddonsList.SelectedItems[0].Index;
+		int i = item.Index;
 
 		integrationAddonsList.Items.Remove(item);
 
@@ -500,7 +500,7 @@ public sealed partial class MainForm : Form
 			RegistrySubKeyRelease(buff);
 			RegistryCloseKey(handle);
 
-			string output = Marshal.PtrToStringUni(bufferAddress, buffsize);
+			string output = Encoding.Unicode.GetString(array, 0, buffsize);
 			StringCollection valuesCollection = new StringCollection();
 			// The value is split on NUL characters. Empty pieces, such as those produced by the
 			// terminators, are dropped.
