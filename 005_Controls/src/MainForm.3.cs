@@ -270,6 +270,10 @@ public sealed partial class MainForm : Form
 			{
 				'|'
 			}, 2);
+			if (array.Length < 2)
+			{
+				continue;
+			}
 			// A name that is checked now but overridden to the unchecked state is dropped from the
 			// set to restore.
 			if (checkedItems.Contains(array[0]) && array[1].Equals(StringLookup.Get(-1445239099)))
