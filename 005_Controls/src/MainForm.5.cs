@@ -153,8 +153,9 @@ public sealed partial class MainForm : Form
                 if (sourceListView.Items.Count < 2)
                     UpdateSourceButtons();
 
-                // This expects the list to hold at least one source.
-                sourceListView.Items[0].Selected = true;
+                // The first source is selected when the list holds at least one.
+                if (sourceListView.Items.Count > 0)
+                    sourceListView.Items[0].Selected = true;
             }
         }
 
