@@ -428,7 +428,7 @@ public sealed partial class MainForm : Form
         {
             // A key matches either directly followed by agf, or followed by whitespace with agf
             // later on the line. Only lines that also hold the looked-up quote text are used.
-            if (lines[i].StartsWith(prefix, aic) || (lines[i].StartsWith(key, aic) && Char.IsWhiteSpace(lines[i], key.Length) && lines[i].IndexOf(agf) > -1))
+            if (lines[i].StartsWith(prefix, aic) || (lines[i].StartsWith(key, aic) && lines[i].Length > key.Length && Char.IsWhiteSpace(lines[i], key.Length) && lines[i].IndexOf(agf) > -1))
             {
                 if (lines[i].IndexOf(StringLookup.btg((-1445330342))) > -1)
                 {
@@ -449,7 +449,7 @@ public sealed partial class MainForm : Form
         
         for (int i = 0; i < lines.Count; i++)
         {
-            if (lines[i].StartsWith(prefix, aic) || (lines[i].StartsWith(key, aic) && Char.IsWhiteSpace(lines[i], key.Length) && lines[i].IndexOf(StringLookup.btg((-1445417940))) > -1))
+            if (lines[i].StartsWith(prefix, aic) || (lines[i].StartsWith(key, aic) && lines[i].Length > key.Length && Char.IsWhiteSpace(lines[i], key.Length) && lines[i].IndexOf(StringLookup.btg((-1445417940))) > -1))
             {
                 if (lines[i].IndexOf(StringLookup.btg((-1445330342))) > -1)
                 {
@@ -467,7 +467,7 @@ public sealed partial class MainForm : Form
         
         for (int i = 0; i < lines.Length; i++)
         {
-            if (lines[i].StartsWith(prefix, aic) || (lines[i].StartsWith(key, aic) && Char.IsWhiteSpace(lines[i], key.Length) && lines[i].IndexOf(agf) > -1))
+            if (lines[i].StartsWith(prefix, aic) || (lines[i].StartsWith(key, aic) && lines[i].Length > key.Length && Char.IsWhiteSpace(lines[i], key.Length) && lines[i].IndexOf(agf) > -1))
             {
                 if (lines[i].IndexOf(StringLookup.btg((-1445330342))) > -1)
                 {
@@ -487,7 +487,7 @@ public sealed partial class MainForm : Form
         {
             // Unlike the StringCollection overloads, no quote text is required here. The first
             // matching line is returned.
-            if (lines[i].StartsWith(prefix, aic) || (lines[i].StartsWith(key, aic) && Char.IsWhiteSpace(lines[i], key.Length) && lines[i].IndexOf(agf) > -1))
+            if (lines[i].StartsWith(prefix, aic) || (lines[i].StartsWith(key, aic) && lines[i].Length > key.Length && Char.IsWhiteSpace(lines[i], key.Length) && lines[i].IndexOf(agf) > -1))
             {
                 return lines[i].Substring(lines[i].IndexOf(agf) + 1).Trim().Trim('"');
             }
@@ -502,7 +502,7 @@ public sealed partial class MainForm : Form
         
         for (int i = 0; i < lines.Count; i++)
         {
-            if (lines[i].StartsWith(prefix, aic) || (lines[i].StartsWith(key, aic) && Char.IsWhiteSpace(lines[i], key.Length) && lines[i].IndexOf(agf) > -1))
+            if (lines[i].StartsWith(prefix, aic) || (lines[i].StartsWith(key, aic) && lines[i].Length > key.Length && Char.IsWhiteSpace(lines[i], key.Length) && lines[i].IndexOf(agf) > -1))
             {
                 return lines[i].Substring(lines[i].IndexOf(agf) + 1).Trim().Trim('"');
             }
@@ -674,7 +674,8 @@ public sealed partial class MainForm : Form
         else
         {
             // Only the text before the first separator is kept, so "one\two" becomes "one".
-            anj = anj.Substring(0, anj.IndexOf(System.IO.Path.DirectorySeparatorChar));
+            if (anj.IndexOf(System.IO.Path.DirectorySeparatorChar) > -1)
+                anj = anj.Substring(0, anj.IndexOf(System.IO.Path.DirectorySeparatorChar));
         }
 
         ank = GetSettingValue(ref air, StringLookup.btg((-1445418327)));
