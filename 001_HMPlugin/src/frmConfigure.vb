@@ -78,21 +78,26 @@ Public Class FrmConfigure
 
     Private Sub FrmConfigure_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim result As Integer
-        ' Only Yes saves. Cancel, like No, lets the window close, because e.Cancel is never set.
+        ' Only Yes saves. Cancel, or values that cannot be retrieved, keeps the window open.
         result = MsgBox("Do you want to save parameters ?", MsgBoxStyle.YesNoCancel, "Healthmonitor")
         Select Case result
             Case MsgBoxResult.Yes
                 If RetrieveValues() Then
                     WriteValues()
+                Else
+                    e.Cancel = True
                 End If
+            Case MsgBoxResult.Cancel
+                e.Cancel = True
         End Select
     End Sub
 
     Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
-        RetrieveValues()
-        WriteValues()
-        ' Closing raises FrmConfigure_Closing, so the save prompt still appears after this save.
-        Me.Close()
+        If RetrieveValues() Then
+            WriteValues()
+            ' Closing raises FrmConfigure_Closing, so the save prompt still appears after this save.
+            Me.Close()
+        End If
     End Sub
     Private Sub TrackBar1_Scroll(ByVal sender As Object, ByVal e As System.EventArgs) Handles TrackBar1.Scroll
         CheckCPUValue.Text = CType(TrackBar1.Value, String)
@@ -122,6 +127,7 @@ Public Class FrmConfigure
             If CType(CheckCPUValue.Text, Integer) > 100 Or CType(CheckCPUValue.Text, Integer) < 0 Then
                 MsgBox("The Check CPU value is incorrect !", MsgBoxStyle.Exclamation, "Healthmonitor Interface")
                 CheckCPUValue.Focus()
+                Return False
             End If
             If RadioButton31.Checked Then
                 CheckType = "Simple"
@@ -133,6 +139,8 @@ Public Class FrmConfigure
             CheckThreshold = CType(CheckCPUValue.Text, Double)
             Return True
         Catch PlugExcept As Exception
+            Log(PlugExcept.ToString)
+            MsgBox("The value is incorrect", MsgBoxStyle.Exclamation, "Healthmonitor Interface")
             Return False
         End Try
     End Function
