@@ -25,6 +25,7 @@ Partial Public Class MSSQLForm
         If RetrieveValues() Then
             Select Case MsgBox("Do you want to save parameters ?", MsgBoxStyle.YesNoCancel, "HealthMonitor")
                 Case MsgBoxResult.Cancel
+                    e.Cancel = True
                     Exit Sub
                 Case MsgBoxResult.Yes
                     MSSQL_Private.WriteValues()
