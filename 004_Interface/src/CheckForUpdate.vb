@@ -20,14 +20,12 @@ Public Class CheckForUpdate
     Public Sub Check(Optional ByVal AlwaysShowMessage As Boolean = True)
         Dim VersionNumber, Details, URL As String
         Dim VersionForm As VersionInfo
-        Dim DecimalSeparator As String
 
         Try
             If ParseResult(VersionNumber, Details, URL) Then
                 If VersionNumber = "0" Then Exit Sub
 
-                DecimalSeparator = System.Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator
-                If CDec(_ActualRelease.Replace(".", DecimalSeparator)) >= CDec(VersionNumber.Replace(".", DecimalSeparator)) Then
+                If CompareVersions(_ActualRelease, VersionNumber) >= 0 Then
                     If AlwaysShowMessage = True Then MsgBox("Your version is already updated", MsgBoxStyle.OkOnly Or MsgBoxStyle.Information, "HealthMonitor")
                 Else
                     VersionForm = New VersionInfo
@@ -42,6 +40,22 @@ Public Class CheckForUpdate
         End Try
 
     End Sub
+
+    Private Function CompareVersions(ByVal a As String, ByVal b As String) As Integer
+        Dim pa() As String = a.Split("."c)
+        Dim pb() As String = b.Split("."c)
+        Dim i As Integer
+
+        For i = 0 To Math.Max(pa.Length, pb.Length) - 1
+            Dim x As Integer = 0
+            Dim y As Integer = 0
+            If i < pa.Length Then x = CInt(pa(i))
+            If i < pb.Length Then y = CInt(pb(i))
+            If x <> y Then Return x.CompareTo(y)
+        Next
+
+        Return 0
+    End Function
 
     Public Sub ConfigureProxy()
         Dim ProxyCfg As New ProxyCfg()
@@ -163,6 +177,9 @@ Public Class CheckForUpdate
             Logging.TextFileLogging(ex.ToString & vbNewLine & "URL: " & page)
 
             page = "Connection failed"
+        Finally
+            If Not reader Is Nothing Then reader.Close()
+            If Not response Is Nothing Then response.Close()
         End Try
 
         Return page
@@ -181,7 +198,7 @@ Public Class CheckForUpdate
 
         installEnv += strHostName
 
-        Convert.ToBase64String(hash.ComputeHash(Encoding.ASCII.GetBytes(installEnv)))
+        installEnv = Convert.ToBase64String(hash.ComputeHash(Encoding.ASCII.GetBytes(installEnv)))
 
         enc = New ASCIIEncoding()
         b = enc.GetBytes(installEnv)
