@@ -105,14 +105,19 @@ Module Main
 
     Private Sub HandlePopup(ByVal sender As Object, ByVal e As System.EventArgs) Handles cntMenu.Popup
         ' Refresh is needed because ServiceController caches Status.
-        myController.Refresh()
-        If myController.Status.ToString = "Running" Then
-            cntMenu.MenuItems(0).Enabled = False
-            cntMenu.MenuItems(1).Enabled = True
-        Else
+        Try
+            myController.Refresh()
+            If myController.Status.ToString = "Running" Then
+                cntMenu.MenuItems(0).Enabled = False
+                cntMenu.MenuItems(1).Enabled = True
+            Else
+                cntMenu.MenuItems(0).Enabled = True
+                cntMenu.MenuItems(1).Enabled = False
+            End If
+        Catch MyNoServiceException As InvalidOperationException
             cntMenu.MenuItems(0).Enabled = True
             cntMenu.MenuItems(1).Enabled = False
-        End If
+        End Try
     End Sub
 
     Public Sub mnucntMenu(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuItem1.Click, mnuItem2.Click, _
@@ -156,13 +161,18 @@ Module Main
                 form1.Show()
                 form1.Focus()
             ElseIf l_mnu = "&Exit" Then
-                myController.Refresh()
-                If myController.Status.ToString = "Running" Then
-                    outcome = MsgBox("Do you want also to stop the HealthMonitor Service ?", MsgBoxStyle.YesNo, "HealthMonitor Interface Notification")
-                    If outcome = MsgBoxResult.Yes Then
-                        myController.Stop()
+                Try
+                    myController.Refresh()
+                    If myController.Status.ToString = "Running" Then
+                        outcome = MsgBox("Do you want also to stop the HealthMonitor Service ?", MsgBoxStyle.YesNo, "HealthMonitor Interface Notification")
+                        If outcome = MsgBoxResult.Yes Then
+                            myController.Stop()
+                        End If
                     End If
-                End If
+                Catch MyNoServiceException As InvalidOperationException When outcome <> MsgBoxResult.Yes
+                    ' The service is not installed, so there is nothing to stop. A failed Stop still reaches
+                    ' the outer Catch's message, and the program stays open.
+                End Try
                 ' Hiding the icon first keeps a stale icon from staying in the tray after exit.
                 nfiIcon.Visible = False
                 Application.Exit()
