@@ -203,14 +203,16 @@ Partial Public Class SettingsNew
             If Value = "**Error**" Then ERR = True
 
             If Not Simulate And Not ERR Then
-                ' Enabled and SMTPAuthenticated are converted implicitly from text, so non-Boolean
-                ' text throws into the Catch.
-                EmailNotifObj.Enabled = XMLFunction.SearchParameter(XMLDoc, "NotificationEMail/Enabled")
+                ' Enabled and SMTPAuthenticated are converted from text before any field is set, so
+                ' non-Boolean text throws into the Catch with nothing changed.
+                Dim NewEnabled As Boolean = CBool(XMLFunction.SearchParameter(XMLDoc, "NotificationEMail/Enabled"))
+                Dim NewSMTPAuthenticated As Boolean = CBool(XMLFunction.SearchParameter(XMLDoc, "NotificationEMail/SMTPAuthenticated"))
+                EmailNotifObj.Enabled = NewEnabled
                 EmailNotifObj.SenderAddress = XMLFunction.SearchParameter(XMLDoc, "NotificationEMail/SenderAddress")
                 EmailNotifObj.SenderName = XMLFunction.SearchParameter(XMLDoc, "NotificationEMail/SenderName")
                 EmailNotifObj.ReceiverAddress = XMLFunction.SearchParameter(XMLDoc, "NotificationEMail/ReceiverAddress")
                 EmailNotifObj.SMTPServer = XMLFunction.SearchParameter(XMLDoc, "NotificationEMail/SMTPServer")
-                EmailNotifObj.SMTPAuthenticated = XMLFunction.SearchParameter(XMLDoc, "NotificationEMail/SMTPAuthenticated")
+                EmailNotifObj.SMTPAuthenticated = NewSMTPAuthenticated
                 EmailNotifObj.AuthUsername = XMLFunction.SearchParameter(XMLDoc, "NotificationEMail/AuthUsername")
                 EmailNotifObj.AuthPassword = XMLFunction.SearchParameter(XMLDoc, "NotificationEMail/AuthPassword")
             End If
