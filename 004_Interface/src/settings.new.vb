@@ -82,7 +82,13 @@ Partial Public Class SettingsNew
                     If result = MsgBoxResult.Yes Then
                         ' Refresh is needed because Status is cached from the last query and could
                         ' be stale by now.
-                        myController.Refresh()
+                        ' It throws when the service is not installed, and then nothing is restarted.
+                        Try
+                            myController.Refresh()
+                        Catch MyNoServiceException As InvalidOperationException
+                            MsgBox("HealthMonitor service is not installed or the service is disbaled !", vbExclamation, "HealthMonitor Interface Notification")
+                            Exit Sub
+                        End Try
                         ' This compares the enum name, so only the exact Running state takes the
                         ' stop-then-start path. Every other state goes straight to Start.
                         If myController.Status.ToString = "Running" Then
@@ -90,14 +96,19 @@ Partial Public Class SettingsNew
                             ' WaitForStatus throws a System.ServiceProcess.TimeoutException if the
                             ' service has not stopped within 10 seconds, so Start is then skipped.
                             ' The string "10" is converted to Double under Option Strict Off.
-                            myController.WaitForStatus(ServiceControllerStatus.Stopped, TimeSpan.FromSeconds("10"))
-                            myController.Start()
+                            Try
+                                myController.WaitForStatus(ServiceControllerStatus.Stopped, TimeSpan.FromSeconds("10"))
+                                myController.Start()
+                            Catch ex As System.ServiceProcess.TimeoutException
+                                MsgBox("The HealthMonitor service did not stop in time and was not restarted.", MsgBoxStyle.OKOnly + MsgBoxStyle.Exclamation, "HealthMonitor Interface")
+                            End Try
                         Else
                             myController.Start()
                         End If
                     End If
                 Case MsgBoxResult.No
                 Case MsgBoxResult.Cancel
+                    e.Cancel = True
                     Exit Sub
             End Select
         End If
@@ -296,7 +307,7 @@ Partial Public Class SettingsNew
     End Sub
 
     Private Sub SelectNotificationLogFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectNotificationLogFile.Click
-        Me.SaveFileDialog1.InitialDirectory = System.Reflection.Assembly.GetExecutingAssembly.Location
+        Me.SaveFileDialog1.InitialDirectory = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location)
         Me.SaveFileDialog1.ShowDialog()
     End Sub
 
@@ -506,15 +517,17 @@ Partial Public Class SettingsNew
     End Sub
 
     Private Sub RadioButton2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton2.CheckedChanged
-        Me.OpenFileDialog1.ShowDialog()
-        Import(ImportFile, True)
+        If RadioButton2.Checked AndAlso Me.OpenFileDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+            Import(ImportFile, True)
+        End If
     End Sub
 
     Private Sub Export(ByVal fileName As String)
         Dim i As Integer
+        Dim writer As XmlTextWriter = Nothing
         Try
             'Open the file for writing.
-            Dim writer As New XmlTextWriter(fileName, System.Text.Encoding.UTF8)
+            writer = New XmlTextWriter(fileName, System.Text.Encoding.UTF8)
             writer.Formatting = Formatting.Indented
             writer.Indentation = 2
             ' &H20 is the space character, so the output is indented by two spaces per level.
@@ -621,6 +634,10 @@ Partial Public Class SettingsNew
             ' Any failure is shown in full and the export is abandoned, with no "Export complete"
             ' message.
             MsgBox(ex.ToString)
+        Finally
+            If writer IsNot Nothing AndAlso writer.WriteState <> WriteState.Closed Then
+                writer.Close()
+            End If
         End Try
     End Sub
 
