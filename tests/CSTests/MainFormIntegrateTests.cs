@@ -1,6 +1,7 @@
 using System;
 using System.Diagnostics;
 using System.IO;
+using System.Linq;
 using System.Windows.Forms;
 using Xunit;
 
@@ -99,6 +100,19 @@ public class MainFormIntegrateTests
 		ListBox components = (ListBox)MainFormHarness.Get(form, "lbDriverComponent"), filters = (ListBox)MainFormHarness.Get(form, "lbDriverFilter");
 		Assert.Equal("comp one", components.Items.Count == 1 ? components.Items[0] : null);
 		Assert.Equal("filter one", filters.Items.Count == 1 ? filters.Items[0] : null);
+
+		// with a nameless file and a second copy listed, the first and last removed from the remove button:
+		// the nameless file and its source entry (its file name) are what stay
+		File.WriteAllText(Path.Combine(root, "plain"), "");
+		File.Copy(Path.Combine(root, "d.dll"), Path.Combine(root, "d2.dll"));
+		MainFormHarness.Call(form, "AddFileIfNew", Path.Combine(root, "plain"), false);
+		MainFormHarness.Call(form, "AddFileIfNew", Path.Combine(root, "d2.dll"), false);
+		ListView files = (ListView)MainFormHarness.Get(form, "integrationAddonsList");
+		Assert.NotEqual(IntPtr.Zero, files.Handle);
+		files.Items[0].Selected = files.Items[2].Selected = true;
+		MainFormHarness.Call(MainFormHarness.Get(form, "integrationAddonsRemove"), "OnClick", EventArgs.Empty);
+		ComboBox sources = (ComboBox)MainFormHarness.Get(form, "cbDriverSource");
+		Assert.Equal(new object[] { Path.Combine(root, "plain"), "plain" }, new[] { ((FileEntry)files.Items.Cast<ListViewItem>().Single()).FilePath, sources.Items[sources.Items.Count - 1] });
 		form.Dispose();
 		Directory.Delete(root, true);
 	}

@@ -47,6 +47,8 @@ public class MainFormRunTests
 			foreach (string box in new[] { "axm", "axl", "axk", "axj", "axi" }) C<Control>(form, box).Text = "ABCDE";
 			foreach (string box in new[] { "atc", "ate", "atg" }) C<ComboBox>(form, box).SelectedIndex = C<ComboBox>(form, box).Items.Add(box == "ate" ? "1024x768" : table[549]);
 			C<CheckBox>(form, "chkSettings").Checked = true;
+			// the options ticked with a build text that is no number, which the run leaves out
+			C<CheckBox>(form, "chkOptions").Checked = true; C<Control>(form, "txtBuild").Text = "abc";
 			typeof(MainForm).GetField("skipConfirmation", Static).SetValue(null, true);
 			// "Integrate" ticked, and an update package of the user's, a one-file patch, added from the update list's button
 			File.WriteAllText(patch, "patch");

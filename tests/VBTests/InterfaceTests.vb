@@ -130,6 +130,11 @@ Public Class InterfaceTests
             IO.File.WriteAllText(page, ReleasePage("1.0"))
             check.Check(False)
             Assert.Empty(Application.OpenForms.OfType(Of VersionInfo))
+            ' a release's parts are numbers: 1.10 is newer than 1.9
+            check.ActualRelease = "1.10"
+            IO.File.WriteAllText(page, ReleasePage("1.9"))
+            check.Check(False)
+            Assert.Empty(Application.OpenForms.OfType(Of VersionInfo))
         Finally
             server.Kill()
         End Try
@@ -150,5 +155,11 @@ Public Class InterfaceTests
         Main.myController.Refresh()
         Assert.Equal(ServiceControllerStatus.Stopped, Main.myController.Status)
         Assert.False(Process.GetProcesses().Any(Function(p) p.Id = pid))
+
+        ' With the service not installed, the tray menu still opens and offers Start.
+        Main.cntMenu = New ContextMenu({New MenuItem("Start"), New MenuItem("Stop")})
+        Main.myController = New [Interface].ServiceController("NotInstalled")
+        GetType(ContextMenu).GetMethod("OnPopup", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Main.cntMenu, {EventArgs.Empty})
+        Assert.True(Main.cntMenu.MenuItems(0).Enabled And Not Main.cntMenu.MenuItems(1).Enabled)
     End Sub
 End Class
