@@ -3,6 +3,6 @@ using System.Collections.Specialized;
 // ConfigUtil names the descriptive slices use that no other file declares.
 public sealed partial class ConfigUtil
 {
-	// MainForm.18 empties [section] before AddToSection refills it, as ExcludeSection blanks one.
+	// MainForm.MenuHandlers empties [section] before AddToSection refills it, as ExcludeSection blanks one.
 	public static void ClearSection(ref StringCollection list, string section) { ExcludeSection(ref list, section); }
 }

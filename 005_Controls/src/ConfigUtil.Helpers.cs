@@ -38,7 +38,7 @@ public sealed partial class ConfigUtil
 
     public static void DeleteData(ref StringCollection list, string key) { RemoveData(ref list, key); }
 
-    // ConfigUtil.7 passes its own lists to RemoveLinesContaining; without the flag it cuts by
+    // ConfigUtil.Writer passes its own lists to RemoveLinesContaining; without the flag it cuts by
     // substring (SetupDefaults).
     public static void RemoveLinesContaining(ref StringCollection list, string text) { RemoveData(ref list, text, true, true); }
     public static void RemoveLinesContaining(ref StringCollection list, string text, bool partial) { RemoveData(ref list, text, partial, true); }
@@ -52,8 +52,8 @@ public sealed partial class ConfigUtil
             MainForm.remcompslist.Add(component);
     }
 
-    // Same call after RemoveEntriesContaining with the same key (-1445256268) in ConfigUtil.5 and .6;
-    // ConfigUtil.6 strips remcompslist of the key (-1445261138, -1445261234) before each.
+    // Same call after RemoveEntriesContaining with the same key (-1445256268) in ConfigUtil.Filters and .6;
+    // ConfigUtil.Rules strips remcompslist of the key (-1445261138, -1445261234) before each.
     public static void RemoveSection(string component) { AddComponentToRemove(component); }
     public static void ApplyComponentRemoval(string component) { AddComponentToRemove(component); }
 
@@ -133,7 +133,7 @@ public sealed partial class ConfigUtil
         }
     }
 
-    // The second list ConfigUtil.3 strips with each entrySC key ("entrySC, setupSC and the file").
+    // The second list ConfigUtil.CleanupPasses strips with each entrySC key ("entrySC, setupSC and the file").
     public static void ClearSecondaryEntries(string text) { RemoveData(ref MainForm.setupSC, text, true, true); }
     public static void ReplaceSecondaryText(string text) { ReplaceInLines(ref MainForm.setupSC, text, string.Empty); }
 
@@ -146,13 +146,13 @@ public sealed partial class ConfigUtil
     }
 
     public static void RemoveMatchingLines(string text) { MainForm.RemoveEntriesMatching(text); }
-    // MainForm.10 names RemoveListEntries so.
+    // MainForm.InstallPackage names RemoveListEntries so.
     public static void RemoveMatchingLines(ref StringCollection list, string key) { RemoveListEntries(ref list, key); }
     public static void RemoveMatchingLines(ref StringCollection list, string key, bool partial) { RemoveListEntries(ref list, key, partial); }
     public static void PurgeMatchingLines(string text) { MainForm.RemoveEntriesMatching(text); }
     public static void ClearEntriesContaining(string text) { MainForm.RemoveEntriesContaining(text); }
 
-    // After strstr(key) ConfigUtil.6 passes the same key here, as ConfigUtil.3 passes it to
+    // After strstr(key) ConfigUtil.Rules passes the same key here, as ConfigUtil.CleanupPasses passes it to
     // RemoveData on nLite_StringCollectionContent after SearchReplace(key).
     public static void RemoveMatchingCollectionEntries(string text) { RemoveData(ref MainForm.nLite_StringCollectionContent, text, true, true); }
     public static void RemoveCollectionMatches(string text) { RemoveMatchingCollectionEntries(text); }
@@ -169,7 +169,7 @@ public sealed partial class ConfigUtil
                 MainForm.entrySC[i] = string.Empty;
     }
 
-    // The renamed copy a rewrite was read from (key -1445294730 in ConfigUtil.3 and .5) is deleted.
+    // The renamed copy a rewrite was read from (key -1445294730 in ConfigUtil.CleanupPasses and .Filters) is deleted.
     public static void CleanFile(string path) { MainForm.DeleteFileIfExists(path); }
     public static void RemoveEmptyDir(string path) { CleanFile(path); }
 }

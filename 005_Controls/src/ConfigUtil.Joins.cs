@@ -1,7 +1,7 @@
 using System;
 using System.Collections.Specialized;
 
-// The component tree (MainForm.3, LoadCatalog) names each action by a short name. The short names
+// The component tree (MainForm.Catalog, LoadCatalog) names each action by a short name. The short names
 // were given in declaration order of ConfigUtil's parameterless actions, slice after slice, so each
 // one below is fixed by the lookup keys its tree entry shares with the action (the HasFile key
 // before the AddComponent call) and by the unbroken runs between such matches. See README,
@@ -11,8 +11,8 @@ public sealed partial class ConfigUtil
 	// ConfigUtil's list filters pass MainForm's ignoreCase under this name.
 	static StringComparison textComparison { get { return MainForm.ignoreCase; } }
 
-	// ConfigUtil.4's short names for the helpers ConfigUtil.3 calls DeleteFile and SearchReplace
-	// (one shared lookup key each) and ConfigUtil.2/.5 call RemoveFromList (lists by ref).
+	// ConfigUtil.ApplyOptions's short names for the helpers ConfigUtil.CleanupPasses calls DeleteFile and SearchReplace
+	// (one shared lookup key each) and ConfigUtil.Cleanups/.Filters call RemoveFromList (lists by ref).
 	public static void hq(string fileName) { DeleteFile(fileName); }
 	public static void ho(string removeLine) { SearchReplace(removeLine); }
 	public static void ho(ref StringCollection list, string key) { RemoveFromList(ref list, key); }
@@ -51,7 +51,7 @@ public sealed partial class ConfigUtil
 	public static void kl() { ApplyWindowSettings(); }
 	public static void km() { ApplyAudioSettings(); }
 	public static void kn() { ApplyGraphicsSettings(); }
-	// ConfigUtil.2.cs
+	// ConfigUtil.Cleanups.cs
 	public static void ko() { ClearBrowserSettings(); }
 	public static void kp() { ClearRecentDocuments(); }
 	public static void kq() { ClearTempFolders(); }
@@ -81,7 +81,7 @@ public sealed partial class ConfigUtil
 	public static void lo() { ClearWebStorage(); }
 	public static void lp() { ClearClipboardHistory(); }
 	public static void lq() { ClearPrivacyMarkers(); }
-	// ConfigUtil.3.cs
+	// ConfigUtil.CleanupPasses.cs
 	public static void mi() { RunPrimaryCleanup(); }
 	public static void mj() { RunSecondaryCleanup(); }
 	public static void mk() { RunTertiaryCleanup(); }
@@ -114,7 +114,7 @@ public sealed partial class ConfigUtil
 	public static void np() { CleanupFinalEntries(); }
 	public static void nq() { CleanupAllEntries(); }
 	public static void nr() { CleanupLastEntries(); }
-	// ConfigUtil.4.cs (by slice order alone: pa)
+	// ConfigUtil.ApplyOptions.cs (by slice order alone: pa)
 	public static void ns() { RebuildFilteredEntries(); }
 	public static void nt() { ApplyCoreSettings(); }
 	public static void nu() { ApplyPolicyDefaults(); }
@@ -144,7 +144,7 @@ public sealed partial class ConfigUtil
 	public static void oy() { ApplyHostBlocklist(); }
 	public static void oz() { ApplyLanguageOptions(); }
 	public static void pa() { ApplyFileOptions(); }
-	// ConfigUtil.5.cs (by slice order alone: qj, qk)
+	// ConfigUtil.Filters.cs (by slice order alone: qj, qk)
 	public static void qj() { AddFilteredEntries(); }
 	public static void qk() { FilterRuleLists(); }
 	public static void ql() { AddDefaultEntries(); }
@@ -153,7 +153,7 @@ public sealed partial class ConfigUtil
 	public static void qo() { ApplyExtraRules2(); }
 	public static void qp() { AddRuleSet(); }
 	public static void qq() { RemoveMatchingEntries(); }
-	// ConfigUtil.6.cs
+	// ConfigUtil.Rules.cs
 	public static void qr() { ApplyMainCleanup(); }
 	public static void qs() { ApplyExtraRules3(); }
 	public static void qt() { ApplyUrlRules(); }
@@ -182,7 +182,7 @@ public sealed partial class ConfigUtil
 	public static void rq() { RemovePrefixedLines(); }
 	public static void rr() { ApplyDeferredUpdates(); }
 	public static void rs() { ApplyLastRules(); }
-	// ConfigUtil.7.cs (by slice order alone: sd)
+	// ConfigUtil.Writer.cs (by slice order alone: sd)
 	public static void rt() { SetupDefaults(); }
 	public static void rv() { AppendFooter(); }
 	public static void rx() { CleanLines(); }

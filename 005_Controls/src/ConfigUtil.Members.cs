@@ -63,8 +63,8 @@ public sealed partial class ConfigUtil
         }
     }
 
-    // ConfigUtil.6 names the same two helpers strstr and strst, ConfigUtil.3 SearchReplace,
-    // ConfigUtil.2 and .5 RemoveFromList.
+    // ConfigUtil.Rules names the same two helpers strstr and strst, ConfigUtil.CleanupPasses SearchReplace,
+    // ConfigUtil.Cleanups and .5 RemoveFromList.
     public static void strstr(string removeLine) { RemoveLinesContaining(removeLine); }
     public static void strst(ref StringCollection list, string key) { RemoveListEntries(ref list, key); }
     public static void strst(ref StringCollection list, string key, bool partial) { RemoveListEntries(ref list, key, partial); }

@@ -9,7 +9,7 @@ public sealed class ListEntry2 : App.Controls.KeyedListViewItem
 	public string GetPath() {return Key;}
 	public string GetName() {return Key;}
 	public string zu() {return Key;}
-	// OnStartClicked (MainForm.15) writes each entry as text, key and value, the key under this name.
+	// OnStartClicked (MainForm.Wizard) writes each entry as text, key and value, the key under this name.
 	public string GetCategory() {return Key;}
 	public string GetLowerPath() {return LowerKey;}
 	public string GetSubtitle() {return Detail;}

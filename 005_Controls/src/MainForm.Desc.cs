@@ -10,30 +10,30 @@ using System.Windows.Forms;
 // where a declared twin exists, otherwise plain members inferred from their callers.
 public sealed partial class MainForm : Form
 {
-	// MainForm.2/.4/.5 build preset files as presetDirectory + name, like presetsPath in MainForm.18.
+	// MainForm.Startup/.Session/.Profile build preset files as presetDirectory + name, like presetsPath in MainForm.MenuHandlers.
 	static ref string presetDirectory => ref presetsPath;
-	// ConfigUtil.3/.5 detect a text file's encoding to rewrite it in the same one.
+	// ConfigUtil.CleanupPasses/.Filters detect a text file's encoding to rewrite it in the same one.
 	internal static Encoding FileLevelEncoding(string path) { return DetectEncoding(path); }
 	internal static Encoding DetectTextFileEncoding(string path) { return DetectEncoding(path); }
 	// The program's icon, drawn by AboutForm; the resource is not in the source (blank placeholder).
 	internal static Icon programIcon = MemberLookup.GetImage(typeof(MainForm), "programIcon");
 
-	// Inferred from callers: the lines LoadVersionList (MainForm.15) scans for the version section.
+	// Inferred from callers: the lines LoadVersionList (MainForm.Wizard) scans for the version section.
 	static StringCollection configLines = new StringCollection();
-	// Inferred from callers: the window and message of the copy-done notice (MainForm.15) and of
-	// ActivateWindow (MainForm.2); nothing in the source sets them.
+	// Inferred from callers: the window and message of the copy-done notice (MainForm.Wizard) and of
+	// ActivateWindow (MainForm.Startup); nothing in the source sets them.
 	static IntPtr notifyHandle, targetWindowHandle;
 	static int copyDoneMessage, activationMessage;
-	// Inferred from callers (ConfigUtil.7): section names RemoveEntry keeps, and the suffix of path lines.
+	// Inferred from callers (ConfigUtil.Writer): section names RemoveEntry keeps, and the suffix of path lines.
 	internal static string reservedSection = string.Empty, reservedSectionAlt = string.Empty, pathSuffix = string.Empty;
-	// ConfigUtil.cs and MainForm.3 test the same folders (-1445302421/-1445302437) under this flag.
+	// ConfigUtil.cs and MainForm.Catalog test the same folders (-1445302421/-1445302437) under this flag.
 	internal static bool IsRestricted;
-	// Inferred from callers (ConfigUtil.3): the base under which a mounted image's folder is removed.
+	// Inferred from callers (ConfigUtil.CleanupPasses): the base under which a mounted image's folder is removed.
 	internal static string imagePath = string.Empty;
-	// The boot image check box carries the hint naming the boot file in use (MainForm.14).
+	// The boot image check box carries the hint naming the boot file in use (MainForm.CompressAndBurn).
 	Control bootFileControl { get { return chkBootImage; } }
 
-	// Inferred from callers (MainForm.21): the hint texts the rkclc* check boxes show on hover.
+	// Inferred from callers (MainForm.EntriesAndDrivers): the hint texts the rkclc* check boxes show on hover.
 	HintText hintCUHives = new HintText(), hintDefHives = new HintText(), hintLMHives = new HintText(), hintOEMInfo = new HintText(),
 		hintCLHives = new HintText(), hintUSHives = new HintText(), hintHALHives = new HintText(), hintRSOP = new HintText();
 	internal sealed class HintText
@@ -45,7 +45,7 @@ public sealed partial class MainForm : Form
 	// Inferred from callers (_extended.cs LabelProvider): sets the text of the tree's node at index.
 	internal static void UpdateNode(TreeView tree, int index, string text) { tree.Nodes[index].Text = text; }
 
-	// Inferred from callers (MainForm.14): keeps the system (and display) awake while a burn runs.
+	// Inferred from callers (MainForm.CompressAndBurn): keeps the system (and display) awake while a burn runs.
 	PowerObserver observer = new PowerObserver();
 	internal sealed class PowerObserver
 	{
@@ -65,15 +65,15 @@ public sealed partial class MainForm : Form
 	// Same shape as IsOptionSet and its other names (IsFeatureEnabled, CheckOption): ref slot of the table.
 	bool IsSettingEnabled(ref string text) { return IsOptionSet(ref text); }
 	bool IsTextSupported(ref string text) { return IsOptionSet(ref text); }
-	// MainForm.2 gates option rows on a looked-up file as MainForm.3 does with HasFile.
+	// MainForm.Startup gates option rows on a looked-up file as MainForm.Catalog does with HasFile.
 	bool IsPresent(string name) { return HasFile(name); }
-	// ConfigUtil names SetEntryMode(entry, mode) so after LoadFileEntries, as ConfigUtil.2 does.
+	// ConfigUtil names SetEntryMode(entry, mode) so after LoadFileEntries, as ConfigUtil.Cleanups does.
 	internal static void WriteLine(string entry, int mode) { SetEntryMode(entry, mode); }
 	internal static void SetKeyValue(string entry, int mode) { SetEntryMode(entry, mode); }
 	internal static void SetFileFlags(string entry, int mode) { SetEntryMode(entry, mode); }
-	// MainForm.18 writes the settings list as the other slices do with WriteFileFromStringCollection.
+	// MainForm.MenuHandlers writes the settings list as the other slices do with WriteFileFromStringCollection.
 	void WriteLines(string filename, ref StringCollection list, bool unused) { WriteFileFromStringCollection(filename, ref list); }
-	// ListViewAction targets (MainForm.5/.18): the else branch beside the Invoke clears the items itself.
+	// ListViewAction targets (MainForm.Profile/.MenuHandlers): the else branch beside the Invoke clears the items itself.
 	void ClearItems(ListView list) { list.Items.Clear(); }
 	void ClearListItems(ListView list) { list.Items.Clear(); }
 
@@ -100,12 +100,12 @@ public sealed partial class MainForm : Form
 		return true;
 	}
 
-	// Inferred from callers (MainForm.6): the names ApplyOptions passes on for removal join privTerm3,
+	// Inferred from callers (MainForm.Options): the names ApplyOptions passes on for removal join privTerm3,
 	// the list its kept-names loop fills; XPsp1 moves two names from privTerm2 (kept) to here.
 	void getFileStats(string name) { privTerm3.Add(name); }
 	void createFileArray(string[] names) { foreach (string name in names) getFileStats(name); }
 
-	// Inferred from callers (ConfigUtil.3): removes the empty folders under the source's folder,
+	// Inferred from callers (ConfigUtil.CleanupPasses): removes the empty folders under the source's folder,
 	// down to the given depth, then the folder itself when it is left empty.
 	internal static void DeleteEmptyDirectories(string folder, int depth)
 	{
@@ -122,32 +122,32 @@ public sealed partial class MainForm : Form
 
 	// A language group's display name, looked up in languageLines as LoadCatalog looks up language names.
 	string GetGroupName(string group) { return LookupName(ref languageLines, group); }
-	// After saving, the preset lists are rescanned: ShowMenuForMode(-1) (MainForm.18) does that.
+	// After saving, the preset lists are rescanned: ShowMenuForMode(-1) (MainForm.MenuHandlers) does that.
 	void RefreshSavedList() { ShowMenuForMode(-1); }
-	// Inferred from callers (MainForm.18): redraws componentTree after its check states were set.
+	// Inferred from callers (MainForm.MenuHandlers): redraws componentTree after its check states were set.
 	void RefreshTreeView() { componentTree.Refresh(); }
-	// Inferred from callers (MainForm.4): an existing file is made writable before FileMode.Create,
+	// Inferred from callers (MainForm.Session): an existing file is made writable before FileMode.Create,
 	// as ApplyOptions clears attributes before moving a file.
 	static void PrepareFile(string path) { if (File.Exists(path)) File.SetAttributes(path, FileAttributes.Normal); }
 
-	// MainForm.2 deletes a stale file by its full path, as DeleteFileIfExists (MainForm.14) does.
+	// MainForm.Startup deletes a stale file by its full path, as DeleteFileIfExists (MainForm.CompressAndBurn) does.
 	static void DeleteFile(string path) { DeleteFileIfExists(path); }
-	// CopyFolderContents (MainForm.15): the plain copy is CopyFileToFolder (MainForm.11), the
-	// processed one CopyAndPackFile (MainForm.9), which packs the copy where the source is packed.
+	// CopyFolderContents (MainForm.Wizard): the plain copy is CopyFileToFolder (MainForm.UpdateQueue), the
+	// processed one CopyAndPackFile (MainForm.Tools), which packs the copy where the source is packed.
 	void CopyFileDirect(FileInfo file, string target) { CopyFileToFolder(file, target); }
 	void CopyFileWithCheck(FileInfo file, string target) { CopyAndPackFile(file.FullName, target); }
-	// Inferred from callers (ConfigUtil.2, beside SetEntryMode): sets the entry's start mode to
+	// Inferred from callers (ConfigUtil.Cleanups, beside SetEntryMode): sets the entry's start mode to
 	// 4, the disabled one, when asked.
 	internal static void DisableEntry(string entry, bool disable) { if (disable) SetEntryMode(entry, 4); }
-	// AddFilesFromDialog (MainForm.21) adds the picked files to the add-ons page's list (payloadList,
+	// AddFilesFromDialog (MainForm.EntriesAndDrivers) adds the picked files to the add-ons page's list (payloadList,
 	// MainForm.Joins), as the other adds to it do: the snapshot of the list, then AddFileToList.
 	void AddAddons(string location, bool silentMode) { BuildFileList2(); AddFileToList(location, silentMode); }
-	// MainForm.19's check-all/uncheck-all handlers end with this where MainForm.18's same handlers call RefreshTreeView.
+	// MainForm.ListHandlers's check-all/uncheck-all handlers end with this where MainForm.MenuHandlers's same handlers call RefreshTreeView.
 	void UpdateSelectionSummary() { RefreshTreeView(); }
 	// The full rebuild of the entry list, as OnReloadClick in the same slice does.
 	void RefreshAllLists() { RebuildItemList(true); }
 	// PopulateOptionsGrid fills the new optionsBag (= Nt) before binding it, and the grid's refresh
-	// reloads it: LoadNewTweakDefaults (MainForm.4) sets exactly those spec names and has no other caller.
+	// reloads it: LoadNewTweakDefaults (MainForm.Session) sets exactly those spec names and has no other caller.
 	void RefreshOptions() { LoadNewTweakDefaults(); }
 	void ReloadOptions() { LoadNewTweakDefaults(); }
 }

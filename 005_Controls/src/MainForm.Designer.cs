@@ -426,7 +426,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 	private System.Windows.Forms.Label ayh;
 	private System.Windows.Forms.Label ayi;
 	private System.Windows.Forms.Label ayn;
-	// Hint-only labels of MainForm.16:402-409 (their one use is TextBinder.a): FIN-SHORT.
+	// Hint-only labels of MainForm.SourceLoad:402-409 (their one use is TextBinder.a): FIN-SHORT.
 	private System.Windows.Forms.Label ayj, ayk, ayl, bbj, bbi, bhw;
 	private System.Windows.Forms.Label ayr;
 	private System.Windows.Forms.Label ays;
@@ -1731,7 +1731,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.bbl.Items.Add(new ListViewItem());
 		this.biq.Items.Add(string.Empty);
 		this.sourceModeComboBox.Items.Add(string.Empty);
-		// MainForm.21's driver source combo lists the added driver files after two fixed entries.
+		// MainForm.EntriesAndDrivers's driver source combo lists the added driver files after two fixed entries.
 		this.cbDriverSource.Items.AddRange(new object[] { string.Empty, string.Empty });
 		// StartBurn passes speed 0 for the speed combo's first entry, the one nothing else fills.
 		this.speedSelect.Items.Add(string.Empty);
@@ -1739,10 +1739,10 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 		this.payloadList.AllowDrop = true;
 		this.presetList.AllowDrop = true;
 		this.compRawPass.PasswordChar = this.compCryptPass.PasswordChar = '*';
-		// Item slots for the starting choices PopulateOptionsGrid selects (MainForm.2:453).
+		// Item slots for the starting choices PopulateOptionsGrid selects (MainForm.Startup:453).
 		this.optionComboBox1.Items.AddRange(new object[] { string.Empty, string.Empty });
 		this.optionComboBox2.Items.Add(string.Empty);
-		// Item slots for the choices ApplyProfile resets by index (MainForm.5:339-349, 388-431, 502, 698-717); nothing else fills them.
+		// Item slots for the choices ApplyProfile resets by index (MainForm.Profile:339-349, 388-431, 502, 698-717); nothing else fills them.
 		foreach (ComboBox box in new ComboBox[] {
 			this.unattendComboBox2, this.unattendComboBox3, this.unattendComboBox4, this.unattendComboBox5, this.unattendComboBox6, this.unattendComboBox7,
 			this.unattendComboBox8, this.unattendComboBox9, this.unattendComboBox10, this.unattendComboBox11, this.unattendComboBox12, this.unattendComboBox13,

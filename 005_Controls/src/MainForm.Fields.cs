@@ -17,39 +17,39 @@ public sealed partial class MainForm : Form
 	internal static char valueSeparator { get { return equalsSign; } }
 	static char keyValueSeparator { get { return equalsSign; } }
 	internal static char keySeparator { get { return equalsSign; } }
-	// MainForm.9:569-572: a line holding separatorChar is split on a literal comma.
+	// MainForm.Tools:569-572: a line holding separatorChar is split on a literal comma.
 	static char separatorChar { get { return comma; } }
-	// Inf lines are split into comma fields on listSeparator (MainForm.3:1537).
+	// Inf lines are split into comma fields on listSeparator (MainForm.Catalog:1537).
 	char listSeparator { get { return comma; } }
 	// The last extension separator of a file name.
 	static char extensionSeparator { get { return dot; } }
 	static char extensionMark { get { return dot; } }
-	// winDir: the Windows folder. sBasicDir + key -1445243363 (MainForm.21:540) is windowsSubFolder's
+	// winDir: the Windows folder. sBasicDir + key -1445243363 (MainForm.EntriesAndDrivers:540) is windowsSubFolder's
 	// windowsDirectory + the same key (MainForm.cs:764).
 	static string winDir { get { return windowsDirectory; } }
 	static string sBasicDir { get { return windowsDirectory; } }
-	// The source's subfolder key -1445424115 is looked up under sourcePath (MainForm.19:635) and sourceFolder (MainForm.10:285).
+	// The source's subfolder key -1445424115 is looked up under sourcePath (MainForm.ListHandlers:635) and sourceFolder (MainForm.InstallPackage:285).
 	static string sourceFolder { get { return sourcePath; } }
 	static string appDirectory { get { return startupPath; } }
 	// ignoreCase is the one declared StringComparison (as aic, SC ... in MainForm.Joins.cs).
 	static StringComparison comparison { get { return ignoreCase; } }
 	StringComparison pathComparison { get { return ignoreCase; } }
-	// optionsBag holds the specs of texts[1485]/texts[1486] (MainForm.2:417-418) that these read;
-	// secondaryBag (= propertyBag) holds texts[1279] (MainForm.2:564) that groupBag reads.
+	// optionsBag holds the specs of texts[1485]/texts[1486] (MainForm.Startup:417-418) that these read;
+	// secondaryBag (= propertyBag) holds texts[1279] (MainForm.Startup:564) that groupBag reads.
 	PropertyBag resources { get { return optionsBag; } }
 	PropertyBag optionSettings { get { return optionsBag; } }
 	PropertyBag groupBag { get { return propertyBag; } }
-	// MainForm.5:504-510 sets texts[1273]/[433]/[1275]/[231], the specs of secondaryBag (MainForm.2:558-561).
+	// MainForm.Profile:504-510 sets texts[1273]/[433]/[1275]/[231], the specs of secondaryBag (MainForm.Startup:558-561).
 	PropertyBag unattendSettings { get { return propertyBag; } }
 	// The flagged entry colour is the one declared warning colour (as mInvalidInputColor).
 	Color flaggedColor { get { return warningColor; } }
-	// MainForm.3 builds its category nodes with the same call as MainForm.cs:25, noArguments in that slot.
+	// MainForm.Catalog builds its category nodes with the same call as MainForm.cs:25, noArguments in that slot.
 	ref string[] nodeColor => ref noArguments;
-	// MainForm.14 kills three processes: toolProcess, helperProcess and this one, the declared workerProcess.
+	// MainForm.CompressAndBurn kills three processes: toolProcess, helperProcess and this one, the declared workerProcess.
 	static Process imageProcess { get { return workerProcess; } }
 	// The burner component, as FileBurner.UnlockMedium() elsewhere.
 	LorbeZo.MCDBControl recorder { get { return mBurner; } }
-	// The constructor loads firstIcon..fourthIcon (MainForm.cs:64-67); MainForm.18 draws them as iconOne..iconFour.
+	// The constructor loads firstIcon..fourthIcon (MainForm.cs:64-67); MainForm.MenuHandlers draws them as iconOne..iconFour.
 	Icon firstIcon, secondIcon, thirdIcon, fourthIcon;
 	Icon iconOne { get { return firstIcon; } }
 	Icon iconTwo { get { return secondIcon; } }
@@ -105,7 +105,7 @@ public sealed partial class MainForm : Form
 		defaultLocaleName = string.Empty, systemLocale = string.Empty, systemLocaleName = string.Empty,
 		primaryLanguage = string.Empty, secondaryLanguage = string.Empty, primaryLanguageGroup = string.Empty;
 
-	// The four paths of the paths dialog (MainForm.19: FirstPath..FourthPath).
+	// The four paths of the paths dialog (MainForm.ListHandlers: FirstPath..FourthPath).
 	static string pathOption1 = string.Empty, pathOption2 = string.Empty, pathOption3 = string.Empty, pathOption4 = string.Empty;
 
 	// Counters and indexes.
@@ -149,7 +149,7 @@ public sealed partial class MainForm : Form
 	static string[] entryLines, itemSnapshot;
 	static System.Collections.Specialized.StringDictionary backupFiles = new StringDictionary();
 
-	// The "no version" text: GetFileVersions (MainForm.9:831-835) sets a file's version from
+	// The "no version" text: GetFileVersions (MainForm.Tools:831-835) sets a file's version from
 	// GetFileVersion, which gives new Version(defaultVersion) for a file without one (MainForm.cs:202-214),
 	// and its product version from new Version(NoneVersion); DecideFileCopy then takes "both NoneVersion"
 	// as a file without versions.
@@ -163,7 +163,7 @@ public sealed partial class MainForm : Form
 
 	// The value type of the option grids' Enabled/Disabled properties: their defaults are texts.
 	static Type editorValueType = typeof(string);
-	// FilterDigitsInput / FilterLettersInput (MainForm.21) strip what these match from the text box.
+	// FilterDigitsInput / FilterLettersInput (MainForm.EntriesAndDrivers) strip what these match from the text box.
 	static Regex chkNonDigits = new Regex(@"\D");
 	static Regex chkNonLetters = new Regex(@"\P{L}");
 	static Thread MainProcess;

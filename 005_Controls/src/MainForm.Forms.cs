@@ -8,21 +8,21 @@ using System.Windows.Forms;
 // or an Invoke target under the short name biz). Each forwards to the declared member.
 public sealed partial class MainForm : Form
 {
-	// The file list as MainForm.15 copies it for the worker (FileEntry items; MainForm.12/13 read
-	// it as afm). MainForm.6's fileCount is another list, so the count has its own field.
+	// The file list as MainForm.Wizard copies it for the worker (FileEntry items; MainForm.AnswerFile/.RunUpdate read
+	// it as afm). MainForm.Options's fileCount is another list, so the count has its own field.
 	System.Collections.ArrayList afm = new System.Collections.ArrayList();
 	int fileListCount;
 
-	// SaveSession (MainForm.4) tests a bag value as IsFlaggedValue does.
+	// SaveSession (MainForm.Session) tests a bag value as IsFlaggedValue does.
 	private bool IsChecked(object value) { return IsFlaggedValue(value); }
 
-	// MainForm.6 passes the FileInfo itself.
+	// MainForm.Options passes the FileInfo itself.
 	public Version GetFileVersion(FileInfo file) { return GetFileVersion(file.FullName); }
 
-	// MainForm.20 refreshes the texts as the language box's handler does.
+	// MainForm.WindowHandlers refreshes the texts as the language box's handler does.
 	private void HandleLoadClick() { HandleLoadClick(this, EventArgs.Empty); }
 
-	// MainForm.3 reads one section's lines with a filter, through this.
+	// MainForm.Catalog reads one section's lines with a filter, through this.
 	string[] GetSectionLines(ref StringCollection lines, string section, string filter) { return GetFilteredSectionLines(ref lines, section, filter); }
 
 	/// <summary>
@@ -50,7 +50,7 @@ public sealed partial class MainForm : Form
 				at = i + 1;
 		list.Insert(at, line);
 	}
-	// MainForm.18 (through this.), MainForm.7/8/13 (biz, bjb) name it so.
+	// MainForm.MenuHandlers (through this.), MainForm.Installation/.ConfigFiles/.RunUpdate (biz, bjb) name it so.
 	void AddToSection(string line, ref StringCollection list, string section) { AddSectionEntry(line, ref list, section); }
 	static void biz(string line, ref StringCollection list, string section) { AddSectionEntry(line, ref list, section); }
 	static void bjb(string line, ref StringCollection list, string section) { AddSectionEntry(line, ref list, section); }

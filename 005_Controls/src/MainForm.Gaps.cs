@@ -29,7 +29,7 @@ public sealed partial class MainForm : Form
 
 	/// <summary>
 	/// Called first by OnFormLoad: the driver source and filter lists start from the defaults the
-	/// constructor set up (the same keys a preset falls back to, MainForm.5).
+	/// constructor set up (the same keys a preset falls back to, MainForm.Profile).
 	/// </summary>
 	void InitializeLists()
 	{
@@ -67,7 +67,7 @@ public sealed partial class MainForm : Form
 			UpdateSourceButtons();
 	}
 
-	// MainForm.20's name for the same step.
+	// MainForm.WindowHandlers's name for the same step.
 	void ApplySourceSelection(bool unused) { LoadSourceFolder(unused); }
 
 	/// <summary>
@@ -91,7 +91,7 @@ public sealed partial class MainForm : Form
 	void LoadSourceLegacy() { LoadSource(); }
 
 	/// <summary>
-	/// Shows the driver source and filter lists a preset has just set (MainForm.5) in the two
+	/// Shows the driver source and filter lists a preset has just set (MainForm.Profile) in the two
 	/// driver list boxes, enabled and with the first entry selected when they hold any, as
 	/// OnFilterSelectionChanged does.
 	/// </summary>
@@ -134,7 +134,7 @@ public sealed partial class MainForm : Form
 	/// <summary>
 	/// A package that integrates itself: it is run with its own switches. With appendSource the
 	/// source folder follows the switches, closed as ExtractAndIntegrate closes a folder argument;
-	/// a script line (MainForm.10:249) brings its whole argument string.
+	/// a script line (MainForm.InstallPackage:249) brings its whole argument string.
 	/// </summary>
 	void IntegrateSubPackage(string packageFile, string switches, bool appendSource)
 	{
@@ -144,7 +144,7 @@ public sealed partial class MainForm : Form
 	/// <summary>
 	/// A package that cannot be integrated (ExtractAndIntegrate hands it off): the package is put
 	/// into workingFolder under its lower-cased file name and its command is added to the same
-	/// section of addedEntries as the commands MainForm.10:633 adds.
+	/// section of addedEntries as the commands MainForm.InstallPackage:633 adds.
 	/// </summary>
 	void ProcessOtherPackage(string packageFile, string displayName, string tempFolder)
 	{
@@ -227,7 +227,7 @@ public sealed partial class MainForm : Form
 	static void ReadScriptLines(string filename, ref StringCollection list, bool lowerCase, bool trimLines) { ProcessList(filename, ref list, lowerCase, trimLines); }
 	static Encoding DetectCodePage(string path) { return DetectEncoding(path); }
 	void SetChecked(ref CheckBox control, bool value) { SetControlValue(ref control, value); }
-	// MainForm.3 looks a language's name up in the key = "value" lines as GetSettingValue reads them.
+	// MainForm.Catalog looks a language's name up in the key = "value" lines as GetSettingValue reads them.
 	string LookupName(ref StringCollection lines, string key) { return GetSettingValue(ref lines, key); }
 	// OnUpdateClick's status line while the source loads.
 	void SetStatusCaption(string text) { SetStatusText(text); }

@@ -4,15 +4,15 @@ using System.IO;
 // The last members the descriptive slices call under a name no slice declares.
 public sealed partial class MainForm
 {
-	// MainForm.10:692-802 pass (entry, mode) right after reading an inf section, as ConfigUtil.2
+	// MainForm.InstallPackage:692-802 pass (entry, mode) right after reading an inf section, as ConfigUtil.Cleanups
 	// does with SetEntryMode.
 	static void AddFileEntry(string entry, int mode) { SetEntryMode(entry, mode); }
 
-	// MainForm.10:748 and :806 follow the `if (bxr(ref s)) bja(ref t)` pattern of MainForm.11.
+	// MainForm.InstallPackage:748 and :806 follow the `if (bxr(ref s)) bja(ref t)` pattern of MainForm.UpdateQueue.
 	static bool ShouldUpdateLabel(ref string text) { return HasComponent(ref text); }
 	void ApplyLanguageString(ref string text) { bja(ref text); }
 
-	// Tweaks are written as name, separator, value (MainForm.4:190).
+	// Tweaks are written as name, separator, value (MainForm.Session:190).
 	static string FormatValue(string value) { return value; }
 
 	// The platform's subfolder of the source, matched by name (inferred from its caller); the

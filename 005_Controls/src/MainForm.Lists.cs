@@ -7,7 +7,7 @@ public sealed partial class MainForm : Form
 {
 	/// <summary>
 	/// Adds a file to the update list (payloadList) as a PayloadListItem that shows its file name and
-	/// keeps its path as the payload, which the run later reads back as "text|path" (MainForm.11).
+	/// keeps its path as the payload, which the run later reads back as "text|path" (MainForm.UpdateQueue).
 	/// The callers run BuildFileList2 just before, so itemSnapshot holds every item already listed
 	/// as text, separator and lower-cased path: a path found there, in any case, is not added twice.
 	/// No caller shows what the flag changes, so it is not read.
@@ -25,7 +25,7 @@ public sealed partial class MainForm : Form
 
 	/// <summary>
 	/// Adds a package file to packageList as a ListEntry of its path, with the text as its value.
-	/// AddFileByPath (MainForm.20) has already refused a package in a folder that holds a listed
+	/// AddFileByPath (MainForm.WindowHandlers) has already refused a package in a folder that holds a listed
 	/// one. No caller shows what the flag changes, so it is not read.
 	/// </summary>
 	void AddPackage(string package, bool flag, string text)

@@ -61,7 +61,7 @@ public sealed partial class MainForm : Form
 
 	/// <summary>
 	/// Reads the lines of a text file, in its own encoding, into list in place of what it held (the
-	/// run saves lists and reads them back after a tool or step changed the file, MainForm.11:54-68,
+	/// run saves lists and reads them back after a tool or step changed the file, MainForm.UpdateQueue:54-68,
 	/// 13:83-89); lowerCase and trimLines lower-case and trim each line. A missing file leaves the
 	/// list as it is.
 	/// </summary>
@@ -191,7 +191,7 @@ public sealed partial class MainForm : Form
 	#endregion
 
 	#region Burn page
-	// The state of the burn page and its external tool (MainForm.14). burnMethod is the output:
+	// The state of the burn page and its external tool (MainForm.CompressAndBurn). burnMethod is the output:
 	// 0 burn the tree, 1 burn an image file, 2 write an image file, 3 erase.
 	int burnMethod;
 	string burnImageFilename = string.Empty;
@@ -249,9 +249,9 @@ public sealed partial class MainForm : Form
 
 	// The preset menu and list name SaveSession and ApplyProfile so.
 	void SavePreset(string name) { SaveSession(name); }
-	// OnStartClicked (MainForm.15) first moves aside the files named textTable[450] + each of the
+	// OnStartClicked (MainForm.Wizard) first moves aside the files named textTable[450] + each of the
 	// two suffixes SaveSession writes after a preset's name, then calls PrepareTarget(textTable[450]);
-	// MainForm.6 copies those two files of the presets folder (tRoot) into the result.
+	// MainForm.Options copies those two files of the presets folder (tRoot) into the result.
 	void PrepareTarget(string name) { SaveSession(name); }
 	void ApplyPreset(string name, int loadObject) { ApplyProfile(name, loadObject, false); }
 	void LoadPreset(string name, int loadObject) { ApplyProfile(name, loadObject, false); }

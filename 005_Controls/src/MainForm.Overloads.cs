@@ -7,19 +7,19 @@ using System.Windows.Forms;
 // declared member of the same shape where a slice shows it, else written from their callers.
 public sealed partial class MainForm : Form
 {
-	// MainForm.7:780 sets aip's value under key -1445434106, the setting MainForm.4:527 reads back
-	// with ReadSetting: SetSettingValue (MainForm.8) is the writer of that shape, called by no slice
+	// MainForm.Installation:780 sets aip's value under key -1445434106, the setting MainForm.Session:527 reads back
+	// with ReadSetting: SetSettingValue (MainForm.ConfigFiles) is the writer of that shape, called by no slice
 	// under its own name.
 	void biz(ref StringCollection lines, string key, string value, bool raw) { SetSettingValue(ref lines, key, value, raw); }
 
-	// MainForm.11:233 copies a package subfolder into the source as MainForm.11:247 does with
+	// MainForm.UpdateQueue:233 copies a package subfolder into the source as MainForm.UpdateQueue:247 does with
 	// CopyTreeFiltered (same package, folder and target arguments; agj reset before both); the
 	// package's lines it also passes are not read by the copy.
 	bool biz(string package, string source, string target, ref StringCollection lines) { return CopyTreeFiltered(package, source, target); }
 
 	/// <summary>
-	/// Replaces every occurrence of marker in text, compared with aic as MainForm.7:785 tests for
-	/// it, with replacement (MainForm.7:790).
+	/// Replaces every occurrence of marker in text, compared with aic as MainForm.Installation:785 tests for
+	/// it, with replacement (MainForm.Installation:790).
 	/// </summary>
 	static void biz(ref string text, string marker, string replacement)
 	{
@@ -29,7 +29,7 @@ public sealed partial class MainForm : Form
 	}
 
 	/// <summary>
-	/// One line of a bundle's block (MainForm.12:721-774): the line's fixed start followed by the
+	/// One line of a bundle's block (MainForm.AnswerFile:721-774): the line's fixed start followed by the
 	/// bundle's value under key, as the lines beside it are built from bun.vk.
 	/// </summary>
 	static string biz(ref ItemData bundle, string prefix, string key)
@@ -38,12 +38,12 @@ public sealed partial class MainForm : Form
 	}
 
 	/// <summary>
-	/// The pass over one section of a settings list, after loading (header false: MainForm.8:630-653)
-	/// and before writing (header true: MainForm.13:812-835, MainForm.11:749). Repeated entries of
+	/// The pass over one section of a settings list, after loading (header false: MainForm.ConfigFiles:630-653)
+	/// and before writing (header true: MainForm.RunUpdate:812-835, MainForm.UpdateQueue:749). Repeated entries of
 	/// the section are blanked (the first stays, compared with aic; the writer leaves blank lines
-	/// out), since the slices add to these sections without testing first (MainForm.13:138-168,
+	/// out), since the slices add to these sections without testing first (MainForm.RunUpdate:138-168,
 	/// 449-455). With header set, a section that is missing, or was blanked with ConfigUtil.hp
-	/// before (MainForm.11:727, MainForm.8's mirrored branches), is appended as its header, so the
+	/// before (MainForm.UpdateQueue:727, MainForm.ConfigFiles's mirrored branches), is appended as its header, so the
 	/// written file still holds it.
 	/// </summary>
 	static void biz(ref StringCollection lines, string section, bool header)
@@ -76,9 +76,9 @@ public sealed partial class MainForm : Form
 	}
 
 	/// <summary>
-	/// One top-level file of an update package into the source (MainForm.11:279): the file step of
+	/// One top-level file of an update package into the source (MainForm.UpdateQueue:279): the file step of
 	/// CopyTreeFiltered with anw as the target, the folder the package's subfolders go to
-	/// (MainForm.11:247). False only when DecideFileCopy answers Abort.
+	/// (MainForm.UpdateQueue:247). False only when DecideFileCopy answers Abort.
 	/// </summary>
 	bool biz(string package, FileInfo file)
 	{

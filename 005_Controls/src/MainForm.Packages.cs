@@ -1,13 +1,13 @@
 using System.IO;
 
-// The package steps of ExtractAndIntegrate (MainForm.10) that no file declares, written from
+// The package steps of ExtractAndIntegrate (MainForm.InstallPackage) that no file declares, written from
 // their callers.
 public sealed partial class MainForm
 {
 	/// <summary>
-	/// The last copy of ExtractAndIntegrate (MainForm.10:844): each file of the package folder that
+	/// The last copy of ExtractAndIntegrate (MainForm.InstallPackage:844): each file of the package folder that
 	/// matches the pattern goes into the source as ApplyUpdatePackage's file loop puts the top of an
-	/// update package there (MainForm.11:272-289), through biz(package, file); a file named in ait
+	/// update package there (MainForm.UpdateQueue:272-289), through biz(package, file); a file named in ait
 	/// also goes into the cabinet that holds it, packed again only when every file went through.
 	/// False at the first file that fails.
 	/// </summary>

@@ -10,63 +10,63 @@ using System.Windows.Forms;
 // kind (said so below), else written from their callers.
 public sealed partial class MainForm : Form
 {
-	// MainForm.9:262 takes a name's extension only when it holds MulticharString, as MainForm.8:249
+	// MainForm.Tools:262 takes a name's extension only when it holds MulticharString, as MainForm.ConfigFiles:249
 	// does when it holds agc (dot), before the same packed-name suffix.
 	static char MulticharString => dot;
-	// A progress reading is the number in front of langSeparator when it has one (MainForm.14:136):
+	// A progress reading is the number in front of langSeparator when it has one (MainForm.CompressAndBurn:136):
 	// the decimal point.
 	static char langSeparator => dot;
-	// MainForm.14 joins two message texts with textSeparator and cuts a speed item's number off
+	// MainForm.CompressAndBurn joins two message texts with textSeparator and cuts a speed item's number off
 	// its unit at the last one: the space, as agd splits "name text" items.
 	static char textSeparator => space;
-	// MainForm.3:1854 appends labelSeparator and a label to each keyboard node's text; MainForm.15:638
+	// MainForm.Catalog:1854 appends labelSeparator and a label to each keyboard node's text; MainForm.Wizard:638
 	// cuts the same node text back at the last nameSeparator: one separator, the space that joins a
-	// label to a name (MulticharChar, MainForm.9:743).
+	// label to a name (MulticharChar, MainForm.Tools:743).
 	char labelSeparator => space;
 	static char nameSeparator => space;
-	// MainForm.20:362 keeps only the lines of primaryEntries and secondaryEntries that hold
+	// MainForm.WindowHandlers:362 keeps only the lines of primaryEntries and secondaryEntries that hold
 	// entrySeparator: their key=value lines.
 	char entrySeparator => equalsSign;
 	// Linked by kind only (their texts are hidden and no slice shows them): stopChar cuts a file
 	// name before it and the name must still hold its dot, and comma is tested separately
-	// (separatorChar, MainForm.9:597), so it is the remaining separator, equalsSign; timeSeparator
+	// (separatorChar, MainForm.Tools:597), so it is the remaining separator, equalsSign; timeSeparator
 	// and addonSeparator (an add-on line is a file name, as AddAddons takes) are the dot.
 	static char stopChar => equalsSign;
 	static char timeSeparator => dot;
 	static char addonSeparator => dot;
 
-	// The version ConfigUtil's steps gate on: ConfigUtil.3's selectedMinorVersion plays the part of
-	// ConfigUtil.2:409's currentVersion (the same gate around SetEntryMode).
+	// The version ConfigUtil's steps gate on: ConfigUtil.CleanupPasses's selectedMinorVersion plays the part of
+	// ConfigUtil.Cleanups:409's currentVersion (the same gate around SetEntryMode).
 	internal static Version selectedMinorVersion => currentVersion;
 	// Linked by order only (the nine known versions are hidden): the two newest, the lower one for
 	// the names that mark a lower bound, the higher one for the newer bound.
 	internal static Version minorVersion78 => knownVersion8;
 	internal static Version minorVersionForWin10 => knownVersion9;
 	internal static Version requiredVersion => knownVersion8;
-	// "Gated on newerVersion rather than minimumVersion" (MainForm.3:1793): the newer of the two.
+	// "Gated on newerVersion rather than minimumVersion" (MainForm.Catalog:1793): the newer of the two.
 	Version newerVersion => knownVersion9;
 
-	// The name filter of MainForm.21:297 removes what a name may not hold; of the declared patterns
+	// The name filter of MainForm.EntriesAndDrivers:297 removes what a name may not hold; of the declared patterns
 	// only pathPattern1..3 are unread, and they hold the directory separator. Linked by kind.
 	Regex chkInvalidName => pathPattern1;
 
-	// ConfigUtil.4:662 and ConfigUtil.7:788 end the same step with the same key (-1445268865) under
-	// bwc and AppendCommand. Both take a file name (a section taken from scriptLines, MainForm.7:408's
-	// prefixes from aiu); RemoveEntryFiles (MainForm.7), the one static string action that nothing
+	// ConfigUtil.ApplyOptions:662 and ConfigUtil.Writer:788 end the same step with the same key (-1445268865) under
+	// bwc and AppendCommand. Both take a file name (a section taken from scriptLines, MainForm.Installation:408's
+	// prefixes from aiu); RemoveEntryFiles (MainForm.Installation), the one static string action that nothing
 	// calls under its own name, removes that name from the seven folders under aoj.
 	internal static void bwc(string name) { RemoveEntryFiles(name); }
 	internal static void AppendCommand(string name) { RemoveEntryFiles(name); }
 
-	// After editing aoj + separator + name, MainForm.13:885 hands the name to bxy; ApplyPendingFile
-	// (MainForm.9) takes the file from stagingFolder (= aoj) + separator + name back into the source.
+	// After editing aoj + separator + name, MainForm.RunUpdate:885 hands the name to bxy; ApplyPendingFile
+	// (MainForm.Tools) takes the file from stagingFolder (= aoj) + separator + name back into the source.
 	static void bxy(string fileName) { ApplyPendingFile(fileName); }
 
-	// The run's last unconditional step (MainForm.13:896) after every list was edited: ProcessConfigFiles
-	// (MainForm.8) writes back aig, ain, ail ... that LoadAllSettings read, and nothing calls it by name.
+	// The run's last unconditional step (MainForm.RunUpdate:896) after every list was edited: ProcessConfigFiles
+	// (MainForm.ConfigFiles) writes back aig, ain, ail ... that LoadAllSettings read, and nothing calls it by name.
 	void bkj() { ProcessConfigFiles(); }
 
 	/// <summary>
-	/// The names of the files a cabinet holds (MainForm.11:375: ApplyUpdatePackage replaces those of
+	/// The names of the files a cabinet holds (MainForm.UpdateQueue:375: ApplyUpdatePackage replaces those of
 	/// ait inside it): every file entry of its header, read as GetCabinetFileName reads the first.
 	/// A missing or invalid file gives an empty list.
 	/// </summary>
@@ -90,16 +90,16 @@ public sealed partial class MainForm : Form
 		return names;
 	}
 
-	// The four subtitle states of ayv's entries: MainForm.13:317 skips amz[549] and writes bzl of the
-	// others, as StatusTextFor (MainForm.19) turns those states, [549] aside, into status text.
+	// The four subtitle states of ayv's entries: MainForm.RunUpdate:317 skips amz[549] and writes bzl of the
+	// others, as StatusTextFor (MainForm.ListHandlers) turns those states, [549] aside, into status text.
 	string bzl(string state) { return StatusTextFor(state); }
 
-	// MainForm.11:525 hands the installer, the package and the folder it unpacked to bja; by shape
+	// MainForm.UpdateQueue:525 hands the installer, the package and the folder it unpacked to bja; by shape
 	// (three strings, its result unused) the one such method nothing calls: RunToolWithTarget.
 	void bja(string installer, string package, string folder) { RunToolWithTarget(installer, package, folder); }
 
 	/// <summary>
-	/// Takes the key's lines out of a settings list (WriteProfileFiles, MainForm.7:344-350, before
+	/// Takes the key's lines out of a settings list (WriteProfileFiles, MainForm.Installation:344-350, before
 	/// biz adds the new line): "key=" and "key " lines, matched as SetSettingValue matches them.
 	/// </summary>
 	internal static void bjd(string key, ref StringCollection lines)
@@ -111,7 +111,7 @@ public sealed partial class MainForm : Form
 
 	/// <summary>
 	/// Takes out of the file at path every line that starts with an entry of the list, as
-	/// ProcessConfigFiles (MainForm.8) does with aiu for its list file (MainForm.13:876-880 passes
+	/// ProcessConfigFiles (MainForm.ConfigFiles) does with aiu for its list file (MainForm.RunUpdate:876-880 passes
 	/// aii, then aiu, with the full path of the extracted file).
 	/// </summary>
 	static void byd(ref StringCollection entries, string path)
@@ -128,21 +128,21 @@ public sealed partial class MainForm : Form
 		WriteFileFromStringCollection(path, ref lines);
 	}
 
-	// MainForm.11:35 asks again (aop in the text) until bwn() holds, then starts aqr from aop and
+	// MainForm.UpdateQueue:35 asks again (aop in the text) until bwn() holds, then starts aqr from aop and
 	// that file: whether it is there.
 	bool bwn() { return File.Exists(aop + StringLookup.btg(-1445425954)); }
 
-	// The copy of MainForm.8:778-781: agu is set when the user confirms (OnActionButtonClick), aol is
+	// The copy of MainForm.ConfigFiles:778-781: agu is set when the user confirms (OnActionButtonClick), aol is
 	// the folder the working folder is copied to; nothing else names them.
 	bool agu;
 	string aol = string.Empty;
-	// MainForm.16's language loader: arf maps a language name to its file. The one declared table
+	// MainForm.SourceLoad's language loader: arf maps a language name to its file. The one declared table
 	// that no slice reads, lookupTable (MainForm.cs:529). anp is the built-in language's name (no
 	// file is read for it), anc the name the loaded file gives.
 	System.Collections.Hashtable arf => lookupTable;
 	string anp = string.Empty, anc = string.Empty;
 
-	// Read by ConfigUtil. workFolder: ConfigUtil.7 deletes its subfolders with DeleteDirectoryForce as
+	// Read by ConfigUtil. workFolder: ConfigUtil.Writer deletes its subfolders with DeleteDirectoryForce as
 	// ConfigUtil.cs and .3 do under TargetPath and nLite_WorkingFilesPath, and lists the source's
 	// packed files in it: the working copy of the source, sourcePath (= aoj). Linked by kind (no key
 	// is shared).
@@ -153,16 +153,16 @@ public sealed partial class MainForm : Form
 	internal static Version SourceBuild => targetBuild;
 	internal static Version LegacyBuildThreshold => knownVersion1;
 	internal static Version BuildThreshold => knownVersion2;
-	// Set or filled by ConfigUtil only (ConfigUtil.7:51, .2:467, .5:36); nothing reads them back.
+	// Set or filled by ConfigUtil only (ConfigUtil.Writer:51, .Cleanups:467, .Filters:36); nothing reads them back.
 	internal static bool freeMode, userTracesCleared;
 	internal static StringCollection messages = new StringCollection();
 	// ItemPickerForm searches the file lists with it: the one declared comparison (as aic, SC).
 	internal static StringComparison Culture => ignoreCase;
 
 	/// <summary>
-	/// Adds the line to that section of each of the three profile files that exist: MainForm.13:303-321
+	/// Adds the line to that section of each of the three profile files that exist: MainForm.RunUpdate:303-321
 	/// does so, entry by entry, with the same section (-1445398060) and the same three files as
-	/// WriteProfileFiles (MainForm.7).
+	/// WriteProfileFiles (MainForm.Installation).
 	/// </summary>
 	static void bje(string line, string section)
 	{

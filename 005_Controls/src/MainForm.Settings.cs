@@ -6,7 +6,7 @@ public sealed partial class MainForm
 {
 	/// <summary>
 	/// The value under key in key = "value" lines, read as GetSettingValue reads them (the shape
-	/// SetSettingValue writes, MainForm.7:780); empty when no such line is there, so the option's
+	/// SetSettingValue writes, MainForm.Installation:780); empty when no such line is there, so the option's
 	/// default stays blank rather than the key.
 	/// </summary>
 	string ReadSetting(ref StringCollection lines, string key)
@@ -16,7 +16,7 @@ public sealed partial class MainForm
 	}
 
 	/// <summary>
-	/// As ReadSetting, for the line MainForm.13:681 writes with no closing quote: read as
+	/// As ReadSetting, for the line MainForm.RunUpdate:681 writes with no closing quote: read as
 	/// ReadKeyValueStatic reads key=value lines, without the quote test.
 	/// </summary>
 	static string ReadPathSetting(ref StringCollection lines, string key)

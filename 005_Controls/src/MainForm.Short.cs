@@ -5,7 +5,7 @@ using System.Drawing;
 using System.Text.RegularExpressions;
 using System.Windows.Forms;
 
-// The short names of MainForm.7/.8/.11/.12/.13/.16 and ConfigUtil.4, and the descriptive names that
+// The short names of MainForm.Installation/.ConfigFiles/.UpdateQueue/.AnswerFile/.RunUpdate/.SourceLoad and ConfigUtil.ApplyOptions, and the descriptive names that
 // stand for the same members, joined to what MainForm declares (see README, "How the 005 names were
 // joined"); the few that no slice declares under any name are written here from their callers.
 public sealed partial class MainForm : Form
@@ -17,11 +17,11 @@ public sealed partial class MainForm : Form
 	static char agd => space;
 	internal static char age => comma;
 
-	// The version of the loaded source: MainForm.13:890 packs the folder key -1445424115 under the
-	// source when apb >= apd, where MainForm.19:635 allows it when targetBuild >= buildLevel2.
+	// The version of the loaded source: MainForm.RunUpdate:890 packs the folder key -1445424115 under the
+	// source when apb >= apd, where MainForm.ListHandlers:635 allows it when targetBuild >= buildLevel2.
 	static Version apb => targetBuild;
-	// MainForm.10 splits sources into below / between / above versionBoundary1 and 2 (knownVersion1
-	// and 7) by sourceVersion, as MainForm.11:666 splits them by apb against apc and api, the same two.
+	// MainForm.InstallPackage splits sources into below / between / above versionBoundary1 and 2 (knownVersion1
+	// and 7) by sourceVersion, as MainForm.UpdateQueue:666 splits them by apb against apc and api, the same two.
 	Version sourceVersion => targetBuild;
 	// The nine short names between apb and apl (apc..apk) are the nine knownVersions, in order.
 	static Version apc => knownVersion1;
@@ -35,8 +35,8 @@ public sealed partial class MainForm : Form
 	static Version buildLevel4 => knownVersion4;
 	static Version buildLevel5 => knownVersion5;
 	static Version buildLevel6 => knownVersion6;
-	// MainForm.10 splits sources into below / between / above versionBoundary1 and 2 as MainForm.11:666
-	// does with apc and api; its one equality test (versionBoundary4) is MainForm.8:167's apb == apf.
+	// MainForm.InstallPackage splits sources into below / between / above versionBoundary1 and 2 as MainForm.UpdateQueue:666
+	// does with apc and api; its one equality test (versionBoundary4) is MainForm.ConfigFiles:167's apb == apf.
 	static Version versionBoundary1 => knownVersion1;
 	static Version versionBoundary2 => knownVersion7;
 	static Version versionBoundary3 => knownVersion3;
@@ -47,26 +47,26 @@ public sealed partial class MainForm : Form
 	internal static bool isVista => IsVista;
 
 	// Fonts: amr, ams follow boldFont, regularFont; a step label turns amr when its step starts
-	// (MainForm.13:56) and ams when done. MainForm.15:302 sets largeFont in the same statements as
-	// MainForm.13:56 sets amr. statusFont draws the owner-drawn list's status text: smallFont.
+	// (MainForm.RunUpdate:56) and ams when done. MainForm.Wizard:302 sets largeFont in the same statements as
+	// MainForm.RunUpdate:56 sets amr. statusFont draws the owner-drawn list's status text: smallFont.
 	Font amr => boldFont;
 	Font ams => regularFont;
 	Font largeFont => boldFont;
 	Font statusFont => smallFont;
 
-	// The three declared patterns no slice reads, in the order MainForm.20 first uses its validators.
+	// The three declared patterns no slice reads, in the order MainForm.WindowHandlers first uses its validators.
 	Regex labelRegex => pattern1;
 	Regex nameRegex => pattern2;
 	Regex numberRegex => pattern3;
 
-	// The "text|path" snapshot of the list the worker walks (MainForm.11 splits afk's lines in two).
+	// The "text|path" snapshot of the list the worker walks (MainForm.UpdateQueue splits afk's lines in two).
 	static string[] afk => itemSnapshot;
-	// A copy of a list taken before it is rebuilt (MainForm.7:758, MainForm.13:571).
+	// A copy of a list taken before it is rebuilt (MainForm.Installation:758, MainForm.RunUpdate:571).
 	static string[] amk;
-	// MainForm.15's process is the burn page's tool process (MainForm.14).
+	// MainForm.Wizard's process is the burn page's tool process (MainForm.CompressAndBurn).
 	Process p => toolProcess;
 
-	// After the run MainForm.13 either packs the helper folders (bjn = CompressFolderToCab) or, in the
+	// After the run MainForm.RunUpdate either packs the helper folders (bjn = CompressFolderToCab) or, in the
 	// other branch, hands the same folder names to bjl: PrepareFolderFiles, declared beside
 	// CompressFolderToCab with the same folder path and called by no other slice.
 	void bjl(string folderName) { PrepareFolderFiles(folderName); }
@@ -100,8 +100,8 @@ public sealed partial class MainForm : Form
 	static Hashtable entryModes = new Hashtable();
 
 	/// <summary>
-	/// Puts the entry once into aip, the entry list that MainForm.8 loads and MainForm.13 saves
-	/// (MainForm.7:802 tests aip.Contains(apa) before adding apa, as MainForm.13:844 does), and
+	/// Puts the entry once into aip, the entry list that MainForm.ConfigFiles loads and MainForm.RunUpdate saves
+	/// (MainForm.Installation:802 tests aip.Contains(apa) before adding apa, as MainForm.RunUpdate:844 does), and
 	/// gives it the mode (1, 2 or 5; CatalogNode.bqy) it is added with; a later call for the same
 	/// entry changes its mode.
 	/// </summary>
@@ -112,22 +112,22 @@ public sealed partial class MainForm : Form
 		entryModes[entry] = mode;
 	}
 	internal static void bxh(string entry, int mode) { SetEntryMode(entry, mode); }
-	// MainForm.7:561 deletes the second group of source folders (keys -1445439713, -1445419200) only
-	// under ahq, as MainForm.18:517 searches that group only under includeSecondaryFolders.
+	// MainForm.Installation:561 deletes the second group of source folders (keys -1445439713, -1445419200) only
+	// under ahq, as MainForm.MenuHandlers:517 searches that group only under includeSecondaryFolders.
 	static bool ahq => includeSecondaryFolders;
 
-	// The section readers of MainForm.11: byc(ref list, section) is called as GetSectionLines is,
-	// bzc(ref aig, -1445439518, "") as MainForm.10:655 calls GetFilteredSectionLines with that key.
+	// The section readers of MainForm.UpdateQueue: byc(ref list, section) is called as GetSectionLines is,
+	// bzc(ref aig, -1445439518, "") as MainForm.InstallPackage:655 calls GetFilteredSectionLines with that key.
 	static string[] byc(ref System.Collections.Specialized.StringCollection lines, string section) { return GetSectionLines(ref lines, section); }
 	static string[] bzc(ref System.Collections.Specialized.StringCollection lines, string section, string filter) { return GetFilteredSectionLines(ref lines, section, filter); }
 
-	// bxk(name) leaves the file at aoj + separator + name (MainForm.13:864 "the path the file is
-	// extracted to when missing"): CopyFileWithFallback (MainForm.8) builds that same target.
+	// bxk(name) leaves the file at aoj + separator + name (MainForm.RunUpdate:864 "the path the file is
+	// extracted to when missing"): CopyFileWithFallback (MainForm.ConfigFiles) builds that same target.
 	static void bxk(string fileName) { CopyFileWithFallback(fileName); }
 
 	/// <summary>
 	/// The status line of the process page (lMessage), set from any thread. SetStatusText and byx
-	/// show the same slot amz[867]/elems[867] around the same tool run (MainForm.11:119, MainForm.14:523).
+	/// show the same slot amz[867]/elems[867] around the same tool run (MainForm.UpdateQueue:119, MainForm.CompressAndBurn:523).
 	/// </summary>
 	void SetStatusText(string text)
 	{
@@ -138,22 +138,22 @@ public sealed partial class MainForm : Form
 	}
 	void byx(string text) { SetStatusText(text); }
 
-	// MainForm.15 and MainForm.6 ask the same two questions of a component slot: ticked
-	// (IsFeatureEnabled, CheckOption) and offered (IsFeatureAvailable, HasOption); MainForm.15:591
+	// MainForm.Wizard and MainForm.Options ask the same two questions of a component slot: ticked
+	// (IsFeatureEnabled, CheckOption) and offered (IsFeatureAvailable, HasOption); MainForm.Wizard:591
 	// shows the "unavailable" hint when a slot is offered but not enabled.
 	static bool IsFeatureEnabled(ref string text) { return IsOptionSet(ref text); }
 	static bool CheckOption(ref string text) { return IsOptionSet(ref text); }
 	static bool IsFeatureAvailable(ref string text) { return HasComponent(ref text); }
 	static bool HasOption(ref string text) { return HasComponent(ref text); }
-	// The tool MainForm.11 starts and waits for: the declared helperProcess, which MainForm.14 kills
+	// The tool MainForm.UpdateQueue starts and waits for: the declared helperProcess, which MainForm.CompressAndBurn kills
 	// on cancel beside toolProcess and workerProcess and which no slice starts under its own name.
 	static Process aqr => helperProcess;
 
 	/// <summary>
-	/// Adds a line to ajq, the list MainForm.13 writes under its own header. bze in the short-named
-	/// slices (MainForm.7:791 passes the same closing key -1445235417 and true as ConfigUtil.7's
+	/// Adds a line to ajq, the list MainForm.RunUpdate writes under its own header. bze in the short-named
+	/// slices (MainForm.Installation:791 passes the same closing key -1445235417 and true as ConfigUtil.Writer's
 	/// AppendQuoted). With once set the line is added only when ajq lacks it; callers that pass
-	/// false remove the older line themselves first (MainForm.12:830, 884).
+	/// false remove the older line themselves first (MainForm.AnswerFile:830, 884).
 	/// </summary>
 	internal static void AppendSetting(string line, bool once)
 	{
@@ -173,16 +173,16 @@ public sealed partial class MainForm : Form
 	static bool aha, ahk, ahx, ahy, agi, agj, agr, agv, aqx, ahg, aht, agz, ahz, aho, ahm, ahc, apn, ahs,
 		ahn, ahl, ahh, ahf, ahe, ahd, ahb, agy, agx, agw, agt, agq;
 	static int afv, aqv, afz;
-	// The file list as OnStartClicked (MainForm.15:388-393) copies it for the worker: RunUpdate
-	// (MainForm.13:49) tests agm && afr > 0 and counts one step per afm entry, the list's items.
+	// The file list as OnStartClicked (MainForm.Wizard:388-393) copies it for the worker: RunUpdate
+	// (MainForm.RunUpdate:49) tests agm && afr > 0 and counts one step per afm entry, the list's items.
 	static bool agm => fileListEnabled;
 	int afr => fileListCount;
-	// WriteSettingsFile (MainForm.12:41-47) matches aqb against a file entry's index when the image
-	// combo's SelectedIndex > 1; OnStartClicked (MainForm.15:369-374) keeps that pick, less the
+	// WriteSettingsFile (MainForm.AnswerFile:41-47) matches aqb against a file entry's index when the image
+	// combo's SelectedIndex > 1; OnStartClicked (MainForm.Wizard:369-374) keeps that pick, less the
 	// combo's two or three leading entries (amz[1435] at index 2, as aqx tests), as selectedImageIndex.
 	static int aqb => selectedImageIndex;
-	// MainForm.11:396 tests a queued file's FileDescription.Trim().StartsWith(anr) or its path's
-	// suffix -1445430290, the test ApplyOptions (MainForm.6:31) makes with productDescription.
+	// MainForm.UpdateQueue:396 tests a queued file's FileDescription.Trim().StartsWith(anr) or its path's
+	// suffix -1445430290, the test ApplyOptions (MainForm.Options:31) makes with productDescription.
 	static string anr => productDescription;
 	static double aga, agb, apv, apw;
 	static string[] aeq = new string[0];
@@ -191,10 +191,10 @@ public sealed partial class MainForm : Form
 		aje = new System.Collections.Specialized.StringCollection(), ajd = new System.Collections.Specialized.StringCollection(),
 		aja = new System.Collections.Specialized.StringCollection(), ajn = new System.Collections.Specialized.StringCollection(),
 		ala = new System.Collections.Specialized.StringCollection(), alb = new System.Collections.Specialized.StringCollection();
-	// Separators joined by statement shape. ConfigUtil.4:503-519 cuts an entry at agf (equalsSign),
-	// then at age (comma), each with Substring(0, IndexOf(X) - 1).Trim(); ConfigUtil.6:396-401 does
-	// the same with altmarker then secmarker, ConfigUtil.5:22-29 with modifier then divider,
-	// ConfigUtil.2:86-91 with valueSeparator (= equalsSign) then alternateSeparator, and MainForm.6:182
+	// Separators joined by statement shape. ConfigUtil.ApplyOptions:503-519 cuts an entry at agf (equalsSign),
+	// then at age (comma), each with Substring(0, IndexOf(X) - 1).Trim(); ConfigUtil.Rules:396-401 does
+	// the same with altmarker then secmarker, ConfigUtil.Filters:22-29 with modifier then divider,
+	// ConfigUtil.Cleanups:86-91 with valueSeparator (= equalsSign) then alternateSeparator, and MainForm.Options:182
 	// keeps the name before startDelimiter the same way and reads comma fields after endDelimiter.
 	internal static char altmarker => equalsSign;
 	internal static char secmarker => comma;
@@ -203,32 +203,32 @@ public sealed partial class MainForm : Form
 	internal static char alternateSeparator => comma;
 	static char startDelimiter => equalsSign;
 	static char endDelimiter => comma;
-	// MainForm.5:643 takes the last field after LastIndexOf(fieldSeparator) as MainForm.cs:163 does
-	// with comma ("rather than valueSeparator", MainForm.5:438).
+	// MainForm.Profile:643 takes the last field after LastIndexOf(fieldSeparator) as MainForm.cs:163 does
+	// with comma ("rather than valueSeparator", MainForm.Profile:438).
 	static char fieldSeparator => comma;
 	// ConfigUtil.cs:207 cuts a file name at its first extension separator (extensionSeparator, by case).
 	internal static char ExtensionSeparator => dot;
-	// MainForm.9:743 joins a label text and a name with MulticharChar as MainForm.13:908 does with agd.
+	// MainForm.Tools:743 joins a label text and a name with MulticharChar as MainForm.RunUpdate:908 does with agd.
 	static char MulticharChar => space;
-	// The end of the run: MainForm.13:952 refreshes aur (= wizard) through Invoke as MainForm.15:138
+	// The end of the run: MainForm.RunUpdate:952 refreshes aur (= wizard) through Invoke as MainForm.Wizard:138
 	// refreshes ui (= wizard) with RefreshWizardBar.
 	void bjj() { RefreshWizardBar(); }
-	// MainForm.13:972's Invoke target; its own-thread branch calls aur.c(value), the wizard's GoToPage.
+	// MainForm.RunUpdate:972's Invoke target; its own-thread branch calls aur.c(value), the wizard's GoToPage.
 	void bja(int page) { wizard.GoToPage(page); }
-	// CopyFileWithFallback (MainForm.8) hands a packed file and aoj to bja where it needs the file
+	// CopyFileWithFallback (MainForm.ConfigFiles) hands a packed file and aoj to bja where it needs the file
 	// unpacked into aoj: ExtractCab(cabFile, folder).
 	static void bja(string cabFile, string folder) { ExtractCab(cabFile, folder); }
-	// MainForm.11:172 reads the unpacked file into a list with the read-lines helper's shape.
+	// MainForm.UpdateQueue:172 reads the unpacked file into a list with the read-lines helper's shape.
 	static void bja(string filename, ref System.Collections.Specialized.StringCollection list, bool lowerCase, bool trimLines) { ProcessList(filename, ref list, lowerCase, trimLines); }
-	// biz(ref list) is RemoveBlankLines (MainForm.8:913); bja(ref list), the next short name, is the
-	// next method declared there, RemoveDuplicateSections (MainForm.8:935).
+	// biz(ref list) is RemoveBlankLines (MainForm.ConfigFiles:913); bja(ref list), the next short name, is the
+	// next method declared there, RemoveDuplicateSections (MainForm.ConfigFiles:935).
 	static void bja(ref System.Collections.Specialized.StringCollection lines) { RemoveDuplicateSections(ref lines); }
-	// MainForm.13 runs bka only when the drivers task is ticked and afk holds entries, saving aig's
-	// file before and reading it back after: ProcessUpdateQueue (MainForm.11) runs its tools over
+	// MainForm.RunUpdate runs bka only when the drivers task is ticked and afk holds entries, saving aig's
+	// file before and reading it back after: ProcessUpdateQueue (MainForm.UpdateQueue) runs its tools over
 	// afk's entries and is called by no slice under its own name.
 	void bka() { ProcessUpdateQueue(); }
-	// MainForm.7:876-889 removes a folder "even if it still holds files" (DeleteDirectoryForce, MainForm.8).
+	// MainForm.Installation:876-889 removes a folder "even if it still holds files" (DeleteDirectoryForce, MainForm.ConfigFiles).
 	static void bxp(string path) { DeleteDirectoryForce(path); }
-	// The encoding a text file is read with (MainForm.11:546, MainForm.16:40).
+	// The encoding a text file is read with (MainForm.UpdateQueue:546, MainForm.SourceLoad:40).
 	System.Text.Encoding bwd(string path) { return DetectEncoding(path); }
 }

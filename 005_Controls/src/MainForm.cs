@@ -470,7 +470,7 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 	Color warningColor = Color.FromArgb(220, 0, 40);
 
 	// dedicated collections
-	// MainForm.20 edits the tweak items (ItemData tags, renumbered as MainForm.2 numbers itemsListView).
+	// MainForm.WindowHandlers edits the tweak items (ItemData tags, renumbered as MainForm.Startup numbers itemsListView).
 	ref ListView itemList => ref itemsListView;
 	StringCollection secondaryEntries = new StringCollection();
 	StringCollection infLines = new StringCollection();

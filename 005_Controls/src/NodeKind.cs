@@ -5,7 +5,7 @@ public static class NodeKind
 {
 	/// <summary>
 	/// A node's check state. Selected is the state a sub-entry is saved in and is loaded back as
-	/// Indeterminate (MainForm.4 writes Selected sub-entries, MainForm.5 reads them back as
+	/// Indeterminate (MainForm.Session writes Selected sub-entries, MainForm.Profile reads them back as
 	/// Indeterminate), so the two are one value.
 	/// </summary>
 	public enum NodeCheckState

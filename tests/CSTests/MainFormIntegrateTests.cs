@@ -35,7 +35,7 @@ public class MainFormIntegrateTests
 		File.WriteAllText(source + StringLookup.Get(-1445439731) + inf, "");
 		File.WriteAllText(source + StringLookup.Get(-1445439731) + payload, "");
 		string package = MakePackage(root, inf, payload);
-		// After the copy the run stages the files of this package folder (MainForm.10:875), which
+		// After the copy the run stages the files of this package folder (MainForm.InstallPackage:875), which
 		// it lists without testing that it is there.
 		File.AppendAllText(package, "mkdir -p \"$d/" + StringLookup.Get(-1445413829).Replace('\\', '/') + "\"\n");
 		string temp = Path.Combine(root, "t") + Path.DirectorySeparatorChar;

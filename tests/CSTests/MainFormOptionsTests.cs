@@ -10,7 +10,7 @@ using Xunit;
 public class MainFormOptionsTests
 {
 	// The reload takes each default from the list the run writes it back to: texts[1022]'s from aip's
-	// line under its key (MainForm.7:780), blank without that line.
+	// line under its key (MainForm.Installation:780), blank without that line.
 	[Fact]
 	public void GridEditReachesTheSettingTheRunReadsAndReloadRestoresTheDefault()
 	{
@@ -55,7 +55,7 @@ public class MainFormOptionsTests
 		MainForm form = MainFormHarness.Loaded();
 		try
 		{
-			// As the dialog's OK stores a ticked, enabled box (MainForm.18:957).
+			// As the dialog's OK stores a ticked, enabled box (MainForm.MenuHandlers:957).
 			option.SetValue(null, true);
 			MainFormHarness.Call(form, "SaveSettings");
 			string[] lines = File.ReadAllLines(path);

@@ -11,7 +11,7 @@ public class MainFormTreeTests
 	{
 		string folder = Path.Combine(Path.GetTempPath(), "tree-" + Path.GetRandomFileName()) + Path.DirectorySeparatorChar;
 		Directory.CreateDirectory(folder);
-		// The marker file HasFile looks for before LoadCatalog offers the component (MainForm.3:983).
+		// The marker file HasFile looks for before LoadCatalog offers the component (MainForm.Catalog:983).
 		File.WriteAllText(folder + StringLookup.Get(-1445439731) + StringLookup.Get(-1445314209), string.Empty);
 		MainForm.sourcePath = folder;
 		MainForm form = MainFormHarness.Loaded();

@@ -505,7 +505,7 @@ public sealed partial class MainForm : Form
 		this.biz(ref this.awo);
 		this.biz(ref this.awq);
 		// The options grid's bag is named by the texts just loaded: it is built here, so it holds the
-		// defaults the presets are saved against and the spec the options page reads (MainForm.20:247).
+		// defaults the presets are saved against and the spec the options page reads (MainForm.WindowHandlers:247).
 		this.PopulateOptionsGrid();
 		// The burn page's methods take the titles their jobs ask under (StartBurn), and the burn
 		// button the checked one's text. The image is the program's own, the default entry [549].
