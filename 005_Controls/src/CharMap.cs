@@ -55,7 +55,6 @@ public sealed class CharMap
         CharEntry entry;
 
         entry = default(CharEntry);
-        entry.Value = new int[values.Length];
         entry.Key = c;
         entry.Value = values;
 

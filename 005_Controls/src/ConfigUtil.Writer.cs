@@ -93,8 +93,7 @@ public sealed partial class ConfigUtil
     /// </summary>
     public static void RemoveEntry(string devInf)
     {
-        string[] devSplit = new string[2];
-        devSplit = devInf.Split(',');
+        string[] devSplit = devInf.Split(',');
         string matchingInf = StringLookup.GetString(-1445239113) + devSplit[0];
         string newPath = devSplit[1] + MainForm.pathSuffix;
         for (int i = 0; i < MainForm.scriptLines.Count; i++)
@@ -140,8 +139,7 @@ public sealed partial class ConfigUtil
     /// </summary>
     public static void ProcessEntry(string devInf)
     {
-        string[] devSplit = new string[2];
-        devSplit = devInf.Split(',');
+        string[] devSplit = devInf.Split(',');
         string matchingInf = StringLookup.GetString(-1445239113) + devSplit[0];
         for (int i = 0; i < MainForm.scriptLines.Count; i++)
         {

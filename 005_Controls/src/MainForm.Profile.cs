@@ -106,8 +106,7 @@ public sealed partial class MainForm : Form
                         {
                             for (int k = 0; k < codecEntries.Count; k++)
                             {
-                                string[] codecs = new string[2];
-                                codecs = codecEntries[k].Split(',');
+                                string[] codecs = codecEntries[k].Split(',');
                                 if (codecdata[j].Equals(codecs[0]))
                                     codecListBox.SelectedItem = codecs[1];
                             }
@@ -129,7 +128,7 @@ public sealed partial class MainForm : Form
                     // The folder flag follows the line's position in the section, not the number
                     // of items added, so a malformed first or second line still uses up one of the
                     // two folder slots.
-                    isisofolder = i < 2 ? true : false;
+                    isisofolder = i < 2;
 
                     string[] data = options[i].Split('|');
                     if (data.Length == 9)

@@ -310,12 +310,12 @@ public sealed partial class MainForm : Form
 	{
 		string tmp = Path.GetFileName(ufile);
 		// Only the file name is tested, so folder names in the path never match.
-		return (tmp.IndexOf(StringLookup.btg(-1445404389), aic) > -1 && tmp.EndsWith(StringLookup.btg(-1445447072), aic)) ? true : false;
+		return tmp.IndexOf(StringLookup.btg(-1445404389), aic) > -1 && tmp.EndsWith(StringLookup.btg(-1445447072), aic);
 	}
 
 	private bool HasInstallerExtension(string ufile)
 	{
-		return (ufile.EndsWith(StringLookup.btg(-1445404407), aic) || ufile.EndsWith(StringLookup.btg(-1445404292), aic) || ufile.EndsWith(StringLookup.btg(-1445404314), aic) || ufile.EndsWith(StringLookup.btg(-1445404311), aic)) ? true : false;
+		return ufile.EndsWith(StringLookup.btg(-1445404407), aic) || ufile.EndsWith(StringLookup.btg(-1445404292), aic) || ufile.EndsWith(StringLookup.btg(-1445404314), aic) || ufile.EndsWith(StringLookup.btg(-1445404311), aic);
 	}
 
 	private void AddListEntry(string text, int index)

@@ -64,20 +64,20 @@ namespace LorbeZo
 					case 1125: // WRITT_DONE_WM
 						// For write and erase messages WParam carries the device id and a nonzero
 						// LParam means the job failed.
-						mcdb.FireWriteDone(m.WParam.ToInt32(), m.LParam.ToInt32() == 0 ? false : true);
+						mcdb.FireWriteDone(m.WParam.ToInt32(), m.LParam.ToInt32() != 0);
 						break;
 					case 1126: // EREASE_DONE_WM
-						mcdb.FireEraseDone(m.WParam.ToInt32(), m.LParam.ToInt32() == 0 ? false : true);
+						mcdb.FireEraseDone(m.WParam.ToInt32(), m.LParam.ToInt32() != 0);
 						break;
 					case 1127: // GEN_SMART_REF_DONE_WM
 						// Here the roles are swapped: WParam is the failure flag and LParam the
 						// saved byte count, so counts above Int32 range are cut off by ToInt32.
-						mcdb.FireOnSmartReferencesGenDone(m.WParam.ToInt32() == 0 ? false : true, m.LParam.ToInt32());
+						mcdb.FireOnSmartReferencesGenDone(m.WParam.ToInt32() != 0, m.LParam.ToInt32());
 						break;
 					case 1128: // VERIFY_DONE_WM
 						*(Int16*)vew = (Int16)m.WParam.ToInt32();
 						// LParam carries the file id; any nonzero FailReason counts as failed.
-						mcdb.FireVerifyDone(vew->DevNumber, m.LParam.ToInt32(), vew->FailReason == 0 ? false : true);
+						mcdb.FireVerifyDone(vew->DevNumber, m.LParam.ToInt32(), vew->FailReason != 0);
 						break;
 				} // end switch
 
