@@ -52,7 +52,7 @@ public sealed partial class ConfigUtil
             MainForm.remcompslist.Add(component);
     }
 
-    // Same call after RemoveEntriesContaining with the same key (-1445256268) in ConfigUtil.Filters and .6;
+    // Same call after RemoveEntriesContaining with the same key (-1445256268) in ConfigUtil.Filters and .Rules;
     // ConfigUtil.Rules strips remcompslist of the key (-1445261138, -1445261234) before each.
     public static void RemoveSection(string component) { AddComponentToRemove(component); }
     public static void ApplyComponentRemoval(string component) { AddComponentToRemove(component); }

@@ -64,7 +64,7 @@ public sealed partial class ConfigUtil
     }
 
     // ConfigUtil.Rules names the same two helpers strstr and strst, ConfigUtil.CleanupPasses SearchReplace,
-    // ConfigUtil.Cleanups and .5 RemoveFromList.
+    // ConfigUtil.Cleanups and .Filters RemoveFromList.
     public static void strstr(string removeLine) { RemoveLinesContaining(removeLine); }
     public static void strst(ref StringCollection list, string key) { RemoveListEntries(ref list, key); }
     public static void strst(ref StringCollection list, string key, bool partial) { RemoveListEntries(ref list, key, partial); }

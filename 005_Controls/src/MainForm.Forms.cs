@@ -66,7 +66,8 @@ public sealed partial class MainForm : Form
 		return bytes / 1048576.0;
 	}
 
-	// biz in the short-named slices (7/8/11/12/13/16), by argument shape.
+	// biz in the short-named slices (Installation, ConfigFiles, UpdateQueue, AnswerFile, RunUpdate,
+	// SourceLoad), by argument shape.
 	void biz(Control control, string text) { SetControlText(control, text); }
 	void biz(Control control, Font font) { SetLabelFont(control, font); }
 	void biz(Control control, bool enabled) { SetControlEnabled(control, enabled); }

@@ -6,7 +6,7 @@ using System.Text;
 using System.IO;
 using System.Windows.Forms;
 
-// MainForm's members that the slices call and no slice declares (issue 10, the rest of them).
+// MainForm's members that the slices call and no slice declares (the rest of them).
 public sealed partial class MainForm : Form
 {
 	#region Start

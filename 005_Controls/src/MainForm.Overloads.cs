@@ -3,8 +3,9 @@ using System.Collections.Specialized;
 using System.IO;
 using System.Windows.Forms;
 
-// Forms of biz in the short-named slices (7/8/11/12/13) that no other biz takes: joined to the
-// declared member of the same shape where a slice shows it, else written from their callers.
+// Forms of biz in the short-named slices (Installation, ConfigFiles, UpdateQueue, AnswerFile,
+// RunUpdate) that no other biz takes: joined to the declared member of the same shape where a slice
+// shows it, else written from their callers.
 public sealed partial class MainForm : Form
 {
 	// MainForm.Installation:780 sets aip's value under key -1445434106, the setting MainForm.Session:527 reads back

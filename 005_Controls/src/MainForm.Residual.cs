@@ -143,7 +143,7 @@ public sealed partial class MainForm : Form
 	string anp = string.Empty, anc = string.Empty;
 
 	// Read by ConfigUtil. workFolder: ConfigUtil.Writer deletes its subfolders with DeleteDirectoryForce as
-	// ConfigUtil.cs and .3 do under TargetPath and nLite_WorkingFilesPath, and lists the source's
+	// ConfigUtil.cs and .CleanupPasses do under TargetPath and nLite_WorkingFilesPath, and lists the source's
 	// packed files in it: the working copy of the source, sourcePath (= aoj). Linked by kind (no key
 	// is shared).
 	internal static string workFolder => sourcePath;
