@@ -500,22 +500,22 @@ public sealed partial class ConfigUtil
             // The other three tests use textComparison.
             if (entry.IndexOf(StringLookup.btg(-1445270125)) > -1 || entry.IndexOf(StringLookup.btg(-1445284436), textComparison) > -1 || entry.IndexOf(StringLookup.btg(-1445284423), textComparison) > -1 || entry.IndexOf(StringLookup.btg(-1445284457), textComparison) > -1)
             {
-                if (entry.IndexOf(MainForm.agf) > -1)
+                if (entry.IndexOf(MainForm.equalsSign) > -1)
                 {
                     // The cut also drops the character just before the marker, then trims. With
                     // the marker at index 12, Substring(0, 11) keeps characters 0 to 10. The
                     // marker must not sit at index 0: the length would be -1 and Substring would
                     // throw ArgumentOutOfRangeException.
-                    entry = entry.Substring(0, entry.IndexOf(MainForm.agf) - 1).Trim();
+                    entry = entry.Substring(0, entry.IndexOf(MainForm.equalsSign) - 1).Trim();
                     ho(entry.Trim('"').Trim());
                 }
-                if (entry.IndexOf(MainForm.age) > -1)
+                if (entry.IndexOf(MainForm.comma) > -1)
                 {
                     // This searches the entry already shortened above, so the second marker is
                     // found only if it lies before the first cut. When both match, ho is called
                     // twice, with two different prefixes. The same index-0 precondition applies
                     // here.
-                    entry = entry.Substring(0, entry.IndexOf(MainForm.age) - 1).Trim();
+                    entry = entry.Substring(0, entry.IndexOf(MainForm.comma) - 1).Trim();
                     ho(entry.Trim('"').Trim());
                 }
             }

@@ -17,12 +17,12 @@ public sealed partial class MainForm : Form
     /// </summary>
     void WriteSettingsFile()
     {
-        if (bfb.SelectedItem == null)
+        if (cbDriverSource.SelectedItem == null)
             return;
 
-        // aqx needs a particular source choice in bfb together with a non-first pick in bfl or
+        // aqx needs a particular source choice in cbDriverSource together with a non-first pick in bfl or
         // bfs; it decides whether aqt gets the fixed name or is looked up from afm.
-        aqx = bfb.SelectedItem.Equals(amz[1435]) && (bfl.SelectedIndex > 0 || bfs.SelectedIndex > 0);
+        aqx = cbDriverSource.SelectedItem.Equals(amz[1435]) && (bfl.SelectedIndex > 0 || bfs.SelectedIndex > 0);
         
         // try to find out the name of the ISO file or Collection
         if (aqx)
@@ -38,13 +38,13 @@ public sealed partial class MainForm : Form
                     // This test is more specific than the next one, so it has to come first. An
                     // entry that passes it supplies its own file name, and the fixed name below is
                     // used only for matching entries without that flag.
-                    if (i.IsShortcut && bfb.SelectedIndex > 1 && i.Index.Equals(aqb))
+                    if (i.IsShortcut && cbDriverSource.SelectedIndex > 1 && i.Index.Equals(selectedImageIndex))
                     {
                         aqt = Path.GetFileName(i.ResolvedPath);
                         break;
                     }
 
-                    if (bfb.SelectedIndex > 1 && i.Index.Equals(aqb))
+                    if (cbDriverSource.SelectedIndex > 1 && i.Index.Equals(selectedImageIndex))
                     {
                         aqt = StringLookup.btg(-1445398810);
                         break;
@@ -59,9 +59,9 @@ public sealed partial class MainForm : Form
         bzk(cfgFile);
         bzk(anw + StringLookup.btg(-1445399085));
 
-        // ok is true when bdx has a non-first selection. Several sections below switch on it:
+        // ok is true when compParent has a non-first selection. Several sections below switch on it:
         // source selection, the installer options and the keyboard lookup.
-        bool ok = bdx.SelectedIndex > 0;
+        bool ok = compParent.SelectedIndex > 0;
         bool semiUnattended = bfh.SelectedIndex == 1;
 
         // so, let's create the file
@@ -188,7 +188,7 @@ public sealed partial class MainForm : Form
                     string nbpsource = azg.Text.Trim();
                     tw.WriteLine(StringLookup.btg(-1445396850) + nbpsource + StringLookup.btg(-1445330342));
                     tw.WriteLine(StringLookup.btg(-1445396762) + nbpsource + Path.DirectorySeparatorChar + anj + StringLookup.btg(-1445330342));
-                    if (ahq)
+                    if (includeSecondaryFolders)
                     {
                         tw.WriteLine(StringLookup.btg(-1445396796) + nbpsource + StringLookup.btg(-1445396679));
                         tw.WriteLine(StringLookup.btg(-1445396690) + nbpsource + StringLookup.btg(-1445396727) + anj + StringLookup.btg(-1445330342));
@@ -249,14 +249,14 @@ public sealed partial class MainForm : Form
                 }
                 if (!atc.SelectedItem.Equals(amz[549]))
                 {
-                    // The text is cut at the first agd; if agd is missing, IndexOf returns -1 and
+                    // The text is cut at the first space; if space is missing, IndexOf returns -1 and
                     // Substring throws.
-                    string l = atc.SelectedItem.ToString().Substring(0, atc.SelectedItem.ToString().IndexOf(agd)).Trim();
+                    string l = atc.SelectedItem.ToString().Substring(0, atc.SelectedItem.ToString().IndexOf(space)).Trim();
                     tw.WriteLine(StringLookup.btg(-1445397046) + l);
                 }
                 if (!atg.SelectedItem.Equals(amz[549]))
                 {
-                    string b = atg.SelectedItem.ToString().Substring(0, atg.SelectedItem.ToString().IndexOf(agd)).Trim();
+                    string b = atg.SelectedItem.ToString().Substring(0, atg.SelectedItem.ToString().IndexOf(space)).Trim();
                     tw.WriteLine(StringLookup.btg(-1445397980) + b);
                 }
             }
@@ -296,9 +296,9 @@ public sealed partial class MainForm : Form
             #region XP Autorun hal
 
             tw.WriteLine();
-            // This block is written only when apb is below apc; the product-key section below
+            // This block is written only when targetBuild is below apc; the product-key section below
             // picks its key by the same comparison.
-            if (apb < apc)
+            if (targetBuild < apc)
             {
                 tw.WriteLine(StringLookup.btg(-1445397672));
                 tw.WriteLine(StringLookup.btg(-1445397580));
@@ -309,9 +309,9 @@ public sealed partial class MainForm : Form
 
             #region Keyboard and languages
 
-            // Item 0 of bdl is treated as the hardware bundle and has to exist; aqw falls back to
-            // it when no title matches bdx.
-            EntryListViewItem hwBundle = (EntryListViewItem)bdl.Items[0];
+            // Item 0 of compList is treated as the hardware bundle and has to exist; aqw falls back to
+            // it when no title matches compParent.
+            EntryListViewItem hwBundle = (EntryListViewItem)compList.Items[0];
 
             tw.WriteLine(StringLookup.btg(-1445397591));
             if (ok)
@@ -322,9 +322,9 @@ public sealed partial class MainForm : Form
                 // find out the config file to use
                 bke();
                 aqw = hwBundle;
-                foreach (EntryListViewItem bundle in bdl.Items)
+                foreach (EntryListViewItem bundle in compList.Items)
                 {
-                    if (bundle.Title().Equals(bdx.SelectedItem))
+                    if (bundle.Title().Equals(compParent.SelectedItem))
                     {
                         aqw = bundle;
                         break;
@@ -371,11 +371,11 @@ public sealed partial class MainForm : Form
             #region Optional components
 
             tw.WriteLine(StringLookup.btg(-1445398232));
-            if (bew.Checked || bfb.SelectedIndex == 1 || aqt.Length > 0)
+            if (bew.Checked || cbDriverSource.SelectedIndex == 1 || aqt.Length > 0)
             {
                 tw.WriteLine();
                 tw.WriteLine(StringLookup.btg(-1445398265));
-                if (bfb.SelectedIndex == 1)
+                if (cbDriverSource.SelectedIndex == 1)
                 {
                     tw.WriteLine(StringLookup.btg(-1445398155));
                 }
@@ -479,7 +479,7 @@ public sealed partial class MainForm : Form
             // no key line appears at all.
             if (axm.Text.Length == 5 && axl.Text.Length == 5 && axk.Text.Length == 5 && axj.Text.Length == 5 && axi.Text.Length == 5)
             {
-                if (apb >= apc)
+                if (targetBuild >= apc)
                     tw.WriteLine(StringLookup.btg(-1445411660) + axm.Text + StringLookup.btg(-1445460137) + axl.Text + StringLookup.btg(-1445460137) + axk.Text + StringLookup.btg(-1445460137) + axj.Text + StringLookup.btg(-1445460137) + axi.Text + StringLookup.btg(-1445330342));
                 else
                     tw.WriteLine(StringLookup.btg(-1445411673) + axm.Text + StringLookup.btg(-1445460137) + axl.Text + StringLookup.btg(-1445460137) + axk.Text + StringLookup.btg(-1445460137) + axj.Text + StringLookup.btg(-1445460137) + axi.Text + StringLookup.btg(-1445330342));
@@ -585,8 +585,8 @@ public sealed partial class MainForm : Form
                 }
 
                 // hzs starts from the base value and grows with each ajd entry whose second field
-                // matches a selected axs item, joined by age. For example, a base of "60" plus
-                // selected entries "75" and "85" gives "60" age "75" age "85". An entry equal to
+                // matches a selected axs item, joined by comma. For example, a base of "60" plus
+                // selected entries "75" and "85" gives "60" comma "75" comma "85". An entry equal to
                 // hz is skipped, so the base never appears twice.
                 string hzs = hz;
 
@@ -601,7 +601,7 @@ public sealed partial class MainForm : Form
                             if (hzs.Equals(string.Empty))
                                 hzs = curr[0];
                             else
-                                hzs += age + curr[0];
+                                hzs += comma + curr[0];
                         }
                     }
                 }
@@ -643,12 +643,12 @@ public sealed partial class MainForm : Form
                 tw.WriteLine();
                 tw.WriteLine(StringLookup.btg(-1445412249));
 
-                // Each boot extra is written only when its apm flag equals the marker value
+                // Each boot extra is written only when its propertyBag flag equals the marker value
                 // amz[802].
-                if (apm.vk(amz[1273]).Equals(amz[802]))
+                if (propertyBag.vk(amz[1273]).Equals(amz[802]))
                     tw.WriteLine(StringLookup.btg(-1445412270));
 
-                if (apm.vk(amz[433]).Equals(amz[802]))
+                if (propertyBag.vk(amz[433]).Equals(amz[802]))
                 {
                     tw.WriteLine(StringLookup.btg(-1445412161));
                     tw.WriteLine(StringLookup.btg(-1445412220));
@@ -657,16 +657,16 @@ public sealed partial class MainForm : Form
 
                 tw.WriteLine();
                 tw.WriteLine(StringLookup.btg(-1445412138));
-                if (apm.vk(amz[1275]).Equals(amz[802]))
+                if (propertyBag.vk(amz[1275]).Equals(amz[802]))
                     tw.WriteLine(StringLookup.btg(-1445412158));
-                if (apm.vk(amz[231]).Equals(amz[802]))
+                if (propertyBag.vk(amz[231]).Equals(amz[802]))
                     tw.WriteLine(StringLookup.btg(-1445412061));
-                if (apm.vk(amz[1277]).Equals(amz[802]))
+                if (propertyBag.vk(amz[1277]).Equals(amz[802]))
                     tw.WriteLine(StringLookup.btg(-1445412084));
 
                 tw.WriteLine();
                 tw.WriteLine(StringLookup.btg(-1445412011));
-                if (apm.vk(amz[1278]).Equals(amz[802]))
+                if (propertyBag.vk(amz[1278]).Equals(amz[802]))
                 {
                     tw.WriteLine(StringLookup.btg(-1445412030));
                     tw.WriteLine();
@@ -674,15 +674,15 @@ public sealed partial class MainForm : Form
                     if (bbk.Items.Count > 0)
                     {
                         string files = string.Empty;
-                        // Each entry is its prefix, its 1-based number and age; for example, 3
+                        // Each entry is its prefix, its 1-based number and comma; for example, 3
                         // items give three entries. TrimEnd(',') then removes the trailing
                         // separator.
                         for (int l = 0; l < bbk.Items.Count; l++)
-                            files += StringLookup.btg(-1445411943) + (l + 1) + age;
+                            files += StringLookup.btg(-1445411943) + (l + 1) + comma;
                         tw.WriteLine(StringLookup.btg(-1445411841) + files.TrimEnd(','));
                     }
                 }
-                if (apm.vk(amz[1279]).Equals(amz[802]))
+                if (propertyBag.vk(amz[1279]).Equals(amz[802]))
                 {
                     tw.WriteLine(StringLookup.btg(-1445411882));
                     tw.WriteLine();
@@ -692,17 +692,17 @@ public sealed partial class MainForm : Form
                     {
                         string files = string.Empty;
                         for (int l = 0; l < bbk.Items.Count; l++)
-                            files += StringLookup.btg(-1445412855) + (l + 1) + age;
+                            files += StringLookup.btg(-1445412855) + (l + 1) + comma;
                         tw.WriteLine(StringLookup.btg(-1445411841) + files.TrimEnd(','));
                     }
                 }
-                if (apm.vk(amz[1280]).Equals(amz[802]))
+                if (propertyBag.vk(amz[1280]).Equals(amz[802]))
                     tw.WriteLine(StringLookup.btg(-1445412753));
-                if (apm.vk(amz[1281]).Equals(amz[802]))
+                if (propertyBag.vk(amz[1281]).Equals(amz[802]))
                     tw.WriteLine(StringLookup.btg(-1445412682));
-                if (apm.vk(amz[1282]).Equals(amz[802]))
+                if (propertyBag.vk(amz[1282]).Equals(amz[802]))
                     tw.WriteLine(StringLookup.btg(-1445412695));
-                if (apm.vk(amz[1283]).Equals(amz[802]))
+                if (propertyBag.vk(amz[1283]).Equals(amz[802]))
                     tw.WriteLine(StringLookup.btg(-1445412620));
 
                 if (bbk.Items.Count > 0)
@@ -746,7 +746,7 @@ public sealed partial class MainForm : Form
                         string str = (string)bun.vk(amz[1288]);
                         string d = (string)bun.vk(amz[1371]);
                         if (str.Length > 0 && d.Length > 0)
-                            tw.WriteLine(StringLookup.btg(-1445412402) + str + age + d);
+                            tw.WriteLine(StringLookup.btg(-1445412402) + str + comma + d);
                         else if (str.Length > 0)
                             tw.WriteLine(StringLookup.btg(-1445412402) + str);
 
@@ -820,10 +820,10 @@ public sealed partial class MainForm : Form
 
             #region Device drivers and privileges
 
-            // Profile files are written only when either of the first two bdl items differs from
+            // Profile files are written only when either of the first two compList items differs from
             // its default text.
-            if (!bdl.Items[1].Text.Equals(amz[1433]) || !bdl.Items[0].Text.Equals(amz[50]))
-                WriteProfileFiles(bdl.Items[0].Text, bdl.Items[1].Text);
+            if (!compList.Items[1].Text.Equals(amz[1433]) || !compList.Items[0].Text.Equals(amz[50]))
+                WriteProfileFiles(compList.Items[0].Text, compList.Items[1].Text);
 
             if (biv.Checked)
             {
@@ -846,7 +846,7 @@ public sealed partial class MainForm : Form
             string f2 = StringLookup.btg(-1445235417);
             string g2 = StringLookup.btg(-1445235446);
 
-            foreach (EntryListViewItem bundle in bdl.Items)
+            foreach (EntryListViewItem bundle in compList.Items)
             {
                 bool isHal = bundle.Key().Equals(amz[1444]);
                 string args = string.Empty;
@@ -898,11 +898,11 @@ public sealed partial class MainForm : Form
                 {
                     string dir = string.Empty;
                     if (bundle.Target().Length > 0)
-                        dir = agd + f2 + bundle.Target() + f2;
+                        dir = space + f2 + bundle.Target() + f2;
                     bze(StringLookup.btg(-1445409483) + f2 + bundle.Title() + f2 + dir + StringLookup.btg(-1445409490) + args, false);
                     // A key matching amz[1447] (case rule aic) gets no second entry.
                     if (!bundle.Key().Equals(amz[1447], aic))
-                        bze(StringLookup.btg(-1445409518) + f2 + bundle.Key() + f2 + agd + f2 + bundle.Title() + f2 + StringLookup.btg(-1445409490), false);
+                        bze(StringLookup.btg(-1445409518) + f2 + bundle.Key() + f2 + space + f2 + bundle.Title() + f2 + StringLookup.btg(-1445409490), false);
                 }
 
             }

@@ -158,13 +158,13 @@ public sealed partial class MainForm : Form
 			if (agv == true)
 			{
 				bjc(StringLookup.btg((-1445417139)), ref aih);
-                if (apb < apc)
+                if (targetBuild < apc)
 				{
 					FileList.va(StringLookup.btg((-1445445391)));
 				}
 			}
             avo.aei(avo.bvm() + 1);
-			if (apb == apf)
+			if (targetBuild == apf)
 			{
 				listFile = (StringLookup.btg((-1445417032)));
 
@@ -243,10 +243,10 @@ public sealed partial class MainForm : Form
         string secondaryFolder = aoj + (StringLookup.btg((-1445439713)));
         string targetPath = aoj + System.IO.Path.DirectorySeparatorChar + fileName;
         int extensionLength = 0;
-        // extensionLength stays 0 unless the name contains agc, and 0 counts as a short extension.
+        // extensionLength stays 0 unless the name contains dot, and 0 counts as a short extension.
         // GetExtension gives ".inf" for "abc.inf", so the length is 3. A name without an extension
         // gives -1, which is also short.
-        if (fileName.IndexOf(agc) > -1)
+        if (fileName.IndexOf(dot) > -1)
 		{
             try
 			{
@@ -277,7 +277,7 @@ public sealed partial class MainForm : Form
 
             if (!System.IO.File.Exists(targetPath))
 			{
-                if (MessageBox.Show(LangStrings[1555] + agd + fileName + (StringLookup.btg((-1445417935))) + LangStrings[1549] + (StringLookup.btg((-1445233652))) + LangStrings[1556], LangStrings[624], MessageBoxButtons.YesNo, MessageBoxIcon.Error) == DialogResult.Yes)
+                if (MessageBox.Show(LangStrings[1555] + space + fileName + (StringLookup.btg((-1445417935))) + LangStrings[1549] + (StringLookup.btg((-1445233652))) + LangStrings[1556], LangStrings[624], MessageBoxButtons.YesNo, MessageBoxIcon.Error) == DialogResult.Yes)
 				{
                     // File.Move throws if the destination exists, so any plain-named file is
                     // removed first. After the move the replaced-suffix file is gone from the
@@ -344,7 +344,7 @@ public sealed partial class MainForm : Form
         // well as the one above.
         if (!System.IO.File.Exists(targetPath))
 		{
-            MessageBox.Show(LangStrings[1555] + agd + fileName + (StringLookup.btg((-1445417925))) + LangStrings[1549], LangStrings[624], MessageBoxButtons.OK, MessageBoxIcon.Error);
+            MessageBox.Show(LangStrings[1555] + space + fileName + (StringLookup.btg((-1445417925))) + LangStrings[1549], LangStrings[624], MessageBoxButtons.OK, MessageBoxIcon.Error);
         }
     }
 
@@ -422,17 +422,17 @@ public sealed partial class MainForm : Form
 
     public string GetSettingValue(ref StringCollection lines, string key)
     {
-        string prefix = key + agf;
+        string prefix = key + equalsSign;
         
         for (int i = 0; i < lines.Count; i++)
         {
-            // A key matches either directly followed by agf, or followed by whitespace with agf
+            // A key matches either directly followed by equalsSign, or followed by whitespace with equalsSign
             // later on the line. Only lines that also hold the looked-up quote text are used.
-            if (lines[i].StartsWith(prefix, aic) || (lines[i].StartsWith(key, aic) && lines[i].Length > key.Length && Char.IsWhiteSpace(lines[i], key.Length) && lines[i].IndexOf(agf) > -1))
+            if (lines[i].StartsWith(prefix, aic) || (lines[i].StartsWith(key, aic) && lines[i].Length > key.Length && Char.IsWhiteSpace(lines[i], key.Length) && lines[i].IndexOf(equalsSign) > -1))
             {
                 if (lines[i].IndexOf(StringLookup.btg((-1445330342))) > -1)
                 {
-                    return lines[i].Substring(lines[i].IndexOf(agf) + 1).Trim().Trim('"');
+                    return lines[i].Substring(lines[i].IndexOf(equalsSign) + 1).Trim().Trim('"');
                 }
             }
         }
@@ -463,15 +463,15 @@ public sealed partial class MainForm : Form
 
     public string GetSettingValue(ref string[] lines, string key)
     {
-        string prefix = key + agf;
+        string prefix = key + equalsSign;
         
         for (int i = 0; i < lines.Length; i++)
         {
-            if (lines[i].StartsWith(prefix, aic) || (lines[i].StartsWith(key, aic) && lines[i].Length > key.Length && Char.IsWhiteSpace(lines[i], key.Length) && lines[i].IndexOf(agf) > -1))
+            if (lines[i].StartsWith(prefix, aic) || (lines[i].StartsWith(key, aic) && lines[i].Length > key.Length && Char.IsWhiteSpace(lines[i], key.Length) && lines[i].IndexOf(equalsSign) > -1))
             {
                 if (lines[i].IndexOf(StringLookup.btg((-1445330342))) > -1)
                 {
-                    return lines[i].Substring(lines[i].IndexOf(agf) + 1).Trim().Trim('"');
+                    return lines[i].Substring(lines[i].IndexOf(equalsSign) + 1).Trim().Trim('"');
                 }
             }
         }
@@ -481,15 +481,15 @@ public sealed partial class MainForm : Form
 
     public string ReadKeyValue(ref string[] lines, string key)
     {
-        string prefix = key + agf;
+        string prefix = key + equalsSign;
 
         for (int i = 0; i < lines.Length; i++)
         {
             // Unlike the StringCollection overloads, no quote text is required here. The first
             // matching line is returned.
-            if (lines[i].StartsWith(prefix, aic) || (lines[i].StartsWith(key, aic) && lines[i].Length > key.Length && Char.IsWhiteSpace(lines[i], key.Length) && lines[i].IndexOf(agf) > -1))
+            if (lines[i].StartsWith(prefix, aic) || (lines[i].StartsWith(key, aic) && lines[i].Length > key.Length && Char.IsWhiteSpace(lines[i], key.Length) && lines[i].IndexOf(equalsSign) > -1))
             {
-                return lines[i].Substring(lines[i].IndexOf(agf) + 1).Trim().Trim('"');
+                return lines[i].Substring(lines[i].IndexOf(equalsSign) + 1).Trim().Trim('"');
             }
         }
 
@@ -498,13 +498,13 @@ public sealed partial class MainForm : Form
 
     public static string ReadKeyValueStatic(ref StringCollection lines, string key)
     {
-        string prefix = key + agf;
+        string prefix = key + equalsSign;
         
         for (int i = 0; i < lines.Count; i++)
         {
-            if (lines[i].StartsWith(prefix, aic) || (lines[i].StartsWith(key, aic) && lines[i].Length > key.Length && Char.IsWhiteSpace(lines[i], key.Length) && lines[i].IndexOf(agf) > -1))
+            if (lines[i].StartsWith(prefix, aic) || (lines[i].StartsWith(key, aic) && lines[i].Length > key.Length && Char.IsWhiteSpace(lines[i], key.Length) && lines[i].IndexOf(equalsSign) > -1))
             {
-                return lines[i].Substring(lines[i].IndexOf(agf) + 1).Trim().Trim('"');
+                return lines[i].Substring(lines[i].IndexOf(equalsSign) + 1).Trim().Trim('"');
             }
         }
 
@@ -516,8 +516,8 @@ public sealed partial class MainForm : Form
         // A blank or whitespace value leaves the lines unchanged.
         if (value.Trim().Length > 0)
         {
-            string spacedPrefix = key + agd;
-            string prefix = key + agf;
+            string spacedPrefix = key + space;
+            string prefix = key + equalsSign;
             
             for (int i = 0; i < lines.Count; i++)
             {
@@ -525,13 +525,13 @@ public sealed partial class MainForm : Form
                 {
                     if (lines[i].IndexOf(StringLookup.btg((-1445330342))) > -1)
                     {
-                        // Everything up to and including the first agf is kept. raw writes the
+                        // Everything up to and including the first equalsSign is kept. raw writes the
                         // value as given; otherwise it is wrapped in the looked-up quote text.
                         // Only the first qualifying line is rewritten.
                         if (raw)
-						    lines[i] = lines[i].Substring(0, lines[i].IndexOf(agf) + 1) + value;
+						    lines[i] = lines[i].Substring(0, lines[i].IndexOf(equalsSign) + 1) + value;
                         else
-                            lines[i] = lines[i].Substring(0, lines[i].IndexOf(agf) + 1) + (StringLookup.btg((-1445330342))) + value + (StringLookup.btg((-1445330342)));
+                            lines[i] = lines[i].Substring(0, lines[i].IndexOf(equalsSign) + 1) + (StringLookup.btg((-1445330342))) + value + (StringLookup.btg((-1445330342)));
                         
                         break;
                     }
@@ -552,7 +552,7 @@ public sealed partial class MainForm : Form
             {
                 if (lines[i].IndexOf(marker, aic) > -1)
                 {
-                    string target = lines[i].Substring(lines[i].LastIndexOf(age) + 1).Trim().Trim('"');
+                    string target = lines[i].Substring(lines[i].LastIndexOf(comma) + 1).Trim().Trim('"');
 
                     // A target starting with the looked-up marker is resolved through ain with '%'
                     // trimmed, so ain must already be loaded.
@@ -637,7 +637,7 @@ public sealed partial class MainForm : Form
 
         // The two branches mirror each other, swapping which section names go to ConfigUtil.hp and
         // which to biz.
-        if (ahq)
+        if (includeSecondaryFolders)
         {
             ConfigUtil.hp(ref aie, StringLookup.btg((-1445418440)));
             ConfigUtil.hp(ref aie, StringLookup.btg((-1445460208)));

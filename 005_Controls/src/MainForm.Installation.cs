@@ -425,7 +425,7 @@ public sealed partial class MainForm : Form
 		{
 			// Step 13 is registered only on the same comparison that picks the "else" paths
 			// further down.
-			if (apb >= apc)
+			if (targetBuild >= apc)
 			{
 				FileList.ux(StringLookup.btg(-1445293066), 13);
 			}
@@ -472,7 +472,7 @@ public sealed partial class MainForm : Form
 		// 16 bound the number of these steps.
 		avo.aei(avo.bvm() + 1);
 		StringCollection entries = new StringCollection();
-		if (apb < apc)
+		if (targetBuild < apc)
 		{
 			for (int m = 0; m < aiu.Count; m++)
 			{
@@ -558,7 +558,7 @@ public sealed partial class MainForm : Form
 					MainForm.bzk(aoj + StringLookup.btg(-1445419178) + suffixedName);
 					MainForm.bzk(aoj + StringLookup.btg(-1445439731) + replacedName);
 					MainForm.bzk(aoj + StringLookup.btg(-1445419178) + replacedName);
-					if (ahq)
+					if (includeSecondaryFolders)
 					{
 						MainForm.bzk(aoj + StringLookup.btg(-1445439713) + fileName);
 						MainForm.bzk(aoj + StringLookup.btg(-1445439713) + suffixedName);
@@ -615,7 +615,7 @@ public sealed partial class MainForm : Form
 					{
 						if (MainForm.bxn(StringLookup.btg(-1445265967)))
 						{
-							if (apb < apc)
+							if (targetBuild < apc)
 							{
 								// Each insert goes to i + 1, so within one branch the later insert
 								// ends up first. In the else branch the unconditional line lands
@@ -625,7 +625,7 @@ public sealed partial class MainForm : Form
 							}
 							else
 							{
-								if (ahq)
+								if (includeSecondaryFolders)
 								{
 									air.Insert(i + 1, StringLookup.btg(-1445419051));
 								}
@@ -634,13 +634,13 @@ public sealed partial class MainForm : Form
 						}
 						if (MainForm.bxn(StringLookup.btg(-1445265945)))
 						{
-							if (apb < apc)
+							if (targetBuild < apc)
 							{
 								air.Insert(i + 1, StringLookup.btg(-1445419998));
 							}
 							else
 							{
-								if (ahq)
+								if (includeSecondaryFolders)
 								{
 									air.Insert(i + 1, StringLookup.btg(-1445420006));
 								}
@@ -650,13 +650,13 @@ public sealed partial class MainForm : Form
 					}
 					if (MainForm.bxr(ref MainForm.LangStrings[349]) && MainForm.bxn(StringLookup.btg(-1445444995)))
 					{
-						if (apb < apc)
+						if (targetBuild < apc)
 						{
 							air.Insert(i + 1, StringLookup.btg(-1445419947));
 						}
 						else
 						{
-							if (ahq)
+							if (includeSecondaryFolders)
 							{
 								air.Insert(i + 1, StringLookup.btg(-1445419965));
 							}
@@ -704,9 +704,9 @@ public sealed partial class MainForm : Form
 		}
 		MainForm.biz(ref aie);
 		avo.aei(avo.bvm() + 1);
-		// Both branches match entries by name and by the first prefix. Only when ahq is set is the
+		// Both branches match entries by name and by the first prefix. Only when includeSecondaryFolders is set is the
 		// second prefix matched too.
-		if (ahq)
+		if (includeSecondaryFolders)
 		{
 			entries.Clear();
 			for (int i = 0; i < aiu.Count; i++)
@@ -750,7 +750,7 @@ public sealed partial class MainForm : Form
 		entries.Clear();
 		MainForm.biz(ref aif);
 		avo.aei(avo.bvm() + 1);
-		if (biz(apl, amz[489]) && ayo.Checked)
+		if (biz(optionsBag, amz[489]) && ayo.Checked)
 		{
 			bxh(StringLookup.btg(-1445419825), 1);
 			// Snapshots the list before clearing it, so lines starting with either prefix can be
@@ -772,7 +772,7 @@ public sealed partial class MainForm : Form
 		}
 		if (ayo.Checked)
 		{
-			string rawValue = (string)apl.vk(amz[1022]);
+			string rawValue = (string)optionsBag.vk(amz[1022]);
 			string value = rawValue.Trim();
 			// An empty value, or one equal to anb, leaves the list untouched.
 			if (value.Length > 0 && !value.Equals(anb))
@@ -804,7 +804,7 @@ public sealed partial class MainForm : Form
 			bxh(StringLookup.btg(-1445420416), 1);
 			bxh(apa, 1);
 		}
-		if (biz(apl, amz[804]) && ayo.Checked)
+		if (biz(optionsBag, amz[804]) && ayo.Checked)
 		{
 			byl(StringLookup.btg(-1445420346));
 			for (int i = 0; i < ain.Count; i++)

@@ -29,9 +29,7 @@ public sealed partial class MainForm : Form
 	// while iNoneEntryHidden is clear; MainForm.Profile loads the same items, with the same titles rule,
 	// under the source names, and MainForm.AnswerFile writes them under the short ones.
 	ListView sourceListView => compList;
-	ListView bdl => compList;
 	ComboBox sourceComboBox => compParent;
-	ComboBox bdx => compParent;
 	// SaveSession (MainForm.Session) writes lvEntries' items into the preset's side file as the nine
 	// fields, in the order, that ApplyProfile reads back into sourceListView.
 	ListView lvEntries => compList;
@@ -129,10 +127,9 @@ public sealed partial class MainForm : Form
 	ref string mISOFile => ref burnImageFilename;
 	// The image combo: two fixed entries, then textTable[1435] at index 2 when RefreshUi adds it
 	// (MainForm.Wizard:658-670), then the added files. MainForm.EntriesAndDrivers selects, reads and removes entries of
-	// cbDriverSource, and MainForm.Wizard (cmbImage) and MainForm.AnswerFile (bfb) read the pick, with the same
+	// cbDriverSource, and MainForm.Wizard (as cmbImage) and MainForm.AnswerFile read the pick, with the same
 	// offset of 2 or 3.
 	ComboBox cmbImage => cbDriverSource;
-	ComboBox bfb => cbDriverSource;
 	// The burn page. RestoreControls (MainForm.Wizard) ends a burn job: it gives btnProcess the
 	// method's button text (1578, 33, 1579) back and enables it, stops timerPing, sets lMessage to
 	// status 1542 and enables the three option groups; StartBurn and CancelBurn (MainForm.CompressAndBurn) set
@@ -155,20 +152,10 @@ public sealed partial class MainForm : Form
 	// nBase is a folder stored without its separator, as sourcePath is, and not the presets folder (the
 	// move would take the template away before the copy); the folder the run works on is the source.
 	internal static ref string nBase => ref sourcePath;
-	// The Windows folder, written between the same keys as winDir (MainForm.Tools:97).
-	static string anx => windowsDirectory;
 
 	// After the run MainForm.RunUpdate packs the folders that ConfigureImageEntries (MainForm.CompressAndBurn) unpacked with
 	// RestoreFolder, with the same seven folder keys in the same order: CompressFolderToCab is its inverse.
 	void bjn(string folderName) { CompressFolderToCab(folderName); }
-
-	// key=value lines: agf splits them in the statement shape MainForm.cs:91 uses with equalsSign.
-	internal static char agf => equalsSign;
-	// The property bags: apl is read as optionsBag (biz(apl, amz[1486]) && ayo.Checked is MainForm.CompressAndBurn's
-	// IsFlaggedProperty(optionSettings, elems[1486]) && optionCheckBox.Checked); apm reads the
-	// secondary bag's keys amz[1273]/[433]/[1275] (= propertyBag, as unattendSettings).
-	PropertyBag apl => optionsBag;
-	PropertyBag apm => propertyBag;
 
 	// MainForm.SourceLoad fills slots 0 to 17 of ase from the table; the one fixed-size string array MainForm.cs
 	// declares for such texts is fieldValues (19 slots), which no slice reads under its own name.
@@ -211,10 +198,10 @@ public sealed partial class MainForm : Form
 
 	// LoadNewTweakDefaults (MainForm.Session:523-527) takes each default from the settings list that the
 	// run later writes the same option back to, under the same key:
-	// key -1445434063 with apl's [56] into aie's line (MainForm.RunUpdate:674-681),
+	// key -1445434063 with optionsBag's [56] into aie's line (MainForm.RunUpdate:674-681),
 	// key -1445434077 with AppResources' [68] into aik's line (MainForm.ConfigFiles:71-73; ail's too, at :111,
-	// when its file is there), key -1445434106 with apl's [1022] into aip (MainForm.Installation:775-780);
-	// apl, AppResources and Nt are all optionsBag.
+	// when its file is there), key -1445434106 with optionsBag's [1022] into aip (MainForm.Installation:775-780);
+	// AppResources and Nt are optionsBag too.
 	static ref StringCollection userListSetting => ref aie;
 	static ref StringCollection userOptionSetting => ref aik;
 	static ref StringCollection scriptSetting => ref aip;

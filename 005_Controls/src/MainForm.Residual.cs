@@ -11,13 +11,13 @@ using System.Windows.Forms;
 public sealed partial class MainForm : Form
 {
 	// MainForm.Tools:262 takes a name's extension only when it holds MulticharString, as MainForm.ConfigFiles:249
-	// does when it holds agc (dot), before the same packed-name suffix.
+	// does when it holds dot, before the same packed-name suffix.
 	static char MulticharString => dot;
 	// A progress reading is the number in front of langSeparator when it has one (MainForm.CompressAndBurn:136):
 	// the decimal point.
 	static char langSeparator => dot;
 	// MainForm.CompressAndBurn joins two message texts with textSeparator and cuts a speed item's number off
-	// its unit at the last one: the space, as agd splits "name text" items.
+	// its unit at the last one: the space, which also splits "name text" items.
 	static char textSeparator => space;
 	// MainForm.Catalog:1854 appends labelSeparator and a label to each keyboard node's text; MainForm.Wizard:638
 	// cuts the same node text back at the last nameSeparator: one separator, the space that joins a
@@ -105,7 +105,7 @@ public sealed partial class MainForm : Form
 	internal static void bjd(string key, ref StringCollection lines)
 	{
 		for (int i = lines.Count - 1; i >= 0; i--)
-			if (lines[i].StartsWith(key + agf, aic) || lines[i].StartsWith(key + agd, aic))
+			if (lines[i].StartsWith(key + equalsSign, aic) || lines[i].StartsWith(key + space, aic))
 				lines.RemoveAt(i);
 	}
 
@@ -128,7 +128,7 @@ public sealed partial class MainForm : Form
 		WriteFileFromStringCollection(path, ref lines);
 	}
 
-	// MainForm.UpdateQueue:35 asks again (aop in the text) until bwn() holds, then starts aqr from aop and
+	// MainForm.UpdateQueue:35 asks again (aop in the text) until bwn() holds, then starts helperProcess from aop and
 	// that file: whether it is there.
 	bool bwn() { return File.Exists(aop + StringLookup.btg(-1445425954)); }
 
@@ -147,7 +147,7 @@ public sealed partial class MainForm : Form
 	// packed files in it: the working copy of the source, sourcePath (= aoj). Linked by kind (no key
 	// is shared).
 	internal static string workFolder => sourcePath;
-	// SourceBuild is the loaded source's build, as targetBuild (= apb) that the other slices gate on;
+	// SourceBuild is the loaded source's build, as targetBuild that the other slices gate on;
 	// the two thresholds are linked by order only (the known versions are hidden): the legacy one
 	// below the other, as the two lowest the short slices test (apc, apd).
 	internal static Version SourceBuild => targetBuild;

@@ -46,7 +46,7 @@ public sealed partial class MainForm : Form
 
             // The checkbox helper runs first. The count tests are only evaluated when it returns
             // true.
-            bool isNLiteDropAutoruns = biz(ref aui) && ( (agm && afr > 0) || aqx );
+            bool isNLiteDropAutoruns = biz(ref aui) && ( (fileListEnabled && fileListCount > 0) || aqx );
             bool nLiteDropDrivers = biz(ref auq) && afk.Length > 0;
 
             if (nLiteDropDrivers || isNLiteDropAutoruns)
@@ -188,7 +188,7 @@ public sealed partial class MainForm : Form
                 bkg();
             }
             // Errors from bjz are reported to the user and do not stop the remaining steps.
-            if (biz(apl, amz[410]) && ayo.Checked)
+            if (biz(optionsBag, amz[410]) && ayo.Checked)
             {
                 try
                 {
@@ -199,7 +199,7 @@ public sealed partial class MainForm : Form
                     MessageBox.Show(Owner, ex.Message, amz[624], MessageBoxButtons.OK, MessageBoxIcon.Hand);
                 }
             }
-            if (biz(apl, amz[1487]) && ayo.Checked)
+            if (biz(optionsBag, amz[1487]) && ayo.Checked)
             {
                 DeleteMatchingFiles(aoj + StringLookup.btg(-1445455724));
                 DeleteMatchingFiles(aoj + StringLookup.btg(-1445315225));
@@ -213,7 +213,7 @@ public sealed partial class MainForm : Form
             }
             // In one branch the helper files are processed with bjl, in the other with bjn. The
             // same fixed names and every name in aiy are included either way.
-            if (biz(apl, amz[1486]) && ayo.Checked)
+            if (biz(optionsBag, amz[1486]) && ayo.Checked)
             {
                 foreach (string fileName in aiy)
                 {
@@ -315,7 +315,7 @@ public sealed partial class MainForm : Form
                             if (value.zw().Equals(amz[549]) == false)
                             {
                                 bxh(StringLookup.btg(-1445408664) + value.zu() + StringLookup.btg(-1445408677) + bzl(value.zw()), 1);
-                                biz(value.zu() + age + bzl(value.zw()) + StringLookup.btg(-1445281771), ref destination3, StringLookup.btg(-1445398060));
+                                biz(value.zu() + comma + bzl(value.zw()) + StringLookup.btg(-1445281771), ref destination3, StringLookup.btg(-1445398060));
                             }
                         }
                         bjc(fileName, ref destination3);
@@ -574,15 +574,15 @@ public sealed partial class MainForm : Form
                 for (int index = 0; index < amk.Length; index++)
                 {
                     string line = amk[index].ToLowerInvariant();
-                    // && binds tighter than ||, so the apb < apc test applies only to the last
-                    // EndsWith check. The other matches are kept whatever apb and apc are.
-                    if (line.IndexOf(StringLookup.btg(-1445405315)) > -1 || line.IndexOf(StringLookup.btg(-1445405353)) > -1 || line.IndexOf(StringLookup.btg(-1445405366)) > -1 || line.EndsWith(StringLookup.btg(-1445405274)) || line.EndsWith(StringLookup.btg(-1445405294)) || line.EndsWith(StringLookup.btg(-1445405304)) && apb < apc)
+                    // && binds tighter than ||, so the targetBuild < apc test applies only to the last
+                    // EndsWith check. The other matches are kept whatever targetBuild and apc are.
+                    if (line.IndexOf(StringLookup.btg(-1445405315)) > -1 || line.IndexOf(StringLookup.btg(-1445405353)) > -1 || line.IndexOf(StringLookup.btg(-1445405366)) > -1 || line.EndsWith(StringLookup.btg(-1445405274)) || line.EndsWith(StringLookup.btg(-1445405294)) || line.EndsWith(StringLookup.btg(-1445405304)) && targetBuild < apc)
                     {
                         aie.Add(amk[index]);
-                        // The line must contain agf at index 1 or later. If agf is missing,
+                        // The line must contain equalsSign at index 1 or later. If equalsSign is missing,
                         // IndexOf returns -1, the length becomes -2, and Substring throws
                         // ArgumentOutOfRangeException.
-                        AddUniqueEntry(line.Substring(0, line.IndexOf(agf) - 1).Trim().ToLowerInvariant());
+                        AddUniqueEntry(line.Substring(0, line.IndexOf(equalsSign) - 1).Trim().ToLowerInvariant());
                     }
                     else
                     {
@@ -626,7 +626,7 @@ public sealed partial class MainForm : Form
                             if (line.StartsWith(StringLookup.btg(-1445405893)))
                             {
                                 aie.Add(amk[index]);
-                                if (bvy(ref amz[307]) && !bvy(ref amz[1437]) && apb >= apc)
+                                if (bvy(ref amz[307]) && !bvy(ref amz[1437]) && targetBuild >= apc)
                                 {
                                     aie.Add(StringLookup.btg(-1445405924));
                                 }
@@ -655,19 +655,19 @@ public sealed partial class MainForm : Form
                         }
                         if (ayo.Checked)
                         {
-                            if (line.StartsWith(StringLookup.btg(-1445406658)) && !biz(apl, amz[93]))
+                            if (line.StartsWith(StringLookup.btg(-1445406658)) && !biz(optionsBag, amz[93]))
                             {
                                 aie.Add(StringLookup.btg(-1445406677));
                                 continue;
                             }
-                            if (!biz(apl, amz[408]))
+                            if (!biz(optionsBag, amz[408]))
                             {
                                 if (line.StartsWith(StringLookup.btg(-1445406709)) || line.StartsWith(StringLookup.btg(-1445406617)) || line.StartsWith(StringLookup.btg(-1445406628)) || line.StartsWith(StringLookup.btg(-1445406648)) || line.StartsWith(StringLookup.btg(-1445406556)) || line.StartsWith(StringLookup.btg(-1445406569)) || line.StartsWith(StringLookup.btg(-1445406591)) || line.StartsWith(StringLookup.btg(-1445406493)))
                                 {
-                                    // The original key is kept up to and including agf, and only
-                                    // the value is replaced. If agf is absent, IndexOf+1 is 0 and
+                                    // The original key is kept up to and including equalsSign, and only
+                                    // the value is replaced. If equalsSign is absent, IndexOf+1 is 0 and
                                     // just the constant is added.
-                                    aie.Add(amk[index].Substring(0, amk[index].IndexOf(agf) + 1) + StringLookup.btg(-1445406522));
+                                    aie.Add(amk[index].Substring(0, amk[index].IndexOf(equalsSign) + 1) + StringLookup.btg(-1445406522));
                                     continue;
                                 }
                             }
@@ -676,7 +676,7 @@ public sealed partial class MainForm : Form
                                 // Spaces become underscores so the value stays one token. An empty
                                 // or whitespace-only value falls through and keeps the original
                                 // line.
-                                string displayVersion = ((string)apl.vk(amz[56])).Trim().Replace(' ', '_');
+                                string displayVersion = ((string)optionsBag.vk(amz[56])).Trim().Replace(' ', '_');
                                 if (displayVersion.Length > 0)
                                 {
                                     aie.Add(StringLookup.btg(-1445406513) + displayVersion);
@@ -687,7 +687,7 @@ public sealed partial class MainForm : Form
                         aie.Add(amk[index]);
                     }
                 }
-                if (biz(apl, amz[957]) && ayo.Checked)
+                if (biz(optionsBag, amz[957]) && ayo.Checked)
                 {
                     bkh();
                 }
@@ -695,11 +695,11 @@ public sealed partial class MainForm : Form
                 {
                     if (aig[fileIndex].StartsWith(StringLookup.btg(-1445287734), aic) && aig[fileIndex].EndsWith(StringLookup.btg(-1445284423), aic))
                     {
-                        // Only the text after the first age separator is kept. Names without a
+                        // Only the text after the first comma separator is kept. Names without a
                         // separator are used whole.
-                        if (aig[fileIndex].IndexOf(age) > -1)
+                        if (aig[fileIndex].IndexOf(comma) > -1)
                         {
-                            AddUniqueEntry(aig[fileIndex].Substring(aig[fileIndex].IndexOf(age) + 1));
+                            AddUniqueEntry(aig[fileIndex].Substring(aig[fileIndex].IndexOf(comma) + 1));
                         }
                         else
                         {
@@ -721,11 +721,11 @@ public sealed partial class MainForm : Form
                     biz(StringLookup.btg(-1445406378), ref destination5);
                     foreach (string entry in byc(ref destination5, StringLookup.btg(-1445406399)))
                     {
-                        // Only the part before age is kept, trimmed. Entries without age are used
+                        // Only the part before comma is kept, trimmed. Entries without comma are used
                         // whole.
-                        if (entry.IndexOf(age) > -1)
+                        if (entry.IndexOf(comma) > -1)
                         {
-                            AddUniqueEntry(entry.Substring(0, entry.IndexOf(age)).Trim());
+                            AddUniqueEntry(entry.Substring(0, entry.IndexOf(comma)).Trim());
                         }
                         else
                         {
@@ -748,9 +748,9 @@ public sealed partial class MainForm : Form
                         biz(StringLookup.btg(-1445406324), ref destination5);
                         foreach (string entry in byc(ref destination5, StringLookup.btg(-1445406211)))
                         {
-                            if (entry.IndexOf(age) > -1)
+                            if (entry.IndexOf(comma) > -1)
                             {
-                                AddUniqueEntry(entry.Substring(0, entry.IndexOf(age)).Trim());
+                                AddUniqueEntry(entry.Substring(0, entry.IndexOf(comma)).Trim());
                             }
                             else
                             {
@@ -763,9 +763,9 @@ public sealed partial class MainForm : Form
                         biz(StringLookup.btg(-1445406267), ref destination5);
                         foreach (string entry in byc(ref destination5, StringLookup.btg(-1445406211)))
                         {
-                            if (entry.IndexOf(age) > -1)
+                            if (entry.IndexOf(comma) > -1)
                             {
-                                AddUniqueEntry(entry.Substring(0, entry.IndexOf(age)).Trim());
+                                AddUniqueEntry(entry.Substring(0, entry.IndexOf(comma)).Trim());
                             }
                             else
                             {
@@ -778,9 +778,9 @@ public sealed partial class MainForm : Form
                         biz(StringLookup.btg(-1445386717), ref destination5);
                         foreach (string entry in byc(ref destination5, StringLookup.btg(-1445406211)))
                         {
-                            if (entry.IndexOf(age) > -1)
+                            if (entry.IndexOf(comma) > -1)
                             {
-                                AddUniqueEntry(entry.Substring(0, entry.IndexOf(age)).Trim());
+                                AddUniqueEntry(entry.Substring(0, entry.IndexOf(comma)).Trim());
                             }
                             else
                             {
@@ -821,9 +821,9 @@ public sealed partial class MainForm : Form
                 aif.Clear();
                 foreach (string entry in amk)
                 {
-                    // Only the matching entry is replaced, and only when the apl check fails and
+                    // Only the matching entry is replaced, and only when the optionsBag check fails and
                     // ayo is checked. All other entries keep their order.
-                    if (entry.StartsWith(StringLookup.btg(-1445386722), aic) && !biz(apl, amz[93]) && ayo.Checked)
+                    if (entry.StartsWith(StringLookup.btg(-1445386722), aic) && !biz(optionsBag, amz[93]) && ayo.Checked)
                     {
                         aif.Add(StringLookup.btg(-1445386742));
                     }
@@ -886,8 +886,8 @@ public sealed partial class MainForm : Form
                 }
             }
             avo.aei(avo.bvm() + 1);
-            // Runs only when ahf is set, the folder exists and apb is at least apd.
-            if (ahf && Directory.Exists(anw + StringLookup.btg(-1445424115)) && apb >= apd)
+            // Runs only when ahf is set, the folder exists and targetBuild is at least apd.
+            if (ahf && Directory.Exists(anw + StringLookup.btg(-1445424115)) && targetBuild >= apd)
             {
                 byk(anw + StringLookup.btg(-1445424115));
             }
@@ -905,12 +905,12 @@ public sealed partial class MainForm : Form
 
             // The summary begins with the label from node 6 of bfq. Folder sizes and the net
             // change are appended in that order.
-            string summary = amz[113] + agd + ((LabelProvider)bfq.Nodes[6]).Value;
+            string summary = amz[113] + space + ((LabelProvider)bfq.Nodes[6]).Value;
             double firstFolderSize = 0.0; double secondFolderSize = 0.0;
             if (Directory.Exists(anw + StringLookup.btg(-1445455277)))
             {
                 firstFolderSize = biz(new DirectoryInfo(anw + StringLookup.btg(-1445455277)));
-                summary = string.Concat(summary, StringLookup.btg(-1445233652), amz[1582], agd, firstFolderSize.ToString(StringLookup.btg(-1445455066)), amz[473]);
+                summary = string.Concat(summary, StringLookup.btg(-1445233652), amz[1582], space, firstFolderSize.ToString(StringLookup.btg(-1445455066)), amz[473]);
             }
             if (Directory.Exists(anw + StringLookup.btg(-1445455058)))
             {
@@ -921,7 +921,7 @@ public sealed partial class MainForm : Form
                 {
                     summary += StringLookup.btg(-1445439494);
                 }
-                summary = string.Concat(summary, StringLookup.btg(-1445439494), amz[1581], agd, secondFolderSize.ToString(StringLookup.btg(-1445455066)), amz[473]);
+                summary = string.Concat(summary, StringLookup.btg(-1445439494), amz[1581], space, secondFolderSize.ToString(StringLookup.btg(-1445455066)), amz[473]);
             }
             // Net size change: agb minus the old total (aga) plus how much each measured folder
             // grew from its baseline (apv, apw). For example, agb=600, aga=500, first=120,
@@ -933,15 +933,15 @@ public sealed partial class MainForm : Form
             {
                 if (sizeDifference > 0.0)
                 {
-                    summary = string.Concat(summary, StringLookup.btg(-1445233652), amz[114], agd, sizeDifference.ToString(StringLookup.btg(-1445455066)));
+                    summary = string.Concat(summary, StringLookup.btg(-1445233652), amz[114], space, sizeDifference.ToString(StringLookup.btg(-1445455066)));
                 }
                 else
                 {
-                    summary = string.Concat(summary, StringLookup.btg(-1445233652), amz[1580], agd, (sizeDifference * -1.0).ToString(StringLookup.btg(-1445455066)));
+                    summary = string.Concat(summary, StringLookup.btg(-1445233652), amz[1580], space, (sizeDifference * -1.0).ToString(StringLookup.btg(-1445455066)));
                 }
                 summary += amz[473];
             }
-            summary += agc;
+            summary += dot;
             byx(summary);
 
 

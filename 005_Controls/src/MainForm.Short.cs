@@ -10,20 +10,12 @@ using System.Windows.Forms;
 // joined"); the few that no slice declares under any name are written here from their callers.
 public sealed partial class MainForm : Form
 {
-	// MainForm.cs declares dot, space, comma and equalsSign in a row; agf is equalsSign, and the
-	// three before it are read as one character each: agc ends a summary and marks an extension,
-	// agd splits "name text" combo items, age splits "name,value" lines.
-	static char agc => dot;
-	static char agd => space;
-	internal static char age => comma;
-
 	// The version of the loaded source: MainForm.RunUpdate:890 packs the folder key -1445424115 under the
-	// source when apb >= apd, where MainForm.ListHandlers:635 allows it when targetBuild >= buildLevel2.
-	static Version apb => targetBuild;
+	// source when targetBuild >= apd, where MainForm.ListHandlers:635 allows it when targetBuild >= buildLevel2.
 	// MainForm.InstallPackage splits sources into below / between / above versionBoundary1 and 2 (knownVersion1
-	// and 7) by sourceVersion, as MainForm.UpdateQueue:666 splits them by apb against apc and api, the same two.
+	// and 7) by sourceVersion, as MainForm.UpdateQueue:666 splits them by targetBuild against apc and api, the same two.
 	Version sourceVersion => targetBuild;
-	// The nine short names between apb and apl (apc..apk) are the nine knownVersions, in order.
+	// The nine short names apc..apk, declared in a row before the property bags, are the nine knownVersions, in order.
 	static Version apc => knownVersion1;
 	static Version apd => knownVersion2;
 	static Version apf => knownVersion4;
@@ -36,7 +28,7 @@ public sealed partial class MainForm : Form
 	static Version buildLevel5 => knownVersion5;
 	static Version buildLevel6 => knownVersion6;
 	// MainForm.InstallPackage splits sources into below / between / above versionBoundary1 and 2 as MainForm.UpdateQueue:666
-	// does with apc and api; its one equality test (versionBoundary4) is MainForm.ConfigFiles:167's apb == apf.
+	// does with apc and api; its one equality test (versionBoundary4) is MainForm.ConfigFiles:167's targetBuild == apf.
 	static Version versionBoundary1 => knownVersion1;
 	static Version versionBoundary2 => knownVersion7;
 	static Version versionBoundary3 => knownVersion3;
@@ -112,9 +104,6 @@ public sealed partial class MainForm : Form
 		entryModes[entry] = mode;
 	}
 	internal static void bxh(string entry, int mode) { SetEntryMode(entry, mode); }
-	// MainForm.Installation:561 deletes the second group of source folders (keys -1445439713, -1445419200) only
-	// under ahq, as MainForm.MenuHandlers:517 searches that group only under includeSecondaryFolders.
-	static bool ahq => includeSecondaryFolders;
 
 	// The section readers of MainForm.UpdateQueue: byc(ref list, section) is called as GetSectionLines is,
 	// bzc(ref aig, -1445439518, "") as MainForm.InstallPackage:655 calls GetFilteredSectionLines with that key.
@@ -145,10 +134,6 @@ public sealed partial class MainForm : Form
 	static bool CheckOption(ref string text) { return IsOptionSet(ref text); }
 	static bool IsFeatureAvailable(ref string text) { return HasComponent(ref text); }
 	static bool HasOption(ref string text) { return HasComponent(ref text); }
-	// The tool MainForm.UpdateQueue starts and waits for: the declared helperProcess, which MainForm.CompressAndBurn kills
-	// on cancel beside toolProcess and workerProcess and which no slice starts under its own name.
-	static Process aqr => helperProcess;
-
 	/// <summary>
 	/// Adds a line to ajq, the list MainForm.RunUpdate writes under its own header. bze in the short-named
 	/// slices (MainForm.Installation:791 passes the same closing key -1445235417 and true as ConfigUtil.Writer's
@@ -173,17 +158,6 @@ public sealed partial class MainForm : Form
 	static bool aha, ahk, ahx, ahy, agi, agj, agr, agv, aqx, ahg, aht, agz, ahz, aho, ahm, ahc, apn, ahs,
 		ahn, ahl, ahh, ahf, ahe, ahd, ahb, agy, agx, agw, agt, agq;
 	static int afv, aqv, afz;
-	// The file list as OnStartClicked (MainForm.Wizard:388-393) copies it for the worker: RunUpdate
-	// (MainForm.RunUpdate:49) tests agm && afr > 0 and counts one step per afm entry, the list's items.
-	static bool agm => fileListEnabled;
-	int afr => fileListCount;
-	// WriteSettingsFile (MainForm.AnswerFile:41-47) matches aqb against a file entry's index when the image
-	// combo's SelectedIndex > 1; OnStartClicked (MainForm.Wizard:369-374) keeps that pick, less the
-	// combo's two or three leading entries (amz[1435] at index 2, as aqx tests), as selectedImageIndex.
-	static int aqb => selectedImageIndex;
-	// MainForm.UpdateQueue:396 tests a queued file's FileDescription.Trim().StartsWith(anr) or its path's
-	// suffix -1445430290, the test ApplyOptions (MainForm.Options:31) makes with productDescription.
-	static string anr => productDescription;
 	static double aga, agb, apv, apw;
 	static string[] aeq = new string[0];
 	static System.Collections.Specialized.StringCollection ait = new System.Collections.Specialized.StringCollection(),
@@ -191,8 +165,8 @@ public sealed partial class MainForm : Form
 		aje = new System.Collections.Specialized.StringCollection(), ajd = new System.Collections.Specialized.StringCollection(),
 		aja = new System.Collections.Specialized.StringCollection(), ajn = new System.Collections.Specialized.StringCollection(),
 		ala = new System.Collections.Specialized.StringCollection(), alb = new System.Collections.Specialized.StringCollection();
-	// Separators joined by statement shape. ConfigUtil.ApplyOptions:503-519 cuts an entry at agf (equalsSign),
-	// then at age (comma), each with Substring(0, IndexOf(X) - 1).Trim(); ConfigUtil.Rules:396-401 does
+	// Separators joined by statement shape. ConfigUtil.ApplyOptions:503-519 cuts an entry at equalsSign,
+	// then at comma, each with Substring(0, IndexOf(X) - 1).Trim(); ConfigUtil.Rules:396-401 does
 	// the same with altmarker then secmarker, ConfigUtil.Filters:22-29 with modifier then divider,
 	// ConfigUtil.Cleanups:86-91 with valueSeparator (= equalsSign) then alternateSeparator, and MainForm.Options:182
 	// keeps the name before startDelimiter the same way and reads comma fields after endDelimiter.
@@ -208,7 +182,7 @@ public sealed partial class MainForm : Form
 	static char fieldSeparator => comma;
 	// ConfigUtil.cs:207 cuts a file name at its first extension separator (extensionSeparator, by case).
 	internal static char ExtensionSeparator => dot;
-	// MainForm.Tools:743 joins a label text and a name with MulticharChar as MainForm.RunUpdate:908 does with agd.
+	// MainForm.Tools:743 joins a label text and a name with MulticharChar as MainForm.RunUpdate:908 does with space.
 	static char MulticharChar => space;
 	// The end of the run: MainForm.RunUpdate:952 refreshes aur (= wizard) through Invoke as MainForm.Wizard:138
 	// refreshes ui (= wizard) with RefreshWizardBar.

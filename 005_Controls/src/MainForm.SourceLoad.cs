@@ -44,11 +44,11 @@ public sealed partial class MainForm : Form
 					{
 						text = text.Trim();
 						// Lines shorter than 7 characters, lines that start with the marker
-						// string, and lines with no agf separator are skipped. Only the first agf
-						// splits the line, so the value may itself contain agf.
-						if (text.Length >= 7 && !text.StartsWith(StringLookup.btg(-1445237342)) && text.IndexOf(agf) != -1)
+						// string, and lines with no equalsSign separator are skipped. Only the first equalsSign
+						// splits the line, so the value may itself contain equalsSign.
+						if (text.Length >= 7 && !text.StartsWith(StringLookup.btg(-1445237342)) && text.IndexOf(equalsSign) != -1)
 						{
-							string text2 = text.Substring(text.IndexOf(agf) + 1).Trim();
+							string text2 = text.Substring(text.IndexOf(equalsSign) + 1).Trim();
 							// Surrounding quotes are removed, and '|' in the value becomes a line
 							// break.
 							string text3 = text2.Trim(new char[]
@@ -100,11 +100,11 @@ public sealed partial class MainForm : Form
 													value = pattern4 + i;
 												}
 											}
-											// A key matches when it is followed by agf or by the
+											// A key matches when it is followed by equalsSign or by the
 											// alternate separator, so both spellings of a key line
 											// are accepted. The first index whose key matches
 											// wins, and the loop stops there.
-											if (text.StartsWith(value + agf) || text.StartsWith(value + StringLookup.btg(-1445413398)))
+											if (text.StartsWith(value + equalsSign) || text.StartsWith(value + StringLookup.btg(-1445413398)))
 											{
 												this.amz[i] = text3;
 												break;
@@ -220,7 +220,7 @@ public sealed partial class MainForm : Form
 		this.aut.c(this.amz[27]);
 		this.auv.c(this.amz[28]);
 		this.auw.Text = this.amz[29];
-		this.auy.Text = agd + this.amz[31] + agd;
+		this.auy.Text = space + this.amz[31] + space;
 		this.awc.Text = this.amz[33];
 		this.bdu.Text = this.amz[1303];
 		this.bby.Text = this.amz[1391];
@@ -304,7 +304,7 @@ public sealed partial class MainForm : Form
 		this.axv.Text = this.amz[544];
 		this.asw.Text = this.amz[1141];
 		this.atk.Text = this.amz[552];
-		this.atj.Text = (this.ati.Text = agd + this.amz[474] + agd);
+		this.atj.Text = (this.ati.Text = space + this.amz[474] + space);
 		this.atb.Text = this.amz[553];
 		this.atd.Text = this.amz[554];
 		this.ath.Text = this.amz[555];

@@ -54,15 +54,15 @@ public sealed partial class MainForm : Form
 			bjc(StringLookup.btg(-1445417543), ref aif);
 			bjc(StringLookup.btg(-1445417570), ref aie);
 
-			aqr.StartInfo.WorkingDirectory = aoj;
-			aqr.StartInfo.UseShellExecute = false;
-			aqr.StartInfo.CreateNoWindow = true;
-			aqr.StartInfo.FileName = aop + StringLookup.btg(-1445425954);
-			aqr.StartInfo.Arguments = StringLookup.btg(-1445403174) + lineCopy + StringLookup.btg(-1445404107) + aoj + StringLookup.btg(-1445404126);
-			aqr.Start();
+			helperProcess.StartInfo.WorkingDirectory = aoj;
+			helperProcess.StartInfo.UseShellExecute = false;
+			helperProcess.StartInfo.CreateNoWindow = true;
+			helperProcess.StartInfo.FileName = aop + StringLookup.btg(-1445425954);
+			helperProcess.StartInfo.Arguments = StringLookup.btg(-1445403174) + lineCopy + StringLookup.btg(-1445404107) + aoj + StringLookup.btg(-1445404126);
+			helperProcess.Start();
 			// WaitForExit has no timeout, so a tool that never exits stalls the run here.
-			aqr.WaitForExit();
-			aqr.Close();
+			helperProcess.WaitForExit();
+			helperProcess.Close();
 
 			ProcessList(StringLookup.btg(-1445417543), ref aif);
 			ProcessList(StringLookup.btg(-1445417570), ref aie);
@@ -227,7 +227,7 @@ public sealed partial class MainForm : Form
 			}
 
 			// agj is reset before every call that may set it.
-			if (Directory.Exists(dir + StringLookup.btg(-1445404510)) && ahq)
+			if (Directory.Exists(dir + StringLookup.btg(-1445404510)) && includeSecondaryFolders)
 			{
 				agj = false;
 				rv = this.biz(adir, dir + StringLookup.btg(-1445404510), aoj + StringLookup.btg(-1445455724), ref s);
@@ -360,7 +360,7 @@ public sealed partial class MainForm : Form
 					tw.WriteLine(StringLookup.btg(-1445277592));
 					tw.WriteLine(StringLookup.btg(-1445416336));
 					tw.WriteLine(StringLookup.btg(-1445416361));
-					tw.WriteLine(StringLookup.btg(-1445416383) + anx + StringLookup.btg(-1445404350));
+					tw.WriteLine(StringLookup.btg(-1445416383) + windowsDirectory + StringLookup.btg(-1445404350));
 					tw.WriteLine(StringLookup.btg(-1445416280));
 					tw.WriteLine(StringLookup.btg(-1445416317));
 					tw.WriteLine(String.Empty);
@@ -393,7 +393,7 @@ public sealed partial class MainForm : Form
 				// GetVersionInfo throws for a path that doesn't exist, which ends the run via the
 				// outer catch.
 				FileVersionInfo kml = FileVersionInfo.GetVersionInfo(dq[1]);
-				if ((kml.FileDescription != null && kml.FileDescription.Trim().StartsWith(anr)) || dq[1].EndsWith(StringLookup.btg(-1445430290)))
+				if ((kml.FileDescription != null && kml.FileDescription.Trim().StartsWith(productDescription)) || dq[1].EndsWith(StringLookup.btg(-1445430290)))
 				{
 					avo.Invoke(new SetTextDelegate(biz), avo, dq[0]);
 					// When dq[1] already ends with the name run below, its own folder is used and
@@ -663,13 +663,13 @@ public sealed partial class MainForm : Form
 
 	private void StageFileForUpdate(string p)
 	{
-		if (apb < apc && p.IndexOf(StringLookup.btg(-1445400743)) > -1)
+		if (targetBuild < apc && p.IndexOf(StringLookup.btg(-1445400743)) > -1)
 			return;
-		// Together with the next check, every apb at or above apc skips paths holding the second
+		// Together with the next check, every targetBuild at or above apc skips paths holding the second
 		// marker. Below apc only the first marker is skipped.
-		if (apb >= apc && apb < api && p.IndexOf(StringLookup.btg(-1445400756)) > -1)
+		if (targetBuild >= apc && targetBuild < api && p.IndexOf(StringLookup.btg(-1445400756)) > -1)
 			return;
-		if (apb >= api && p.IndexOf(StringLookup.btg(-1445400756)) > -1)
+		if (targetBuild >= api && p.IndexOf(StringLookup.btg(-1445400756)) > -1)
 			return;
 		FileInfo fi = new FileInfo(p);
 		// Any staged copy of the same name is removed first. The manifest is rewritten after every
@@ -707,14 +707,14 @@ public sealed partial class MainForm : Form
 		ConfigUtil.hq(ref lines, StringLookup.btg(-1445426125));
 		ConfigUtil.hq(ref lines, StringLookup.btg(-1445426143));
 		// Fixed header lines go in at indexes 0 to 6 in this order, above everything loaded. An
-		// apb of 1.2.3 gives Major 1, Minor 2 and Build 3 at indexes 2, 3 and 4.
+		// targetBuild of 1.2.3 gives Major 1, Minor 2 and Build 3 at indexes 2, 3 and 4.
 		lines.Insert(0, StringLookup.btg(-1445277592));
 		lines.Insert(1, StringLookup.btg(-1445426159));
-		lines.Insert(2, StringLookup.btg(-1445426064) + apb.Major.ToString());
-		lines.Insert(3, StringLookup.btg(-1445426068) + apb.Minor.ToString());
-		lines.Insert(4, StringLookup.btg(-1445426088) + apb.Build.ToString());
+		lines.Insert(2, StringLookup.btg(-1445426064) + targetBuild.Major.ToString());
+		lines.Insert(3, StringLookup.btg(-1445426068) + targetBuild.Minor.ToString());
+		lines.Insert(4, StringLookup.btg(-1445426088) + targetBuild.Build.ToString());
 		lines.Insert(5, StringLookup.btg(-1445416361));
-		lines.Insert(6, StringLookup.btg(-1445416383) + anx + StringLookup.btg(-1445416264));
+		lines.Insert(6, StringLookup.btg(-1445416383) + windowsDirectory + StringLookup.btg(-1445416264));
 		// Sections not found in the loaded file are appended at the end, so a fresh manifest still
 		// gets all three.
 		if (!hasFirstSection)

@@ -571,8 +571,8 @@ public sealed partial class MainForm : System.Windows.Forms.Form
 
 	static char dot = '.';
 	static char space = ' ';
-	static char comma = ',';
-	static char equalsSign = '=';
+	internal static char comma = ',';
+	internal static char equalsSign = '=';
 
 	static bool settingEnabled1 = true;
 	static bool settingEnabled2 = true;

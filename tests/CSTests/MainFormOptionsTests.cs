@@ -30,7 +30,7 @@ public class MainFormOptionsTests
 			TypeDescriptor.GetProperties(bag)[texts[1486]].SetValue(bag, texts[802]);
 			Assert.True((bool)MainFormHarness.Call(form, "IsFlaggedProperty", bag, texts[1486]));
 			string quote = StringLookup.Get(-1445330342);
-			aip.Add(StringLookup.Get(-1445434106) + MainFormHarness.Get(typeof(MainForm), "agf") + " \"" + quote + "\"");
+			aip.Add(StringLookup.Get(-1445434106) + MainFormHarness.Get(typeof(MainForm), "equalsSign") + " \"" + quote + "\"");
 			MainFormHarness.Call(form, "OnRefreshClicked", form, EventArgs.Empty);
 			Assert.Equal(texts[623], TypeDescriptor.GetProperties(bag)[texts[1486]].GetValue(bag));
 			Assert.Equal(quote, TypeDescriptor.GetProperties(bag)[texts[1022]].GetValue(bag));

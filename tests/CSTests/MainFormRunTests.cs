@@ -42,7 +42,7 @@ public class MainFormRunTests
 				C<ListView>(form, "compList").Items[i].Selected = true;
 				C<Control>(form, "compName").Text = "Account" + i;
 			}
-			C<ComboBox>(form, "bfb").Items.Add("x"); C<ComboBox>(form, "bfb").SelectedIndex = 0;
+			C<ComboBox>(form, "cbDriverSource").Items.Add("x"); C<ComboBox>(form, "cbDriverSource").SelectedIndex = 0;
 			C<Control>(form, "avv").Text = "T3";
 			foreach (string box in new[] { "axm", "axl", "axk", "axj", "axi" }) C<Control>(form, box).Text = "ABCDE";
 			foreach (string box in new[] { "atc", "ate", "atg" }) C<ComboBox>(form, box).SelectedIndex = C<ComboBox>(form, box).Items.Add(box == "ate" ? "1024x768" : table[549]);
