@@ -161,10 +161,10 @@ public sealed partial class ConfigUtil
 
     public static void ApplyUpdateOptions()
     {
-        // Only the bxh call depends on the amz[511] check. The removals below run either way.
-        if (MainForm.bvy(ref MainForm.LangStrings[511]))
+        // Only the SetEntryMode call depends on the amz[511] check. The removals below run either way.
+        if (MainForm.IsOptionSet(ref MainForm.LangStrings[511]))
         {
-            MainForm.bxh(StringLookup.btg(-1445291910), 1);
+            MainForm.SetEntryMode(StringLookup.btg(-1445291910), 1);
         }
         RemoveIdentifierEntries(StringLookup.btg(-1445291857));
         RemoveIdentifierEntries(StringLookup.btg(-1445291879));
@@ -196,9 +196,9 @@ public sealed partial class ConfigUtil
         ho(ref MainForm.ain, StringLookup.btg(-1445271956), false);
         ho(ref MainForm.aik, StringLookup.btg(-1445271956));
         ho(ref MainForm.aiq, StringLookup.btg(-1445271981));
-        MainForm.bxh(StringLookup.btg(-1445271993), 2);
-        MainForm.bxh(StringLookup.btg(-1445271904), 2);
-        MainForm.bxh(StringLookup.btg(-1445271935), 1);
+        MainForm.SetEntryMode(StringLookup.btg(-1445271993), 2);
+        MainForm.SetEntryMode(StringLookup.btg(-1445271904), 2);
+        MainForm.SetEntryMode(StringLookup.btg(-1445271935), 1);
         hr(StringLookup.btg(-1445271956));
     }
 
@@ -250,7 +250,7 @@ public sealed partial class ConfigUtil
         string listFile = StringLookup.btg(-1445287405);
         // The file is read and rewritten only when both the amz[187] check and HasMatchingFile
         // pass. Otherwise it is left untouched.
-        if (MainForm.bvy(ref MainForm.LangStrings[187]) && MainForm.HasMatchingFile(listFile))
+        if (MainForm.IsOptionSet(ref MainForm.LangStrings[187]) && MainForm.HasMatchingFile(listFile))
         {
             StringCollection lines = new StringCollection();
             MainForm.ProcessList(listFile, ref lines);
@@ -263,8 +263,8 @@ public sealed partial class ConfigUtil
                     lines[i] = string.Empty;
                 }
             }
-            // Blanked lines reach bjc as empty strings; they are not dropped here.
-            MainForm.bjc(listFile, ref lines);
+            // Blanked lines reach SaveList as empty strings; they are not dropped here.
+            MainForm.SaveList(listFile, ref lines);
         }
     }
 
@@ -308,8 +308,8 @@ public sealed partial class ConfigUtil
         ho(StringLookup.btg(-1445272214));
         hq(StringLookup.btg(-1445272229));
         ho(StringLookup.btg(-1445272140));
-        MainForm.bxh(StringLookup.btg(-1445272155), 2);
-        MainForm.bxh(StringLookup.btg(-1445272190), 2);
+        MainForm.SetEntryMode(StringLookup.btg(-1445272155), 2);
+        MainForm.SetEntryMode(StringLookup.btg(-1445272190), 2);
         ho(ref MainForm.aik, StringLookup.btg(-1445272082));
         ho(ref MainForm.aik, StringLookup.btg(-1445272111));
         ho(ref MainForm.aip, StringLookup.btg(-1445272082), false);
@@ -334,7 +334,7 @@ public sealed partial class ConfigUtil
             ho(StringLookup.btg(id));
         }
         // Only this one step is skipped when the amz[261] check passes.
-        if (!MainForm.bvy(ref MainForm.LangStrings[261]))
+        if (!MainForm.IsOptionSet(ref MainForm.LangStrings[261]))
         {
             ho(StringLookup.btg(-1445272767));
         }
@@ -345,7 +345,7 @@ public sealed partial class ConfigUtil
     {
         // ApplyExceptionRules runs before every other step here, and only when the amz[245] check
         // passes.
-        if (MainForm.bvy(ref MainForm.LangStrings[245]))
+        if (MainForm.IsOptionSet(ref MainForm.LangStrings[245]))
         {
             ApplyExceptionRules();
         }
@@ -415,20 +415,20 @@ public sealed partial class ConfigUtil
             RemoveIdentifierEntries(StringLookup.btg(id));
         }
         string listFile = StringLookup.btg(-1445269632);
-        // The file is read, passed through hq and written back by bjc. Nothing is written when
+        // The file is read, passed through hq and written back by SaveList. Nothing is written when
         // HasMatchingFile fails.
         if (MainForm.HasMatchingFile(listFile))
         {
             StringCollection lines = new StringCollection();
             MainForm.ProcessList(listFile, ref lines);
             hq(ref lines, StringLookup.btg(-1445269518));
-            MainForm.bjc(listFile, ref lines);
+            MainForm.SaveList(listFile, ref lines);
         }
         MainForm.LoadFileEntries(StringLookup.btg(-1445269528));
         MainForm.LoadFileEntries(StringLookup.btg(-1445269538));
         MainForm.RemoveEntriesContaining(StringLookup.btg(-1445269566));
         // These two identifiers are removed only when the amz[279] check fails.
-        if (!MainForm.bvy(ref MainForm.LangStrings[279]))
+        if (!MainForm.IsOptionSet(ref MainForm.LangStrings[279]))
         {
             RemoveIdentifierEntries(StringLookup.btg(-1445270478));
             RemoveIdentifierEntries(StringLookup.btg(-1445270493));
@@ -444,8 +444,8 @@ public sealed partial class ConfigUtil
         MainForm.LoadFileEntries(StringLookup.btg(-1445270439));
         ho(ref MainForm.aik, StringLookup.btg(-1445270439));
         ho(ref MainForm.aik, StringLookup.btg(-1445293794));
-        // The gate here is bxr on amz[307], not bvy. Only AppendQuoted depends on it.
-        if (MainForm.bxr(ref MainForm.LangStrings[307]))
+        // The gate here is HasComponent on amz[307], not IsOptionSet. Only AppendQuoted depends on it.
+        if (MainForm.HasComponent(ref MainForm.LangStrings[307]))
         {
             AppendQuoted(StringLookup.btg(-1445270456));
         }
@@ -473,7 +473,7 @@ public sealed partial class ConfigUtil
         hq(StringLookup.btg(-1445270244));
         hq(StringLookup.btg(-1445270257));
         hq(StringLookup.btg(-1445270145));
-        MainForm.bxh(StringLookup.btg(-1445270166), 1);
+        MainForm.SetEntryMode(StringLookup.btg(-1445270166), 1);
         // This repeats the first step of ApplyProxyOptions, which runs again near the end of this
         // method.
         MainForm.LoadFileEntries(StringLookup.btg(-1445270439));
@@ -520,8 +520,8 @@ public sealed partial class ConfigUtil
                 }
             }
         }
-        MainForm.bxh(StringLookup.btg(-1445270139), 1);
-        MainForm.bxh(StringLookup.btg(-1445270977), 1);
+        MainForm.SetEntryMode(StringLookup.btg(-1445270139), 1);
+        MainForm.SetEntryMode(StringLookup.btg(-1445270977), 1);
         // Each row is one call. Column 0 is the first argument of RemoveEntriesWithPrefixes and
         // column 1 the second. A new row needs both columns.
         int[,] prefixPairs = new int[,]
@@ -617,7 +617,7 @@ public sealed partial class ConfigUtil
                     break;
                 }
             }
-            MainForm.bjc(listFile, ref lines);
+            MainForm.SaveList(listFile, ref lines);
         }
         ho(StringLookup.btg(-1445295955));
         ho(ref MainForm.aik, StringLookup.btg(-1445267736), true);
@@ -628,7 +628,7 @@ public sealed partial class ConfigUtil
     {
         // LoadOptionalModules runs before the loads below, and only when the amz[133] check
         // passes.
-        if (MainForm.bvy(ref MainForm.LangStrings[133]))
+        if (MainForm.IsOptionSet(ref MainForm.LangStrings[133]))
         {
             LoadOptionalModules();
         }
@@ -659,7 +659,7 @@ public sealed partial class ConfigUtil
 
     public static void ApplyHostBlocklist()
     {
-        MainForm.bwc(StringLookup.btg(-1445268865));
+        MainForm.RemoveEntryFiles(StringLookup.btg(-1445268865));
         MainForm.LoadFileEntries(StringLookup.btg(-1445268886));
         MainForm.LoadFileEntries(StringLookup.btg(-1445268900));
         MainForm.RemoveEntriesContaining(StringLookup.btg(-1445268927));

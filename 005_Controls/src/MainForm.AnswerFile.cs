@@ -53,11 +53,11 @@ public sealed partial class MainForm : Form
             }
         }
 
-        // bzk is applied to both output files before anything is written. FileMode.Create then
+        // DeleteFileIfExists is applied to both output files before anything is written. FileMode.Create then
         // truncates the configuration file if it already exists.
         string cfgFile = anw + StringLookup.btg(-1445399069);
-        bzk(cfgFile);
-        bzk(anw + StringLookup.btg(-1445399085));
+        DeleteFileIfExists(cfgFile);
+        DeleteFileIfExists(anw + StringLookup.btg(-1445399085));
 
         // ok is true when compParent has a non-first selection. Several sections below switch on it:
         // source selection, the installer options and the keyboard lookup.
@@ -84,46 +84,46 @@ public sealed partial class MainForm : Form
                 if (bca.SelectedIndex == 1)
                 {
                     tw.WriteLine(StringLookup.btg(-1445400041));
-                    bxh(StringLookup.btg(-1445399948), 1);
+                    SetEntryMode(StringLookup.btg(-1445399948), 1);
                 }
 
                 else if (bca.SelectedIndex == 2)
                 {
                     tw.WriteLine(StringLookup.btg(-1445400041));
-                    bxh(StringLookup.btg(-1445399884), 1);
+                    SetEntryMode(StringLookup.btg(-1445399884), 1);
                 }
 
                 else if (bca.SelectedIndex == 3)
                 {
                     tw.WriteLine(StringLookup.btg(-1445400041));
-                    bxh(StringLookup.btg(-1445399820), 1);
+                    SetEntryMode(StringLookup.btg(-1445399820), 1);
                 }
 
                 else if (bca.SelectedIndex == 4 || ok)
                 {
                     tw.WriteLine(StringLookup.btg(-1445399756));
-                    bxh(StringLookup.btg(-1445399768), 1);
+                    SetEntryMode(StringLookup.btg(-1445399768), 1);
                 }
 
                 if (bby.Checked)
                 {
-                    bxh(StringLookup.btg(-1445399704), 1);
-                    bxh(StringLookup.btg(-1445399680), 1);
+                    SetEntryMode(StringLookup.btg(-1445399704), 1);
+                    SetEntryMode(StringLookup.btg(-1445399680), 1);
                 }
 
                 if (bbx.Checked)
                 {
-                    bxh(StringLookup.btg(-1445399601), 1);
-                    bxh(StringLookup.btg(-1445400471), 1);
+                    SetEntryMode(StringLookup.btg(-1445399601), 1);
+                    SetEntryMode(StringLookup.btg(-1445400471), 1);
                 }
                 
                 // Index 5 and value 15 are the defaults, so these entries are added only when the
                 // user changes them.
                 if (bcf.SelectedIndex != 5)
-                    bxh(StringLookup.btg(-1445400417) + bcf.SelectedIndex, 1);
+                    SetEntryMode(StringLookup.btg(-1445400417) + bcf.SelectedIndex, 1);
 
                 if (bcd.Value != 15)
-                    bxh(StringLookup.btg(-1445400384) + bcd.Value, 1);
+                    SetEntryMode(StringLookup.btg(-1445400384) + bcd.Value, 1);
 
             }
 
@@ -133,7 +133,7 @@ public sealed partial class MainForm : Form
             
             #region Where to install
 
-            if (!bvy(ref amz[518]))
+            if (!IsOptionSet(ref amz[518]))
                 tw.WriteLine(StringLookup.btg(-1445400224));
             tw.WriteLine(StringLookup.btg(-1445400237));
             tw.WriteLine(StringLookup.btg(-1445400246));
@@ -192,15 +192,15 @@ public sealed partial class MainForm : Form
                     {
                         tw.WriteLine(StringLookup.btg(-1445396796) + nbpsource + StringLookup.btg(-1445396679));
                         tw.WriteLine(StringLookup.btg(-1445396690) + nbpsource + StringLookup.btg(-1445396727) + anj + StringLookup.btg(-1445330342));
-                        // The extra bxh entries are added only for sources that do not start with
+                        // The extra SetEntryMode entries are added only for sources that do not start with
                         // a directory separator.
                         if (!nbpsource.StartsWith(Path.DirectorySeparatorChar.ToString()))
                         {
-                            bxh(StringLookup.btg(-1445396610) + nbpsource + StringLookup.btg(-1445396727) + anj + StringLookup.btg(-1445330342), 1);
-                            bxh(StringLookup.btg(-1445396592) + nbpsource + StringLookup.btg(-1445396727) + anj + StringLookup.btg(-1445330342), 1);
+                            SetEntryMode(StringLookup.btg(-1445396610) + nbpsource + StringLookup.btg(-1445396727) + anj + StringLookup.btg(-1445330342), 1);
+                            SetEntryMode(StringLookup.btg(-1445396592) + nbpsource + StringLookup.btg(-1445396727) + anj + StringLookup.btg(-1445330342), 1);
 
-                            bxh(StringLookup.btg(-1445397456) + nbpsource + StringLookup.btg(-1445396679), 1);
-                            bxh(StringLookup.btg(-1445397397) + nbpsource + StringLookup.btg(-1445396679), 1);
+                            SetEntryMode(StringLookup.btg(-1445397456) + nbpsource + StringLookup.btg(-1445396679), 1);
+                            SetEntryMode(StringLookup.btg(-1445397397) + nbpsource + StringLookup.btg(-1445396679), 1);
                         }
                     }
                 }
@@ -287,8 +287,8 @@ public sealed partial class MainForm : Form
                     tw.WriteLine(StringLookup.btg(-1445397996));
                     tw.WriteLine(StringLookup.btg(-1445397843));
                     tw.WriteLine(StringLookup.btg(-1445397857));
-                    bxh(StringLookup.btg(-1445397776), 1);
-                    bxh(StringLookup.btg(-1445397718), 1);
+                    SetEntryMode(StringLookup.btg(-1445397776), 1);
+                    SetEntryMode(StringLookup.btg(-1445397718), 1);
                 }
             }
             #endregion
@@ -317,7 +317,7 @@ public sealed partial class MainForm : Form
             if (ok)
             {
                 tw.WriteLine(StringLookup.btg(-1445397625));
-                bxh(StringLookup.btg(-1445397535), 1);
+                SetEntryMode(StringLookup.btg(-1445397535), 1);
 
                 // find out the config file to use
                 bke();
@@ -331,7 +331,7 @@ public sealed partial class MainForm : Form
                     }
                 }
 
-                bxh(StringLookup.btg(-1445398476) + aqw.Title() + StringLookup.btg(-1445330342), 1);
+                SetEntryMode(StringLookup.btg(-1445398476) + aqw.Title() + StringLookup.btg(-1445330342), 1);
                 tw.WriteLine(StringLookup.btg(-1445398504));
                 if (bdv.Value > 0 && bdv.Enabled)
                 {
@@ -341,9 +341,9 @@ public sealed partial class MainForm : Form
                     tw.WriteLine(StringLookup.btg(-1445398420));
 
                 if (aqw.Target().Length == 0 && semiUnattended != false || aqw != null && aqw.Expanded())
-                    bxh(StringLookup.btg(-1445398437), 1);
+                    SetEntryMode(StringLookup.btg(-1445398437), 1);
                 else if (aqw != null && aqw.Target().Length > 0)
-                    bxh(StringLookup.btg(-1445398360) + aqw.Target() + StringLookup.btg(-1445330342), 1);
+                    SetEntryMode(StringLookup.btg(-1445398360) + aqw.Target() + StringLookup.btg(-1445330342), 1);
 
             }
 
@@ -382,19 +382,19 @@ public sealed partial class MainForm : Form
                 else if (aqt.Length > 0)
                 {
                     tw.WriteLine(StringLookup.btg(-1445398166) + aqt + StringLookup.btg(-1445330342));
-                    bxh(StringLookup.btg(-1445398109), 1);
+                    SetEntryMode(StringLookup.btg(-1445398109), 1);
 
                     // The component file is adjusted only when the path exists. Both ConfigUtil.hp
-                    // passes run on the list before bjc writes it back.
+                    // passes run on the list before SaveList writes it back.
                     bje(StringLookup.btg(-1445398022), StringLookup.btg(-1445398060));
                     string path = StringLookup.btg(-1445398070);
-                    if (bxn(path))
+                    if (HasMatchingFile(path))
                     {
                         StringCollection files = new StringCollection();
                         biz(path, ref files);
                         ConfigUtil.hp(ref files, StringLookup.btg(-1445411291), false);
                         ConfigUtil.hp(ref files, StringLookup.btg(-1445411328), false);
-                        bjc(path, ref files);
+                        SaveList(path, ref files);
                     }
                 }
 
@@ -619,7 +619,7 @@ public sealed partial class MainForm : Form
                     tw.WriteLine(StringLookup.btg(-1445411395) + res + StringLookup.btg(-1445417940) + bpp + StringLookup.btg(-1445330342));
 
                     if (bii.SelectedIndex > 0)
-                        bxh(StringLookup.btg(-1445411427) + aeq[bii.SelectedIndex - 1] + StringLookup.btg(-1445330342), 1);
+                        SetEntryMode(StringLookup.btg(-1445411427) + aeq[bii.SelectedIndex - 1] + StringLookup.btg(-1445330342), 1);
                 }
                 else
                     tw.WriteLine(StringLookup.btg(-1445411375) + res + StringLookup.btg(-1445330342));
@@ -767,7 +767,7 @@ public sealed partial class MainForm : Form
                         else if (o.Equals(amz[1293]))
                             tw.WriteLine(StringLookup.btg(-1445409201));
 
-                        if (bvy(ref amz[429]))
+                        if (IsOptionSet(ref amz[429]))
                         {
                             tw.WriteLine(StringLookup.btg(-1445409114), l + 1);
                             tw.WriteLine(StringLookup.btg(-1445412432), l + 1);
@@ -840,7 +840,7 @@ public sealed partial class MainForm : Form
                 if (biu.Value > 0)
                     fixhwid = biu.Value.ToString();
 
-                bze(StringLookup.btg(-1445409756) + fixhwid, false);
+                AppendSetting(StringLookup.btg(-1445409756) + fixhwid, false);
             }
 
             string f2 = StringLookup.btg(-1445235417);
@@ -881,7 +881,7 @@ public sealed partial class MainForm : Form
                     if (isHal)
                         args += StringLookup.btg(-1445409567);
 
-                // Older ajq lines for this bundle's title are removed first so bze does not leave
+                // Older ajq lines for this bundle's title are removed first so AppendSetting does not leave
                 // duplicate entries.
                 for (int l = 0; l < ajq.Count; l++)
                     if (ajq[l].IndexOf(StringLookup.btg(-1445409575)) > -1 && ajq[l].IndexOf(f2 + bundle.Title() + f2) > -1)
@@ -892,27 +892,27 @@ public sealed partial class MainForm : Form
 
                 if (bundle.Pinned() && args.Length > 0)
                 {
-                    bze(StringLookup.btg(-1445409483) + f2 + bundle.Title() + f2 + args, false);
+                    AppendSetting(StringLookup.btg(-1445409483) + f2 + bundle.Title() + f2 + args, false);
                 }
                 else if (!bundle.Pinned())
                 {
                     string dir = string.Empty;
                     if (bundle.Target().Length > 0)
                         dir = space + f2 + bundle.Target() + f2;
-                    bze(StringLookup.btg(-1445409483) + f2 + bundle.Title() + f2 + dir + StringLookup.btg(-1445409490) + args, false);
+                    AppendSetting(StringLookup.btg(-1445409483) + f2 + bundle.Title() + f2 + dir + StringLookup.btg(-1445409490) + args, false);
                     // A key matching amz[1447] (case rule aic) gets no second entry.
                     if (!bundle.Key().Equals(amz[1447], aic))
-                        bze(StringLookup.btg(-1445409518) + f2 + bundle.Key() + f2 + space + f2 + bundle.Title() + f2 + StringLookup.btg(-1445409490), false);
+                        AppendSetting(StringLookup.btg(-1445409518) + f2 + bundle.Key() + f2 + space + f2 + bundle.Title() + f2 + StringLookup.btg(-1445409490), false);
                 }
 
             }
 
-            // bkf runs after every bundle line has been queued with bze.
+            // bkf runs after every bundle line has been queued with AppendSetting.
             bkf();
 
             #region rights
 
-            if (agt || bxn(StringLookup.btg(-1445409423)))
+            if (agt || HasMatchingFile(StringLookup.btg(-1445409423)))
             {
                 tw.WriteLine();
                 tw.WriteLine(StringLookup.btg(-1445433681));

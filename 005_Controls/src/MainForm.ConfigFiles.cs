@@ -40,7 +40,7 @@ public sealed partial class MainForm : Form
 				}
 			}
 
-			bjc(StringLookup.btg((-1445439643)), ref aig);
+			SaveList(StringLookup.btg((-1445439643)), ref aig);
 
             avo.aei(avo.bvm() + 1);
 			string listFile = (StringLookup.btg((-1445420038)));
@@ -62,7 +62,7 @@ public sealed partial class MainForm : Form
 					}
 				}
 
-				bjc(listFile, ref lines);
+				SaveList(listFile, ref lines);
 			}
             avo.aei(avo.bvm() + 1);
 
@@ -101,7 +101,7 @@ public sealed partial class MainForm : Form
 			}
             avo.aei(avo.bvm() + 1);
 
-			bjc(StringLookup.btg((-1445420696)), ref ain);
+			SaveList(StringLookup.btg((-1445420696)), ref ain);
             avo.aei(avo.bvm() + 1);
 
 			if (HasMatchingFile(StringLookup.btg((-1445420710))))
@@ -157,7 +157,7 @@ public sealed partial class MainForm : Form
 
 			if (agv == true)
 			{
-				bjc(StringLookup.btg((-1445417139)), ref aih);
+				SaveList(StringLookup.btg((-1445417139)), ref aih);
                 if (targetBuild < apc)
 				{
 					FileList.va(StringLookup.btg((-1445445391)));
@@ -219,7 +219,7 @@ public sealed partial class MainForm : Form
 
 					if (changed == true)
 					{
-						bjc(listFile, ref lines);
+						SaveList(listFile, ref lines);
 					}
 				}
 			}

@@ -6,7 +6,7 @@ using System.Windows.Forms;
 public sealed partial class MainForm
 {
 	// RunUpdate (MainForm.RunUpdate:23) unpacks under ahz before the run what it packs under ahz after it
-	// (bjn, MainForm.RunUpdate:231-240, the inverse of RestoreFolder): ConfigureImageEntries, not silent.
+	// (CompressFolderToCab, MainForm.RunUpdate:231-240, the inverse of RestoreFolder): ConfigureImageEntries, not silent.
 	void bjb(bool silent) { ConfigureImageEntries(silent); }
 
 	// OnActionButtonClick's other branch (MainForm.ConfigFiles:909): the confirmed cancel sets agu, enables
@@ -35,7 +35,7 @@ public sealed partial class MainForm
 		return names;
 	}
 
-	// Called only when bxr finds the component offered (MainForm.UpdateQueue:48-148, after the package
+	// Called only when HasComponent finds the component offered (MainForm.UpdateQueue:48-148, after the package
 	// that brings it was applied): its node is unticked, so the component is kept. Inferred from
 	// its callers.
 	void bja(ref string text)

@@ -334,7 +334,7 @@ public sealed partial class MainForm : Form
 		for (int i = 0; i < fileNames.Length; i++)
 		{
 			string fileName = fileNames[i];
-			if (MainForm.bxn(fileName))
+			if (MainForm.HasMatchingFile(fileName))
 			{
 				found = true;
 				StringCollection lines = new StringCollection();
@@ -353,7 +353,7 @@ public sealed partial class MainForm : Form
 						MainForm.biz(StringLookup.btg(-1445419438) + firstValue + StringLookup.btg(-1445330342), ref lines, StringLookup.btg(-1445419479));
 					}
 				}
-				MainForm.bjc(fileName, ref lines);
+				MainForm.SaveList(fileName, ref lines);
 			}
 		}
 		if (!found)
@@ -386,7 +386,7 @@ public sealed partial class MainForm : Form
 		// Runs only when the first two settings are on and the third is off. Each matching entry
 		// is tried bare and with the prefix. At most one prefix is applied per line of the scanned
 		// list, because of the break.
-		if (bvy(ref amz[159]) && bvy(ref amz[149]) && !bvy(ref amz[1437]))
+		if (IsOptionSet(ref amz[159]) && IsOptionSet(ref amz[149]) && !IsOptionSet(ref amz[1437]))
 		{
 			StringCollection prefixes = new StringCollection();
 			for (int j = 0; j < aiu.Count; j++)
@@ -397,7 +397,7 @@ public sealed partial class MainForm : Form
 					prefixes.Add(StringLookup.btg(-1445419365) + aiu[j]);
 				}
 			}
-			if (bxn(StringLookup.btg(-1445431263)))
+			if (HasMatchingFile(StringLookup.btg(-1445431263)))
 			{
 				for (int k = 0; k < ais.Count; k++)
 				{
@@ -405,7 +405,7 @@ public sealed partial class MainForm : Form
 					{
 						if (ais[k].StartsWith(prefixes[l], MainForm.aic))
 						{
-							bwc(prefixes[l]);
+							RemoveEntryFiles(prefixes[l]);
 							break;
 						}
 					}
@@ -438,7 +438,7 @@ public sealed partial class MainForm : Form
 				{
 					FileList.ux(StringLookup.btg(-1445293066), 2);
 				}
-				if (bxn(StringLookup.btg(-1445232858)))
+				if (HasMatchingFile(StringLookup.btg(-1445232858)))
 				{
 					FileList.ux(StringLookup.btg(-1445232858), 3);
 				}
@@ -480,7 +480,7 @@ public sealed partial class MainForm : Form
 				// if it exists directly, or if some entry in the second list starts with it.
 				if (!aid.Contains(aiu[m]) && !entries.Contains(aiu[m]) && aiu[m].Length <= 13)
 				{
-					if (bxn(aiu[m]))
+					if (HasMatchingFile(aiu[m]))
 					{
 						entries.Add(aiu[m]);
 					}
@@ -502,7 +502,7 @@ public sealed partial class MainForm : Form
 		{
 			foreach (string name in aiu)
 			{
-				if (!aid.Contains(name) && !entries.Contains(name) && MainForm.bxn(name))
+				if (!aid.Contains(name) && !entries.Contains(name) && MainForm.HasMatchingFile(name))
 				{
 					entries.Add(name);
 				}
@@ -521,7 +521,7 @@ public sealed partial class MainForm : Form
 			}
 		}
 		entries.Clear();
-		if (MainForm.bxr(ref MainForm.LangStrings[1769]))
+		if (MainForm.HasComponent(ref MainForm.LangStrings[1769]))
 		{
 			aiz.Add(StringLookup.btg(-1445419381));
 			aiz.Add(StringLookup.btg(-1445419293));
@@ -546,25 +546,25 @@ public sealed partial class MainForm : Form
 				// loop over the remaining entries.
 				try
 				{
-					MainForm.bzk(aoj + StringLookup.btg(-1445419323) + fileName);
-					MainForm.bzk(aoj + StringLookup.btg(-1445419215) + fileName);
-					MainForm.bzk(aoj + StringLookup.btg(-1445419229) + fileName);
-					MainForm.bzk(aoj + StringLookup.btg(-1445419246) + fileName);
-					MainForm.bzk(aoj + StringLookup.btg(-1445419263) + fileName);
-					MainForm.bzk(aoj + StringLookup.btg(-1445419152) + fileName);
-					MainForm.bzk(aoj + StringLookup.btg(-1445419161) + fileName);
-					MainForm.bzk(aoj + StringLookup.btg(-1445439731) + fileName);
-					MainForm.bzk(aoj + StringLookup.btg(-1445439731) + suffixedName);
-					MainForm.bzk(aoj + StringLookup.btg(-1445419178) + suffixedName);
-					MainForm.bzk(aoj + StringLookup.btg(-1445439731) + replacedName);
-					MainForm.bzk(aoj + StringLookup.btg(-1445419178) + replacedName);
+					MainForm.DeleteFileIfExists(aoj + StringLookup.btg(-1445419323) + fileName);
+					MainForm.DeleteFileIfExists(aoj + StringLookup.btg(-1445419215) + fileName);
+					MainForm.DeleteFileIfExists(aoj + StringLookup.btg(-1445419229) + fileName);
+					MainForm.DeleteFileIfExists(aoj + StringLookup.btg(-1445419246) + fileName);
+					MainForm.DeleteFileIfExists(aoj + StringLookup.btg(-1445419263) + fileName);
+					MainForm.DeleteFileIfExists(aoj + StringLookup.btg(-1445419152) + fileName);
+					MainForm.DeleteFileIfExists(aoj + StringLookup.btg(-1445419161) + fileName);
+					MainForm.DeleteFileIfExists(aoj + StringLookup.btg(-1445439731) + fileName);
+					MainForm.DeleteFileIfExists(aoj + StringLookup.btg(-1445439731) + suffixedName);
+					MainForm.DeleteFileIfExists(aoj + StringLookup.btg(-1445419178) + suffixedName);
+					MainForm.DeleteFileIfExists(aoj + StringLookup.btg(-1445439731) + replacedName);
+					MainForm.DeleteFileIfExists(aoj + StringLookup.btg(-1445419178) + replacedName);
 					if (includeSecondaryFolders)
 					{
-						MainForm.bzk(aoj + StringLookup.btg(-1445439713) + fileName);
-						MainForm.bzk(aoj + StringLookup.btg(-1445439713) + suffixedName);
-						MainForm.bzk(aoj + StringLookup.btg(-1445419200) + suffixedName);
-						MainForm.bzk(aoj + StringLookup.btg(-1445439713) + replacedName);
-						MainForm.bzk(aoj + StringLookup.btg(-1445419200) + replacedName);
+						MainForm.DeleteFileIfExists(aoj + StringLookup.btg(-1445439713) + fileName);
+						MainForm.DeleteFileIfExists(aoj + StringLookup.btg(-1445439713) + suffixedName);
+						MainForm.DeleteFileIfExists(aoj + StringLookup.btg(-1445419200) + suffixedName);
+						MainForm.DeleteFileIfExists(aoj + StringLookup.btg(-1445439713) + replacedName);
+						MainForm.DeleteFileIfExists(aoj + StringLookup.btg(-1445419200) + replacedName);
 					}
 				}
 				catch
@@ -611,9 +611,9 @@ public sealed partial class MainForm : Form
 			{
 				if (!ahx)
 				{
-					if (MainForm.bxr(ref MainForm.LangStrings[259]))
+					if (MainForm.HasComponent(ref MainForm.LangStrings[259]))
 					{
-						if (MainForm.bxn(StringLookup.btg(-1445265967)))
+						if (MainForm.HasMatchingFile(StringLookup.btg(-1445265967)))
 						{
 							if (targetBuild < apc)
 							{
@@ -632,7 +632,7 @@ public sealed partial class MainForm : Form
 								air.Insert(i + 1, StringLookup.btg(-1445419063));
 							}
 						}
-						if (MainForm.bxn(StringLookup.btg(-1445265945)))
+						if (MainForm.HasMatchingFile(StringLookup.btg(-1445265945)))
 						{
 							if (targetBuild < apc)
 							{
@@ -648,7 +648,7 @@ public sealed partial class MainForm : Form
 							}
 						}
 					}
-					if (MainForm.bxr(ref MainForm.LangStrings[349]) && MainForm.bxn(StringLookup.btg(-1445444995)))
+					if (MainForm.HasComponent(ref MainForm.LangStrings[349]) && MainForm.HasMatchingFile(StringLookup.btg(-1445444995)))
 					{
 						if (targetBuild < apc)
 						{
@@ -671,22 +671,22 @@ public sealed partial class MainForm : Form
 		}
 		if (ahg)
 		{
-			MainForm.bjc(StringLookup.btg(-1445419886), ref air);
+			MainForm.SaveList(StringLookup.btg(-1445419886), ref air);
 		}
 		avo.aei(avo.bvm() + 1);
 		if (agx)
 		{
-			MainForm.bjc(StringLookup.btg(-1445419891), ref ajh);
+			MainForm.SaveList(StringLookup.btg(-1445419891), ref ajh);
 		}
 		avo.aei(avo.bvm() + 1);
 		if (agw)
 		{
-			MainForm.bjc(StringLookup.btg(-1445419777), ref aji);
+			MainForm.SaveList(StringLookup.btg(-1445419777), ref aji);
 		}
 		avo.aei(avo.bvm() + 1);
 		if (agy)
 		{
-			MainForm.bjc(StringLookup.btg(-1445419798), ref ajj);
+			MainForm.SaveList(StringLookup.btg(-1445419798), ref ajj);
 		}
 		avo.aei(avo.bvm() + 1);
 		// Blanks every line that starts with any removed entry name. The call after the loop is
@@ -752,7 +752,7 @@ public sealed partial class MainForm : Form
 		avo.aei(avo.bvm() + 1);
 		if (biz(optionsBag, amz[489]) && ayo.Checked)
 		{
-			bxh(StringLookup.btg(-1445419825), 1);
+			SetEntryMode(StringLookup.btg(-1445419825), 1);
 			// Snapshots the list before clearing it, so lines starting with either prefix can be
 			// swapped for the fixed line while all other lines keep their order.
 			amk = new string[aip.Count];
@@ -778,22 +778,22 @@ public sealed partial class MainForm : Form
 			if (value.Length > 0 && !value.Equals(anb))
 			{
 				biz(ref aip, StringLookup.btg(-1445434106), value, false);
-				bxh(StringLookup.btg(-1445419522) + value + StringLookup.btg(-1445419580) + value + StringLookup.btg(-1445330342), 1);
+				SetEntryMode(StringLookup.btg(-1445419522) + value + StringLookup.btg(-1445419580) + value + StringLookup.btg(-1445330342), 1);
 				string marker = StringLookup.btg(-1445420509);
 				// When the value holds the marker, the marker is replaced with aqw.g() before use.
-				// If aqw is null, only the first line is written and nothing is passed to bze.
+				// If aqw is null, only the first line is written and nothing is passed to AppendSetting.
 				if (value.IndexOf(marker, MainForm.aic) > -1)
 				{
-					bxh(StringLookup.btg(-1445420516) + value + StringLookup.btg(-1445420384), 5);
+					SetEntryMode(StringLookup.btg(-1445420516) + value + StringLookup.btg(-1445420384), 5);
 					if (aqw != null)
 					{
 						MainForm.biz(ref value, StringLookup.btg(-1445420509), aqw.g());
-						bze(StringLookup.btg(-1445420374) + value + StringLookup.btg(-1445235417), true);
+						AppendSetting(StringLookup.btg(-1445420374) + value + StringLookup.btg(-1445235417), true);
 					}
 				}
 				else
 				{
-					bze(StringLookup.btg(-1445420374) + value + StringLookup.btg(-1445235417), true);
+					AppendSetting(StringLookup.btg(-1445420374) + value + StringLookup.btg(-1445235417), true);
 				}
 			}
 		}
@@ -801,8 +801,8 @@ public sealed partial class MainForm : Form
 		// duplicate it.
 		if ((ahg || aht) && !aip.Contains(apa))
 		{
-			bxh(StringLookup.btg(-1445420416), 1);
-			bxh(apa, 1);
+			SetEntryMode(StringLookup.btg(-1445420416), 1);
+			SetEntryMode(apa, 1);
 		}
 		if (biz(optionsBag, amz[804]) && ayo.Checked)
 		{
@@ -863,28 +863,28 @@ public sealed partial class MainForm : Form
 			sectionPrefixes.Clear();
 		}
 		avo.aei(avo.bvm() + 1);
-		MainForm.bjc(StringLookup.btg(-1445420109), ref aiq);
+		MainForm.SaveList(StringLookup.btg(-1445420109), ref aiq);
 		avo.aei(avo.bvm() + 1);
-		if (MainForm.bxn(StringLookup.btg(-1445420115)))
+		if (MainForm.HasMatchingFile(StringLookup.btg(-1445420115)))
 		{
-			MainForm.bjc(StringLookup.btg(-1445420115), ref aim);
+			MainForm.SaveList(StringLookup.btg(-1445420115), ref aim);
 		}
 		avo.aei(avo.bvm() + 1);
-		MainForm.bjc(StringLookup.btg(-1445420136), ref aio);
+		MainForm.SaveList(StringLookup.btg(-1445420136), ref aio);
 		avo.aei(avo.bvm() + 1);
 		// The first folder is removed when it has no subfolders, even if it still holds files. The
 		// other two are removed only when they have neither subfolders nor files.
 		if (Directory.Exists(aoj + StringLookup.btg(-1445420150)) && Directory.GetDirectories(aoj + StringLookup.btg(-1445420150)).Length < 1)
 		{
-			MainForm.bxp(aoj + StringLookup.btg(-1445420150));
+			MainForm.DeleteDirectoryForce(aoj + StringLookup.btg(-1445420150));
 		}
 		if (Directory.Exists(aoj + StringLookup.btg(-1445295867)) && Directory.GetDirectories(aoj + StringLookup.btg(-1445295867)).Length == 0 && Directory.GetFiles(aoj + StringLookup.btg(-1445295867)).Length == 0)
 		{
-			MainForm.bxp(aoj + StringLookup.btg(-1445295867));
+			MainForm.DeleteDirectoryForce(aoj + StringLookup.btg(-1445295867));
 		}
 		if (Directory.Exists(aoj + StringLookup.btg(-1445295754)) && Directory.GetDirectories(aoj + StringLookup.btg(-1445295754)).Length == 0 && Directory.GetFiles(aoj + StringLookup.btg(-1445295754)).Length == 0)
 		{
-			MainForm.bxp(aoj + StringLookup.btg(-1445295754));
+			MainForm.DeleteDirectoryForce(aoj + StringLookup.btg(-1445295754));
 		}
 		avo.aei(avo.bvm() + 1);
 		entries.Clear();
@@ -903,13 +903,13 @@ public sealed partial class MainForm : Form
     /// </summary>
     public static void RemoveEntryFiles(string name)
     {
-        MainForm.bzk(MainForm.aoj + StringLookup.btg(-1445419323) + name);
-        MainForm.bzk(MainForm.aoj + StringLookup.btg(-1445419215) + name);
-        MainForm.bzk(MainForm.aoj + StringLookup.btg(-1445419229) + name);
-        MainForm.bzk(MainForm.aoj + StringLookup.btg(-1445419246) + name);
-        MainForm.bzk(MainForm.aoj + StringLookup.btg(-1445419263) + name);
-        MainForm.bzk(MainForm.aoj + StringLookup.btg(-1445419152) + name);
-        MainForm.bzk(MainForm.aoj + StringLookup.btg(-1445419161) + name);
+        MainForm.DeleteFileIfExists(MainForm.aoj + StringLookup.btg(-1445419323) + name);
+        MainForm.DeleteFileIfExists(MainForm.aoj + StringLookup.btg(-1445419215) + name);
+        MainForm.DeleteFileIfExists(MainForm.aoj + StringLookup.btg(-1445419229) + name);
+        MainForm.DeleteFileIfExists(MainForm.aoj + StringLookup.btg(-1445419246) + name);
+        MainForm.DeleteFileIfExists(MainForm.aoj + StringLookup.btg(-1445419263) + name);
+        MainForm.DeleteFileIfExists(MainForm.aoj + StringLookup.btg(-1445419152) + name);
+        MainForm.DeleteFileIfExists(MainForm.aoj + StringLookup.btg(-1445419161) + name);
         while (MainForm.aih.Contains(name))
         {
             MainForm.agv = true;

@@ -77,7 +77,7 @@ public sealed partial class MainForm : Form
 	static StringComparison SC { get { return ignoreCase; } }
 
 	// Lists and folders that one slice fills and another reads, joined by the file key each is
-	// loaded from or saved to (bjc/ProcessList), by the loader that fills them, or by case.
+	// loaded from or saved to (SaveList/ProcessList), by the loader that fills them, or by case.
 	internal static ref StringCollection aim => ref primaryEntries;
 	internal static ref StringCollection aiq => ref extraEntries;
 	internal static ref StringCollection ExtraEntries => ref extraEntries;
@@ -100,13 +100,8 @@ public sealed partial class MainForm : Form
 	internal static StringComparison PathComparison { get { return ignoreCase; } }
 	System.Drawing.Color mInvalidInputColor { get { return warningColor; } }
 
-	// DeleteFileIfExists (MainForm.CompressAndBurn) is bzk where the same folder keys are deleted under aoj.
-	internal static void bzk(string path) { DeleteFileIfExists(path); }
-
 	// The read-lines helper is ProcessList (MainForm.Options); the slices call it under these names.
 	internal static void biz(string filename, ref StringCollection list) { ProcessList(filename, ref list); }
-	// The list writer: bjc and SaveList write the same file key -1445416046 (MainForm.RunUpdate:483, MainForm.Tools:389).
-	internal static void bjc(string filename, ref StringCollection list) { SaveList(filename, ref list); }
 	static void ReadFileLines(string filename, ref StringCollection list, bool a, bool b) { ProcessList(filename, ref list, a, b); }
 	static void ReadLines(string filename, ref StringCollection list, bool a, bool b) { ProcessList(filename, ref list, a, b); }
 	static void LoadTextLines(string filename, ref StringCollection list, bool a, bool b) { ProcessList(filename, ref list, a, b); }
@@ -153,17 +148,12 @@ public sealed partial class MainForm : Form
 	// move would take the template away before the copy); the folder the run works on is the source.
 	internal static ref string nBase => ref sourcePath;
 
-	// After the run MainForm.RunUpdate packs the folders that ConfigureImageEntries (MainForm.CompressAndBurn) unpacked with
-	// RestoreFolder, with the same seven folder keys in the same order: CompressFolderToCab is its inverse.
-	void bjn(string folderName) { CompressFolderToCab(folderName); }
-
 	// MainForm.SourceLoad fills slots 0 to 17 of ase from the table; the one fixed-size string array MainForm.cs
 	// declares for such texts is fieldValues (19 slots), which no slice reads under its own name.
 	string[] ase => fieldValues;
 
-	// HasMatchingFile (MainForm.MenuHandlers) is called HasFile in MainForm.Catalog and bxn in the short-named slices.
+	// HasMatchingFile (MainForm.MenuHandlers) is called HasFile in MainForm.Catalog.
 	bool HasFile(string a) { return HasMatchingFile(a); }
-	internal static bool bxn(string a) { return HasMatchingFile(a); }
 
 	// The three callers of BuildFileList2 each follow it with a loop handing one path and a flag
 	// to an add step: OnAddFilesClick (MainForm.MenuHandlers) to AddFileToList, OnFileDrop (payloadList's
@@ -209,7 +199,7 @@ public sealed partial class MainForm : Form
 	// MainForm.Tools:686-691 put a line into a section of the file lists, with the section keys
 	// -1445417558 and -1445417535 that MainForm.RunUpdate:137-138 pass to biz (= AddSectionEntry) for aif
 	// and aie, and at the same point: right after a new file was put into the source
-	// (ApplyPendingFile, MainForm.Tools:681; bxy, MainForm.RunUpdate:135).
+	// (ApplyPendingFile, MainForm.Tools:681 and MainForm.RunUpdate:135).
 	static void MergeSection(string line, ref StringCollection list, string section) { AddSectionEntry(line, ref list, section); }
 
 	// DeleteMatchingFiles (MainForm.Startup:399) asks the packed partner (name less its last character,
@@ -224,7 +214,7 @@ public sealed partial class MainForm : Form
 	// more group ClearSystemLogs hands to RemoveEntryGroup beside those.
 	void ReportStatus(string section) { ConfigUtil.RemoveEntryGroup(section); }
 	// A string-table text before a step and string.Empty after it (MainForm.InstallPackage:692-697): the status
-	// line, as byx(amz[867]) ... byx(String.Empty) around RunTool (MainForm.UpdateQueue:119-121) and
+	// line, as SetStatusText(amz[867]) ... SetStatusText(String.Empty) around RunTool (MainForm.UpdateQueue:119-121) and
 	// SetStatusText(elems[867]) ... SetStatusText(string.Empty) (MainForm.CompressAndBurn:523, 590).
 	void SetCurrentSection(string text) { SetStatusText(text); }
 }

@@ -8,7 +8,7 @@ public sealed partial class MainForm
 	// does with SetEntryMode.
 	static void AddFileEntry(string entry, int mode) { SetEntryMode(entry, mode); }
 
-	// MainForm.InstallPackage:748 and :806 follow the `if (bxr(ref s)) bja(ref t)` pattern of MainForm.UpdateQueue.
+	// MainForm.InstallPackage:748 and :806 follow the `if (HasComponent(ref s)) bja(ref t)` pattern of MainForm.UpdateQueue.
 	static bool ShouldUpdateLabel(ref string text) { return HasComponent(ref text); }
 	void ApplyLanguageString(ref string text) { bja(ref text); }
 

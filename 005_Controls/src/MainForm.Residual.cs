@@ -51,19 +51,9 @@ public sealed partial class MainForm : Form
 	Regex chkInvalidName => pathPattern1;
 
 	// ConfigUtil.ApplyOptions:662 and ConfigUtil.Writer:788 end the same step with the same key (-1445268865) under
-	// bwc and AppendCommand. Both take a file name (a section taken from scriptLines, MainForm.Installation:408's
-	// prefixes from aiu); RemoveEntryFiles (MainForm.Installation), the one static string action that nothing
-	// calls under its own name, removes that name from the seven folders under aoj.
-	internal static void bwc(string name) { RemoveEntryFiles(name); }
+	// RemoveEntryFiles and AppendCommand. Both take a file name (a section taken from scriptLines, MainForm.Installation:408's
+	// prefixes from aiu); RemoveEntryFiles (MainForm.Installation) removes that name from the seven folders under aoj.
 	internal static void AppendCommand(string name) { RemoveEntryFiles(name); }
-
-	// After editing aoj + separator + name, MainForm.RunUpdate:885 hands the name to bxy; ApplyPendingFile
-	// (MainForm.Tools) takes the file from stagingFolder (= aoj) + separator + name back into the source.
-	static void bxy(string fileName) { ApplyPendingFile(fileName); }
-
-	// The run's last unconditional step (MainForm.RunUpdate:896) after every list was edited: ProcessConfigFiles
-	// (MainForm.ConfigFiles) writes back aig, ain, ail ... that LoadAllSettings read, and nothing calls it by name.
-	void bkj() { ProcessConfigFiles(); }
 
 	/// <summary>
 	/// The names of the files a cabinet holds (MainForm.UpdateQueue:375: ApplyUpdatePackage replaces those of
@@ -89,10 +79,6 @@ public sealed partial class MainForm : Form
 		}
 		return names;
 	}
-
-	// The four subtitle states of ayv's entries: MainForm.RunUpdate:317 skips amz[549] and writes bzl of the
-	// others, as StatusTextFor (MainForm.ListHandlers) turns those states, [549] aside, into status text.
-	string bzl(string state) { return StatusTextFor(state); }
 
 	// MainForm.UpdateQueue:525 hands the installer, the package and the folder it unpacked to bja; by shape
 	// (three strings, its result unused) the one such method nothing calls: RunToolWithTarget.
@@ -168,12 +154,12 @@ public sealed partial class MainForm : Form
 	{
 		foreach (string fileName in new string[] { StringLookup.btg(-1445320164), StringLookup.btg(-1445320178), StringLookup.btg(-1445320065) })
 		{
-			if (!bxn(fileName))
+			if (!HasMatchingFile(fileName))
 				continue;
 			StringCollection lines = new StringCollection();
 			biz(fileName, ref lines);
 			biz(line, ref lines, section);
-			bjc(fileName, ref lines);
+			SaveList(fileName, ref lines);
 		}
 	}
 }

@@ -71,27 +71,27 @@ public sealed partial class MainForm : Form
             {
                 bkc();
 
-                byx(string.Empty);
+                SetStatusText(string.Empty);
             }
 
             if (nLiteDropDrivers)
             {
-                // The file is saved before bka runs and read back after, so akz is rebuilt from
-                // the three sections as bka left them.
+                // The file is saved before ProcessUpdateQueue runs and read back after, so akz is rebuilt from
+                // the three sections as ProcessUpdateQueue left them.
                 if (ahg)
                 {
-                    bjc(StringLookup.btg(-1445439643), ref aig);
+                    SaveList(StringLookup.btg(-1445439643), ref aig);
                 }
-                bka();
+                ProcessUpdateQueue();
 
                 if (ahg)
                 {
                     biz(StringLookup.btg(-1445439643), ref aig);
                     // akz is cleared first so repeated runs do not accumulate duplicates.
                     akz.Clear();
-                    akz.AddRange(bzc(ref aig, StringLookup.btg(-1445439518), string.Empty));
-                    akz.AddRange(bzc(ref aig, StringLookup.btg(-1445418073), string.Empty));
-                    akz.AddRange(bzc(ref aig, StringLookup.btg(-1445418084), string.Empty));
+                    akz.AddRange(GetFilteredSectionLines(ref aig, StringLookup.btg(-1445439518), string.Empty));
+                    akz.AddRange(GetFilteredSectionLines(ref aig, StringLookup.btg(-1445418073), string.Empty));
+                    akz.AddRange(GetFilteredSectionLines(ref aig, StringLookup.btg(-1445418084), string.Empty));
                 }
             }
 
@@ -99,14 +99,14 @@ public sealed partial class MainForm : Form
             {
                 foreach (string infFile in Directory.GetFiles(anw + StringLookup.btg(-1445416396), StringLookup.btg(-1445403697)))
                 {
-                    bzk(infFile);
+                    DeleteFileIfExists(infFile);
                 }
-                if (bxn(StringLookup.btg(-1445416212)))
+                if (HasMatchingFile(StringLookup.btg(-1445416212)))
                 {
                     StringCollection destination = new StringCollection();
                     biz(StringLookup.btg(-1445416212), ref destination);
                     ConfigUtil.hp(ref destination, StringLookup.btg(-1445400649));
-                    bjc(StringLookup.btg(-1445416212), ref destination);
+                    SaveList(StringLookup.btg(-1445416212), ref destination);
                 }
             }
 
@@ -127,42 +127,42 @@ public sealed partial class MainForm : Form
             {
                 if (File.Exists(anw + StringLookup.btg(-1445407677)) == false)
                 {
-                    bxk(StringLookup.btg(-1445293066));
+                    CopyFileWithFallback(StringLookup.btg(-1445293066));
                     // The attribute is cleared first, because File.Move and later edits can fail
                     // on a read-only or hidden file.
                     File.SetAttributes(aoj + StringLookup.btg(-1445407555), FileAttributes.Normal);
                     File.Move(aoj + StringLookup.btg(-1445407555), aoj + StringLookup.btg(-1445407575));
-                    bxy(StringLookup.btg(-1445407612));
-                    bzk(aoj + StringLookup.btg(-1445407575));
+                    ApplyPendingFile(StringLookup.btg(-1445407612));
+                    DeleteFileIfExists(aoj + StringLookup.btg(-1445407575));
                     biz(StringLookup.btg(-1445407498), ref aif, StringLookup.btg(-1445417558));
                     biz(StringLookup.btg(-1445407517), ref aie, StringLookup.btg(-1445417535));
                     biz(StringLookup.btg(-1445407538), ref aie, StringLookup.btg(-1445418384));
                 }
                 else
                 {
-                    bxk(StringLookup.btg(-1445407612));
+                    CopyFileWithFallback(StringLookup.btg(-1445407612));
                     Version existingVersion = biz(aoj + StringLookup.btg(-1445407575));
-                    bzk(aoj + StringLookup.btg(-1445407575));
-                    bxk(StringLookup.btg(-1445293066));
+                    DeleteFileIfExists(aoj + StringLookup.btg(-1445407575));
+                    CopyFileWithFallback(StringLookup.btg(-1445293066));
                     Version newVersion = biz(aoj + StringLookup.btg(-1445407555));
                     // The existing copy is replaced only by a strictly newer version. For an equal
                     // or older version, only the extracted copy is deleted afterwards.
                     if (newVersion > existingVersion)
                     {
-                        bzk(anw + StringLookup.btg(-1445407451));
+                        DeleteFileIfExists(anw + StringLookup.btg(-1445407451));
                         File.SetAttributes(aoj + StringLookup.btg(-1445407555), FileAttributes.Normal);
                         File.Move(aoj + StringLookup.btg(-1445407555), aoj + StringLookup.btg(-1445407575));
-                        bxy(StringLookup.btg(-1445407612));
-                        bzk(aoj + StringLookup.btg(-1445407575));
+                        ApplyPendingFile(StringLookup.btg(-1445407612));
+                        DeleteFileIfExists(aoj + StringLookup.btg(-1445407575));
                     }
-                    bzk(aoj + StringLookup.btg(-1445407555));
+                    DeleteFileIfExists(aoj + StringLookup.btg(-1445407555));
                 }
                 if (File.Exists(anw + StringLookup.btg(-1445407465)) == false)
                 {
-                    bxk(StringLookup.btg(-1445443417));
+                    CopyFileWithFallback(StringLookup.btg(-1445443417));
                     File.Move(aoj + StringLookup.btg(-1445407487), aoj + StringLookup.btg(-1445407363));
-                    bxy(StringLookup.btg(-1445407384));
-                    bzk(aoj + StringLookup.btg(-1445407363));
+                    ApplyPendingFile(StringLookup.btg(-1445407384));
+                    DeleteFileIfExists(aoj + StringLookup.btg(-1445407363));
                     biz(StringLookup.btg(-1445407398), ref aif, StringLookup.btg(-1445417558));
                     biz(StringLookup.btg(-1445407305), ref aie, StringLookup.btg(-1445417535));
                     biz(StringLookup.btg(-1445407342), ref aie, StringLookup.btg(-1445418384));
@@ -175,11 +175,11 @@ public sealed partial class MainForm : Form
                     // Otherwise the present copy is left as is.
                     if (!entries.Contains(aou))
                     {
-                        bzk(anw + StringLookup.btg(-1445407351));
-                        bxk(StringLookup.btg(-1445443417));
+                        DeleteFileIfExists(anw + StringLookup.btg(-1445407351));
+                        CopyFileWithFallback(StringLookup.btg(-1445443417));
                         File.Move(aoj + StringLookup.btg(-1445407487), aoj + StringLookup.btg(-1445407363));
-                        bxy(StringLookup.btg(-1445407384));
-                        bzk(aoj + StringLookup.btg(-1445407363));
+                        ApplyPendingFile(StringLookup.btg(-1445407384));
+                        DeleteFileIfExists(aoj + StringLookup.btg(-1445407363));
                     }
                 }
             }
@@ -211,33 +211,33 @@ public sealed partial class MainForm : Form
                 ahk = true;
                 RunInstallation();
             }
-            // In one branch the helper files are processed with bjl, in the other with bjn. The
+            // In one branch the helper files are processed with PrepareFolderFiles, in the other with CompressFolderToCab. The
             // same fixed names and every name in aiy are included either way.
             if (biz(optionsBag, amz[1486]) && ayo.Checked)
             {
                 foreach (string fileName in aiy)
                 {
-                    bjl(fileName);
+                    PrepareFolderFiles(fileName);
                 }
 
-                bjl(StringLookup.btg(-1445413759));
-                bjl(StringLookup.btg(-1445413749));
-                bjl(StringLookup.btg(-1445413635));
-                bjl(StringLookup.btg(-1445413657));
-                bjl(StringLookup.btg(-1445257653));
+                PrepareFolderFiles(StringLookup.btg(-1445413759));
+                PrepareFolderFiles(StringLookup.btg(-1445413749));
+                PrepareFolderFiles(StringLookup.btg(-1445413635));
+                PrepareFolderFiles(StringLookup.btg(-1445413657));
+                PrepareFolderFiles(StringLookup.btg(-1445257653));
             }
             else
             {
-                bjn(StringLookup.btg(-1445401371));
-                bjn(StringLookup.btg(-1445407237));
-                bjn(StringLookup.btg(-1445413759));
-                bjn(StringLookup.btg(-1445413749));
-                bjn(StringLookup.btg(-1445413635));
-                bjn(StringLookup.btg(-1445413657));
-                bjn(StringLookup.btg(-1445257653));
+                CompressFolderToCab(StringLookup.btg(-1445401371));
+                CompressFolderToCab(StringLookup.btg(-1445407237));
+                CompressFolderToCab(StringLookup.btg(-1445413759));
+                CompressFolderToCab(StringLookup.btg(-1445413749));
+                CompressFolderToCab(StringLookup.btg(-1445413635));
+                CompressFolderToCab(StringLookup.btg(-1445413657));
+                CompressFolderToCab(StringLookup.btg(-1445257653));
                 foreach (string fileName in aiy)
                 {
-                    bjn(fileName);
+                    CompressFolderToCab(fileName);
                 }
             }
             if (atw.Items.Count > 0 && auj.Checked)
@@ -247,23 +247,23 @@ public sealed partial class MainForm : Form
             if (ahm)
             {
                 ConfigUtil.iq(StringLookup.btg(-1445407254));
-                bze(StringLookup.btg(-1445408201), true);
-                bxh(StringLookup.btg(-1445408241), 1);
+                AppendSetting(StringLookup.btg(-1445408201), true);
+                SetEntryMode(StringLookup.btg(-1445408241), 1);
             }
             if (ajo.Count > 0)
             {
-                bxh(aqu + StringLookup.btg(-1445408161), 5);
+                SetEntryMode(aqu + StringLookup.btg(-1445408161), 5);
             }
             if (ahk)
             {
-                bxh(aqu + StringLookup.btg(-1445408127), 5);
-                bxh(aqu + StringLookup.btg(-1445408063), 5);
-                bxh(aqu + StringLookup.btg(-1445407974), 5);
+                SetEntryMode(aqu + StringLookup.btg(-1445408127), 5);
+                SetEntryMode(aqu + StringLookup.btg(-1445408063), 5);
+                SetEntryMode(aqu + StringLookup.btg(-1445407974), 5);
             }
             if (aue.Checked && auj.Checked && Directory.Exists(anw + StringLookup.btg(-1445407907)))
             {
                 ConfigUtil.iq(StringLookup.btg(-1445407935));
-                bxh(StringLookup.btg(-1445407814), 1);
+                SetEntryMode(StringLookup.btg(-1445407814), 1);
             }
             if (auk.Checked)
             {
@@ -279,7 +279,7 @@ public sealed partial class MainForm : Form
                                 // Checked. A parent with children never adds an entry of its own.
                                 if (azd.bzp(childNode) == NodeKind.NodeCheckState.Selected)
                                 {
-                                    bxh(childNode.brf(), childNode.bqy());
+                                    SetEntryMode(childNode.brf(), childNode.bqy());
                                 }
                             }
                         }
@@ -288,11 +288,11 @@ public sealed partial class MainForm : Form
                             // This node kind gets a composed entry instead of its own brf() value.
                             if (node.bqz().Equals(amz[1730]))
                             {
-                                bxh(StringLookup.btg(-1445407804) + amz[50] + StringLookup.btg(-1445408646), node.bqy());
+                                SetEntryMode(StringLookup.btg(-1445407804) + amz[50] + StringLookup.btg(-1445408646), node.bqy());
                             }
                             else
                             {
-                                bxh(node.brf(), node.bqy());
+                                SetEntryMode(node.brf(), node.bqy());
                             }
                         }
                     }
@@ -303,7 +303,7 @@ public sealed partial class MainForm : Form
                 string[] array = new string[] { StringLookup.btg(-1445320164), StringLookup.btg(-1445320178), StringLookup.btg(-1445320065) };
                 foreach (string fileName in array)
                 {
-                    if (bxn(fileName))
+                    if (HasMatchingFile(fileName))
                     {
                         StringCollection destination3 = new StringCollection();
                         biz(fileName, ref destination3);
@@ -314,25 +314,25 @@ public sealed partial class MainForm : Form
                             // an added entry and a line in the file.
                             if (value.zw().Equals(amz[549]) == false)
                             {
-                                bxh(StringLookup.btg(-1445408664) + value.zu() + StringLookup.btg(-1445408677) + bzl(value.zw()), 1);
-                                biz(value.zu() + comma + bzl(value.zw()) + StringLookup.btg(-1445281771), ref destination3, StringLookup.btg(-1445398060));
+                                SetEntryMode(StringLookup.btg(-1445408664) + value.zu() + StringLookup.btg(-1445408677) + StatusTextFor(value.zw()), 1);
+                                biz(value.zu() + comma + StatusTextFor(value.zw()) + StringLookup.btg(-1445281771), ref destination3, StringLookup.btg(-1445398060));
                             }
                         }
-                        bjc(fileName, ref destination3);
+                        SaveList(fileName, ref destination3);
                     }
                 }
             }
             if (File.Exists(anw + StringLookup.btg(-1445408577)))
             {
-                bxh(aqu + StringLookup.btg(-1445408599), 5);
+                SetEntryMode(aqu + StringLookup.btg(-1445408599), 5);
             }
             if (File.Exists(anw + StringLookup.btg(-1445408549)))
             {
-                bxh(aqu + StringLookup.btg(-1445408459), 5);
+                SetEntryMode(aqu + StringLookup.btg(-1445408459), 5);
             }
             if (ajp.Count > 0 || ajs.Count > 0)
             {
-                bxh(StringLookup.btg(-1445408409), 5);
+                SetEntryMode(StringLookup.btg(-1445408409), 5);
             }
             if (ajo.Count > 0 || ajq.Count > 0 || ajp.Count > 0 || ajr.Count > 0 || ajs.Count > 0 || (ahc && nLiteDropDrivers))
             {
@@ -444,7 +444,7 @@ public sealed partial class MainForm : Form
                         }
                     }
                 }
-                bxy(StringLookup.btg(-1445418945));
+                ApplyPendingFile(StringLookup.btg(-1445418945));
                 biz(StringLookup.btg(-1445404715), ref aif, StringLookup.btg(-1445417558));
                 biz(StringLookup.btg(-1445404736), ref aie, StringLookup.btg(-1445417535));
                 biz(StringLookup.btg(-1445405663), ref aie, StringLookup.btg(-1445418384));
@@ -453,7 +453,7 @@ public sealed partial class MainForm : Form
                     biz(StringLookup.btg(-1445405666), ref aif, StringLookup.btg(-1445417558));
                     biz(StringLookup.btg(-1445405685), ref aie, StringLookup.btg(-1445417535));
                     biz(StringLookup.btg(-1445405611), ref aie, StringLookup.btg(-1445418384));
-                    bzk(anw + StringLookup.btg(-1445405620));
+                    DeleteFileIfExists(anw + StringLookup.btg(-1445405620));
                     // The loop repeats until the source file exists, which is then copied, or the
                     // user picks Cancel. Cancel ends the whole process with exit code 1.
                     DialogResult result = DialogResult.Retry;
@@ -480,7 +480,7 @@ public sealed partial class MainForm : Form
                 biz(StringLookup.btg(-1445416046), ref destination4);
                 bja(ref destination4);
                 biz(StringLookup.btg(-1445405394), ref destination4, StringLookup.btg(-1445434779));
-                bjc(StringLookup.btg(-1445416046), ref destination4);
+                SaveList(StringLookup.btg(-1445416046), ref destination4);
             }
             if (avf.InvokeRequired)
             {
@@ -588,37 +588,37 @@ public sealed partial class MainForm : Form
                     {
                         if (ahg)
                         {
-                            if (line.StartsWith(StringLookup.btg(-1445407050)) && !bvy(ref amz[307]) && aid.Contains(StringLookup.btg(-1445407050)))
+                            if (line.StartsWith(StringLookup.btg(-1445407050)) && !IsOptionSet(ref amz[307]) && aid.Contains(StringLookup.btg(-1445407050)))
                             {
                                 aie.Add(StringLookup.btg(-1445405212));
                                 continue;
                             }
-                            if (line.StartsWith(StringLookup.btg(-1445410613)) && bvy(ref amz[307]) && !bvy(ref amz[1437]))
+                            if (line.StartsWith(StringLookup.btg(-1445410613)) && IsOptionSet(ref amz[307]) && !IsOptionSet(ref amz[1437]))
                             {
                                 aie.Add(StringLookup.btg(-1445405241));
                                 continue;
                             }
-                            if (line.StartsWith(StringLookup.btg(-1445265945)) && bxr(ref amz[259]))
+                            if (line.StartsWith(StringLookup.btg(-1445265945)) && HasComponent(ref amz[259]))
                             {
                                 aie.Add(StringLookup.btg(-1445406163));
                                 continue;
                             }
-                            if (line.StartsWith(StringLookup.btg(-1445265967)) && bxr(ref amz[259]))
+                            if (line.StartsWith(StringLookup.btg(-1445265967)) && HasComponent(ref amz[259]))
                             {
                                 aie.Add(StringLookup.btg(-1445406200));
                                 continue;
                             }
-                            if (line.StartsWith(StringLookup.btg(-1445406101)) && bxr(ref amz[259]))
+                            if (line.StartsWith(StringLookup.btg(-1445406101)) && HasComponent(ref amz[259]))
                             {
                                 aie.Add(StringLookup.btg(-1445406138));
                                 continue;
                             }
-                            if (line.StartsWith(StringLookup.btg(-1445406057)) && bxr(ref amz[259]))
+                            if (line.StartsWith(StringLookup.btg(-1445406057)) && HasComponent(ref amz[259]))
                             {
                                 aie.Add(StringLookup.btg(-1445406077));
                                 continue;
                             }
-                            if (line.StartsWith(StringLookup.btg(-1445287793)) && bvy(ref amz[207]) && bxr(ref amz[291]))
+                            if (line.StartsWith(StringLookup.btg(-1445287793)) && IsOptionSet(ref amz[207]) && HasComponent(ref amz[291]))
                             {
                                 aie.Add(StringLookup.btg(-1445405987));
                                 continue;
@@ -626,11 +626,11 @@ public sealed partial class MainForm : Form
                             if (line.StartsWith(StringLookup.btg(-1445405893)))
                             {
                                 aie.Add(amk[index]);
-                                if (bvy(ref amz[307]) && !bvy(ref amz[1437]) && targetBuild >= apc)
+                                if (IsOptionSet(ref amz[307]) && !IsOptionSet(ref amz[1437]) && targetBuild >= apc)
                                 {
                                     aie.Add(StringLookup.btg(-1445405924));
                                 }
-                                if (bxr(ref amz[291]) && bvy(ref amz[207]))
+                                if (HasComponent(ref amz[291]) && IsOptionSet(ref amz[207]))
                                 {
                                     aie.Add(StringLookup.btg(-1445405829));
                                 }
@@ -641,13 +641,13 @@ public sealed partial class MainForm : Form
                                 aie.Add(StringLookup.btg(-1445405879));
                                 continue;
                             }
-                            if (line.StartsWith(StringLookup.btg(-1445445426), aic) && bxr(ref amz[327]))
+                            if (line.StartsWith(StringLookup.btg(-1445445426), aic) && HasComponent(ref amz[327]))
                             {
                                 aii.Add(StringLookup.btg(-1445445426));
                                 aie.Add(StringLookup.btg(-1445405804));
                                 continue;
                             }
-                            if (line.StartsWith(StringLookup.btg(-1445405705)) && bxr(ref amz[327]))
+                            if (line.StartsWith(StringLookup.btg(-1445405705)) && HasComponent(ref amz[327]))
                             {
                                 aie.Add(StringLookup.btg(-1445405725));
                                 continue;
@@ -708,18 +708,18 @@ public sealed partial class MainForm : Form
                     }
                 }
                 StringCollection destination5 = new StringCollection();
-                if (bxn(StringLookup.btg(-1445406405)))
+                if (HasMatchingFile(StringLookup.btg(-1445406405)))
                 {
                     biz(StringLookup.btg(-1445406421), ref destination5);
-                    foreach (string entry in byc(ref destination5, StringLookup.btg(-1445406437)))
+                    foreach (string entry in GetSectionLines(ref destination5, StringLookup.btg(-1445406437)))
                     {
                         AddUniqueEntry(entry);
                     }
                 }
-                if (bvy(ref amz[267]) && bxn(StringLookup.btg(-1445406341)))
+                if (IsOptionSet(ref amz[267]) && HasMatchingFile(StringLookup.btg(-1445406341)))
                 {
                     biz(StringLookup.btg(-1445406378), ref destination5);
-                    foreach (string entry in byc(ref destination5, StringLookup.btg(-1445406399)))
+                    foreach (string entry in GetSectionLines(ref destination5, StringLookup.btg(-1445406399)))
                     {
                         // Only the part before comma is kept, trimmed. Entries without comma are used
                         // whole.
@@ -733,20 +733,20 @@ public sealed partial class MainForm : Form
                         }
                     }
                 }
-                if (bvy(ref amz[299]) && bxn(StringLookup.btg(-1445277681)))
+                if (IsOptionSet(ref amz[299]) && HasMatchingFile(StringLookup.btg(-1445277681)))
                 {
                     biz(StringLookup.btg(-1445406276), ref destination5);
-                    foreach (string entry in byc(ref destination5, StringLookup.btg(-1445406292)))
+                    foreach (string entry in GetSectionLines(ref destination5, StringLookup.btg(-1445406292)))
                     {
                         AddUniqueEntry(entry);
                     }
                 }
-                if (bvy(ref amz[1437]))
+                if (IsOptionSet(ref amz[1437]))
                 {
-                    if (bxn(StringLookup.btg(-1445406317)))
+                    if (HasMatchingFile(StringLookup.btg(-1445406317)))
                     {
                         biz(StringLookup.btg(-1445406324), ref destination5);
-                        foreach (string entry in byc(ref destination5, StringLookup.btg(-1445406211)))
+                        foreach (string entry in GetSectionLines(ref destination5, StringLookup.btg(-1445406211)))
                         {
                             if (entry.IndexOf(comma) > -1)
                             {
@@ -758,10 +758,10 @@ public sealed partial class MainForm : Form
                             }
                         }
                     }
-                    if (bxn(StringLookup.btg(-1445406230)))
+                    if (HasMatchingFile(StringLookup.btg(-1445406230)))
                     {
                         biz(StringLookup.btg(-1445406267), ref destination5);
-                        foreach (string entry in byc(ref destination5, StringLookup.btg(-1445406211)))
+                        foreach (string entry in GetSectionLines(ref destination5, StringLookup.btg(-1445406211)))
                         {
                             if (entry.IndexOf(comma) > -1)
                             {
@@ -773,10 +773,10 @@ public sealed partial class MainForm : Form
                             }
                         }
                     }
-                    if (bxn(StringLookup.btg(-1445386704)))
+                    if (HasMatchingFile(StringLookup.btg(-1445386704)))
                     {
                         biz(StringLookup.btg(-1445386717), ref destination5);
-                        foreach (string entry in byc(ref destination5, StringLookup.btg(-1445406211)))
+                        foreach (string entry in GetSectionLines(ref destination5, StringLookup.btg(-1445406211)))
                         {
                             if (entry.IndexOf(comma) > -1)
                             {
@@ -791,7 +791,7 @@ public sealed partial class MainForm : Form
                 }
                 // Snapshot of the section after the rewrite. Every key collected in akx that no
                 // existing entry starts with (compared with aic) is appended once.
-                string[] existingEntries = byc(ref aie, StringLookup.btg(-1445418384));
+                string[] existingEntries = GetSectionLines(ref aie, StringLookup.btg(-1445418384));
                 foreach (string requiredEntry in akx)
                 {
                     bool found = false;
@@ -813,7 +813,7 @@ public sealed partial class MainForm : Form
                 biz(ref aie, StringLookup.btg(-1445418477), true);
                 biz(ref aie, StringLookup.btg(-1445418440), true);
                 biz(ref aie, StringLookup.btg(-1445418384), true);
-                bjc(StringLookup.btg(-1445417570), ref aie);
+                SaveList(StringLookup.btg(-1445417570), ref aie);
                 avo.aei(avo.bvm() + 1);
 
                 amk = new string[aif.Count];
@@ -833,7 +833,7 @@ public sealed partial class MainForm : Form
                     }
                 }
                 biz(ref aif, StringLookup.btg(-1445417558), true);
-                bjc(StringLookup.btg(-1445417543), ref aif);
+                SaveList(StringLookup.btg(-1445417543), ref aif);
                 avo.aei(avo.bvm() + 1);
             }
 
@@ -849,12 +849,12 @@ public sealed partial class MainForm : Form
                     biz(apa, ref aip, StringLookup.btg(-1445238585));
                 }
             }
-            if (bxn(StringLookup.btg(-1445420710)))
+            if (HasMatchingFile(StringLookup.btg(-1445420710)))
             {
-                bjc(StringLookup.btg(-1445420710), ref ail);
+                SaveList(StringLookup.btg(-1445420710), ref ail);
             }
-            bjc(StringLookup.btg(-1445418400), ref aip);
-            bjc(StringLookup.btg(-1445418588), ref aik);
+            SaveList(StringLookup.btg(-1445418400), ref aip);
+            SaveList(StringLookup.btg(-1445418588), ref aik);
             if (agz == false && ahk)
             {
                 if (aii.Count > 0 || aiu.Count > 0)
@@ -865,7 +865,7 @@ public sealed partial class MainForm : Form
                     string targetPath = string.Concat(aoj, System.IO.Path.DirectorySeparatorChar, aos);
                     if (!File.Exists(targetPath))
                     {
-                        bxk(aos);
+                        CopyFileWithFallback(aos);
                     }
                     FileInfo fileInfo = new FileInfo(targetPath);
                     // Attributes are reset before byd writes, so a read-only extracted file does
@@ -879,10 +879,10 @@ public sealed partial class MainForm : Form
                     {
                         byd(ref aiu, targetPath);
                     }
-                    // The list is updated before bxy processes the file, and both run after every
+                    // The list is updated before ApplyPendingFile processes the file, and both run after every
                     // write to it.
                     FileList.uy(aos);
-                    bxy(aos);
+                    ApplyPendingFile(aos);
                 }
             }
             avo.aei(avo.bvm() + 1);
@@ -893,12 +893,12 @@ public sealed partial class MainForm : Form
             }
             avo.aei(avo.bvm() + 1);
 
-            bkj();
+            ProcessConfigFiles();
             avo.aei(avo.bvm() + 1);
 
             // This removes the marker written at the start. Everything after this line is
             // interface and summary work.
-            bzk(anw + StringLookup.btg(-1445407719));
+            DeleteFileIfExists(anw + StringLookup.btg(-1445407719));
 
             biz(false);
             avo.aei(avo.bvm() + 1);
@@ -942,14 +942,14 @@ public sealed partial class MainForm : Form
                 summary += amz[473];
             }
             summary += dot;
-            byx(summary);
+            SetStatusText(summary);
 
 
             // Invoke is called directly here, so the control's handle must already exist.
             avo.Invoke(new SetEnabledDelegate(biz), new object[] { avo, false });
             aur.z = true;
             aur.y = false;
-            aur.Invoke(new RefreshDelegate(bjj));
+            aur.Invoke(new RefreshDelegate(RefreshWizardBar));
             if (avf.InvokeRequired)
             {
                 avf.Invoke(new SetFontDelegate(biz), new object[] { avf, ams });

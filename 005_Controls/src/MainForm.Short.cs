@@ -58,11 +58,6 @@ public sealed partial class MainForm : Form
 	// MainForm.Wizard's process is the burn page's tool process (MainForm.CompressAndBurn).
 	Process p => toolProcess;
 
-	// After the run MainForm.RunUpdate either packs the helper folders (bjn = CompressFolderToCab) or, in the
-	// other branch, hands the same folder names to bjl: PrepareFolderFiles, declared beside
-	// CompressFolderToCab with the same folder path and called by no other slice.
-	void bjl(string folderName) { PrepareFolderFiles(folderName); }
-
 	// The component tree's nodes by their text (the string-table slot AddComponent was given).
 	static Hashtable componentNodes = new Hashtable();
 
@@ -76,7 +71,6 @@ public sealed partial class MainForm : Form
 		Gui.TriStateTreeView tree = node == null ? null : node.TreeView as Gui.TriStateTreeView;
 		return tree != null && tree.GetCheckState(node) == NodeKind.NodeCheckState.Checked;
 	}
-	internal static bool bvy(ref string text) { return IsOptionSet(ref text); }
 	internal static bool IsOptionEnabled(ref string text) { return IsOptionSet(ref text); }
 	internal static bool IsChecked(ref string text) { return IsOptionSet(ref text); }
 	internal static bool IsIncluded(ref string text) { return IsOptionSet(ref text); }
@@ -86,7 +80,6 @@ public sealed partial class MainForm : Form
 	/// tree only where the source holds it.
 	/// </summary>
 	internal static bool HasComponent(ref string text) { return componentNodes.ContainsKey(text); }
-	internal static bool bxr(ref string text) { return HasComponent(ref text); }
 
 	// The mode each entry was last given.
 	static Hashtable entryModes = new Hashtable();
@@ -103,20 +96,10 @@ public sealed partial class MainForm : Form
 			aip.Add(entry);
 		entryModes[entry] = mode;
 	}
-	internal static void bxh(string entry, int mode) { SetEntryMode(entry, mode); }
-
-	// The section readers of MainForm.UpdateQueue: byc(ref list, section) is called as GetSectionLines is,
-	// bzc(ref aig, -1445439518, "") as MainForm.InstallPackage:655 calls GetFilteredSectionLines with that key.
-	static string[] byc(ref System.Collections.Specialized.StringCollection lines, string section) { return GetSectionLines(ref lines, section); }
-	static string[] bzc(ref System.Collections.Specialized.StringCollection lines, string section, string filter) { return GetFilteredSectionLines(ref lines, section, filter); }
-
-	// bxk(name) leaves the file at aoj + separator + name (MainForm.RunUpdate:864 "the path the file is
-	// extracted to when missing"): CopyFileWithFallback (MainForm.ConfigFiles) builds that same target.
-	static void bxk(string fileName) { CopyFileWithFallback(fileName); }
 
 	/// <summary>
-	/// The status line of the process page (lMessage), set from any thread. SetStatusText and byx
-	/// show the same slot amz[867]/elems[867] around the same tool run (MainForm.UpdateQueue:119, MainForm.CompressAndBurn:523).
+	/// The status line of the process page (lMessage), set from any thread: slot amz[867]/elems[867]
+	/// around the same tool run (MainForm.UpdateQueue:119, MainForm.CompressAndBurn:523).
 	/// </summary>
 	void SetStatusText(string text)
 	{
@@ -125,7 +108,6 @@ public sealed partial class MainForm : Form
 		else
 			lMessage.Text = text;
 	}
-	void byx(string text) { SetStatusText(text); }
 
 	// MainForm.Wizard and MainForm.Options ask the same two questions of a component slot: ticked
 	// (IsFeatureEnabled, CheckOption) and offered (IsFeatureAvailable, HasOption); MainForm.Wizard:591
@@ -135,17 +117,16 @@ public sealed partial class MainForm : Form
 	static bool IsFeatureAvailable(ref string text) { return HasComponent(ref text); }
 	static bool HasOption(ref string text) { return HasComponent(ref text); }
 	/// <summary>
-	/// Adds a line to ajq, the list MainForm.RunUpdate writes under its own header. bze in the short-named
-	/// slices (MainForm.Installation:791 passes the same closing key -1445235417 and true as ConfigUtil.Writer's
-	/// AppendQuoted). With once set the line is added only when ajq lacks it; callers that pass
-	/// false remove the older line themselves first (MainForm.AnswerFile:830, 884).
+	/// Adds a line to ajq, the list MainForm.RunUpdate writes under its own header (MainForm.Installation:791
+	/// passes the same closing key -1445235417 and true as ConfigUtil.Writer's AppendQuoted). With once
+	/// set the line is added only when ajq lacks it; callers that pass false remove the older line
+	/// themselves first (MainForm.AnswerFile:830, 884).
 	/// </summary>
 	internal static void AppendSetting(string line, bool once)
 	{
 		if (!once || !ajq.Contains(line))
 			ajq.Add(line);
 	}
-	static void bze(string line, bool once) { AppendSetting(line, once); }
 
 	// The short-named slices' own data members that no other name provides, with the type their
 	// use implies: set in these slices (aqw, anj, ank, aqt, aqc, aha, ahk, ahx, ahy, agi, agj, agr,
@@ -184,9 +165,6 @@ public sealed partial class MainForm : Form
 	internal static char ExtensionSeparator => dot;
 	// MainForm.Tools:743 joins a label text and a name with MulticharChar as MainForm.RunUpdate:908 does with space.
 	static char MulticharChar => space;
-	// The end of the run: MainForm.RunUpdate:952 refreshes aur (= wizard) through Invoke as MainForm.Wizard:138
-	// refreshes ui (= wizard) with RefreshWizardBar.
-	void bjj() { RefreshWizardBar(); }
 	// MainForm.RunUpdate:972's Invoke target; its own-thread branch calls aur.c(value), the wizard's GoToPage.
 	void bja(int page) { wizard.GoToPage(page); }
 	// CopyFileWithFallback (MainForm.ConfigFiles) hands a packed file and aoj to bja where it needs the file
@@ -197,12 +175,4 @@ public sealed partial class MainForm : Form
 	// biz(ref list) is RemoveBlankLines (MainForm.ConfigFiles:913); bja(ref list), the next short name, is the
 	// next method declared there, RemoveDuplicateSections (MainForm.ConfigFiles:935).
 	static void bja(ref System.Collections.Specialized.StringCollection lines) { RemoveDuplicateSections(ref lines); }
-	// MainForm.RunUpdate runs bka only when the drivers task is ticked and afk holds entries, saving aig's
-	// file before and reading it back after: ProcessUpdateQueue (MainForm.UpdateQueue) runs its tools over
-	// afk's entries and is called by no slice under its own name.
-	void bka() { ProcessUpdateQueue(); }
-	// MainForm.Installation:876-889 removes a folder "even if it still holds files" (DeleteDirectoryForce, MainForm.ConfigFiles).
-	static void bxp(string path) { DeleteDirectoryForce(path); }
-	// The encoding a text file is read with (MainForm.UpdateQueue:546, MainForm.SourceLoad:40).
-	System.Text.Encoding bwd(string path) { return DetectEncoding(path); }
 }

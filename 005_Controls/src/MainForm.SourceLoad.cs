@@ -35,9 +35,9 @@ public sealed partial class MainForm : Form
 				// anc starts from amz[1387], so a file that has no pattern3 line still leaves anc
 				// set.
 				this.anc = this.amz[1387];
-				// The reader is built with the encoding chosen by bwd for this file. The finally
+				// The reader is built with the encoding chosen by DetectEncoding for this file. The finally
 				// below disposes it, which also closes the file, even when reading throws.
-				TextReader textReader = new StreamReader(new FileStream(text, FileMode.Open, FileAccess.Read), this.bwd(text));
+				TextReader textReader = new StreamReader(new FileStream(text, FileMode.Open, FileAccess.Read), DetectEncoding(text));
 				try
 				{
 					while ((text = textReader.ReadLine()) != null)

@@ -41,18 +41,18 @@ public sealed partial class MainForm : Form
 		}
 		else
 		{
-			byx(StringLookup.btg(-1445403259));
+			SetStatusText(StringLookup.btg(-1445403259));
 			avo.Invoke(new SetTextDelegate(biz), avo, StringLookup.btg(-1445403164));
 
-			if (bxr(ref amz[319]))
+			if (HasComponent(ref amz[319]))
 				this.bja(ref amz[319]);
-			if (bxr(ref amz[321]))
+			if (HasComponent(ref amz[321]))
 				this.bja(ref amz[321]);
 
-			// The same two names and lists go through bjc before the tool starts and through
+			// The same two names and lists go through SaveList before the tool starts and through
 			// ProcessList after it exits. Keep them on both sides of the process.
-			bjc(StringLookup.btg(-1445417543), ref aif);
-			bjc(StringLookup.btg(-1445417570), ref aie);
+			SaveList(StringLookup.btg(-1445417543), ref aif);
+			SaveList(StringLookup.btg(-1445417570), ref aie);
 
 			helperProcess.StartInfo.WorkingDirectory = aoj;
 			helperProcess.StartInfo.UseShellExecute = false;
@@ -68,7 +68,7 @@ public sealed partial class MainForm : Form
 			ProcessList(StringLookup.btg(-1445417570), ref aie);
 		}
 		// This runs on both branches, so the status text is always cleared.
-		byx(String.Empty);
+		SetStatusText(String.Empty);
 	}
 
 	private void CopyFileToFolder(FileInfo fileInfo, string dir)
@@ -116,9 +116,9 @@ public sealed partial class MainForm : Form
 		}
 		else if (HasInstallerExtension(dest))
 		{
-			byx(amz[867]);
+			SetStatusText(amz[867]);
 			RunTool(dest, dir);
-			byx(String.Empty);
+			SetStatusText(String.Empty);
 		}
 		else
 		{
@@ -138,13 +138,13 @@ public sealed partial class MainForm : Form
 			}
 			if (File.Exists(dir + StringLookup.btg(-1445403773)) || File.Exists(dir + StringLookup.btg(-1445403652)) || File.Exists(dir + StringLookup.btg(-1445403665)))
 			{
-				if (bxr(ref amz[319]))
+				if (HasComponent(ref amz[319]))
 					this.bja(ref amz[319]);
-				if (bxr(ref amz[321]))
+				if (HasComponent(ref amz[321]))
 					this.bja(ref amz[321]);
-				if (bxr(ref amz[949]))
+				if (HasComponent(ref amz[949]))
 					this.bja(ref amz[949]);
-				if (bxr(ref amz[185]))
+				if (HasComponent(ref amz[185]))
 					this.bja(ref amz[185]);
 			}
 
@@ -185,7 +185,7 @@ public sealed partial class MainForm : Form
 						break;
 					}
 				}
-				bjc(StringLookup.btg(-1445416212), ref lines);
+				SaveList(StringLookup.btg(-1445416212), ref lines);
 				DeleteFileIfExists(dir + StringLookup.btg(-1445404621));
 			}
 
@@ -539,11 +539,11 @@ public sealed partial class MainForm : Form
 			if (File.Exists(listFile))
 			{
 				// listFile is moved aside, read back and rewritten under its own name with the
-				// encoding from bwd, then moved to aoj for ApplyPendingFile. Each line is trimmed.
+				// encoding from DetectEncoding, then moved to aoj for ApplyPendingFile. Each line is trimmed.
 				// A line holding the first string but not the second is lowercased in full before
 				// the replace.
 				DeleteFileIfExists(aoj + StringLookup.btg(-1445404626));
-				Encoding vfdv = bwd(listFile);
+				Encoding vfdv = DetectEncoding(listFile);
 				File.Move(listFile, aoj + StringLookup.btg(-1445404626));
 				using (TextReader sld = new StreamReader(new FileStream(aoj + StringLookup.btg(-1445404626), FileMode.Open, FileAccess.Read), vfdv))
 				{
@@ -747,7 +747,7 @@ public sealed partial class MainForm : Form
 			}
 		}
 		biz(ref lines, StringLookup.btg(-1445400649), true);
-		bjc(fileName, ref lines);
+		SaveList(fileName, ref lines);
 	}
 
 	public static string[] GetSectionLines(ref StringCollection lines, string section)
