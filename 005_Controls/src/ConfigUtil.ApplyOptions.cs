@@ -55,8 +55,8 @@ public sealed partial class ConfigUtil
         ho(ref MainForm.aip, StringLookup.btg(-1445293789), false);
         ho(ref MainForm.aik, StringLookup.btg(-1445293794));
         ho(ref MainForm.aik, StringLookup.btg(-1445293936));
-        ho(ref MainForm.aio, StringLookup.btg(-1445293794), false);
-        ho(ref MainForm.aio, StringLookup.btg(-1445293815), true);
+        ho(ref MainForm.optionEntries, StringLookup.btg(-1445293794), false);
+        ho(ref MainForm.optionEntries, StringLookup.btg(-1445293815), true);
         ho(StringLookup.btg(-1445293727));
         ho(StringLookup.btg(-1445293742));
         ho(StringLookup.btg(-1445293747));
@@ -161,7 +161,7 @@ public sealed partial class ConfigUtil
 
     public static void ApplyUpdateOptions()
     {
-        // Only the SetEntryMode call depends on the amz[511] check. The removals below run either way.
+        // Only the SetEntryMode call depends on the textTable[511] check. The removals below run either way.
         if (MainForm.IsOptionSet(ref MainForm.LangStrings[511]))
         {
             MainForm.SetEntryMode(StringLookup.btg(-1445291910), 1);
@@ -182,7 +182,7 @@ public sealed partial class ConfigUtil
         }
         ho(ref MainForm.ain, StringLookup.btg(-1445291637), false);
         ho(ref MainForm.ain, StringLookup.btg(-1445291522), true);
-        ho(ref MainForm.aiq, StringLookup.btg(-1445291562));
+        ho(ref MainForm.extraEntries, StringLookup.btg(-1445291562));
         ho(ref MainForm.aik, StringLookup.btg(-1445291557));
         hr(StringLookup.btg(-1445291557));
         AppendQuoted(StringLookup.btg(-1445291575));
@@ -195,7 +195,7 @@ public sealed partial class ConfigUtil
         hq(StringLookup.btg(-1445271951));
         ho(ref MainForm.ain, StringLookup.btg(-1445271956), false);
         ho(ref MainForm.aik, StringLookup.btg(-1445271956));
-        ho(ref MainForm.aiq, StringLookup.btg(-1445271981));
+        ho(ref MainForm.extraEntries, StringLookup.btg(-1445271981));
         MainForm.SetEntryMode(StringLookup.btg(-1445271993), 2);
         MainForm.SetEntryMode(StringLookup.btg(-1445271904), 2);
         MainForm.SetEntryMode(StringLookup.btg(-1445271935), 1);
@@ -241,14 +241,14 @@ public sealed partial class ConfigUtil
     }
 
     /// <summary>
-    /// The list file is changed only when the amz[187] check passes and the file exists. The ho
+    /// The list file is changed only when the textTable[187] check passes and the file exists. The ho
     /// step before it always runs.
     /// </summary>
     public static void ClearStoredList()
     {
         ho(StringLookup.btg(-1445272516));
         string listFile = StringLookup.btg(-1445287405);
-        // The file is read and rewritten only when both the amz[187] check and HasMatchingFile
+        // The file is read and rewritten only when both the textTable[187] check and HasMatchingFile
         // pass. Otherwise it is left untouched.
         if (MainForm.IsOptionSet(ref MainForm.LangStrings[187]) && MainForm.HasMatchingFile(listFile))
         {
@@ -269,7 +269,7 @@ public sealed partial class ConfigUtil
     }
 
     /// <summary>
-    /// ApplyToolbarOptions also calls this method when its amz[245] check passes, so these steps
+    /// ApplyToolbarOptions also calls this method when its textTable[245] check passes, so these steps
     /// can run twice if both groups are applied.
     /// </summary>
     public static void ApplyExceptionRules()
@@ -313,7 +313,7 @@ public sealed partial class ConfigUtil
         ho(ref MainForm.aik, StringLookup.btg(-1445272082));
         ho(ref MainForm.aik, StringLookup.btg(-1445272111));
         ho(ref MainForm.aip, StringLookup.btg(-1445272082), false);
-        ho(ref MainForm.aio, StringLookup.btg(-1445272124), true);
+        ho(ref MainForm.optionEntries, StringLookup.btg(-1445272124), true);
         ho(ref MainForm.aig, StringLookup.btg(-1445273036), false);
         ho(ref MainForm.ain, StringLookup.btg(-1445273036));
         ho(StringLookup.btg(-1445273043));
@@ -333,7 +333,7 @@ public sealed partial class ConfigUtil
         {
             ho(StringLookup.btg(id));
         }
-        // Only this one step is skipped when the amz[261] check passes.
+        // Only this one step is skipped when the textTable[261] check passes.
         if (!MainForm.IsOptionSet(ref MainForm.LangStrings[261]))
         {
             ho(StringLookup.btg(-1445272767));
@@ -343,7 +343,7 @@ public sealed partial class ConfigUtil
 
     public static void ApplyToolbarOptions()
     {
-        // ApplyExceptionRules runs before every other step here, and only when the amz[245] check
+        // ApplyExceptionRules runs before every other step here, and only when the textTable[245] check
         // passes.
         if (MainForm.IsOptionSet(ref MainForm.LangStrings[245]))
         {
@@ -369,12 +369,12 @@ public sealed partial class ConfigUtil
         ho(ref MainForm.aik, StringLookup.btg(-1445273441));
         ho(ref MainForm.aik, StringLookup.btg(-1445273351));
         ho(ref MainForm.aik, StringLookup.btg(-1445273458));
-        ho(ref MainForm.aiq, StringLookup.btg(-1445273441));
-        ho(ref MainForm.aiq, StringLookup.btg(-1445273363));
-        ho(ref MainForm.aiq, StringLookup.btg(-1445273380));
-        ho(ref MainForm.aiq, StringLookup.btg(-1445273305));
-        ho(ref MainForm.aiq, StringLookup.btg(-1445273334));
-        ho(ref MainForm.aiq, StringLookup.btg(-1445273251));
+        ho(ref MainForm.extraEntries, StringLookup.btg(-1445273441));
+        ho(ref MainForm.extraEntries, StringLookup.btg(-1445273363));
+        ho(ref MainForm.extraEntries, StringLookup.btg(-1445273380));
+        ho(ref MainForm.extraEntries, StringLookup.btg(-1445273305));
+        ho(ref MainForm.extraEntries, StringLookup.btg(-1445273334));
+        ho(ref MainForm.extraEntries, StringLookup.btg(-1445273251));
     }
 
     public static void ApplySearchOptions()
@@ -404,8 +404,8 @@ public sealed partial class ConfigUtil
         ho(StringLookup.btg(-1445269882));
         ho(StringLookup.btg(-1445269776));
         ho(StringLookup.btg(-1445269790));
-        ho(ref MainForm.aiq, StringLookup.btg(-1445269796));
-        ho(ref MainForm.aiq, StringLookup.btg(-1445269809));
+        ho(ref MainForm.extraEntries, StringLookup.btg(-1445269796));
+        ho(ref MainForm.extraEntries, StringLookup.btg(-1445269809));
     }
 
     public static void ResetServiceEntries()
@@ -427,7 +427,7 @@ public sealed partial class ConfigUtil
         MainForm.LoadFileEntries(StringLookup.btg(-1445269528));
         MainForm.LoadFileEntries(StringLookup.btg(-1445269538));
         MainForm.RemoveEntriesContaining(StringLookup.btg(-1445269566));
-        // These two identifiers are removed only when the amz[279] check fails.
+        // These two identifiers are removed only when the textTable[279] check fails.
         if (!MainForm.IsOptionSet(ref MainForm.LangStrings[279]))
         {
             RemoveIdentifierEntries(StringLookup.btg(-1445270478));
@@ -444,7 +444,7 @@ public sealed partial class ConfigUtil
         MainForm.LoadFileEntries(StringLookup.btg(-1445270439));
         ho(ref MainForm.aik, StringLookup.btg(-1445270439));
         ho(ref MainForm.aik, StringLookup.btg(-1445293794));
-        // The gate here is HasComponent on amz[307], not IsOptionSet. Only AppendQuoted depends on it.
+        // The gate here is HasComponent on textTable[307], not IsOptionSet. Only AppendQuoted depends on it.
         if (MainForm.HasComponent(ref MainForm.LangStrings[307]))
         {
             AppendQuoted(StringLookup.btg(-1445270456));
@@ -626,7 +626,7 @@ public sealed partial class ConfigUtil
 
     public static void ApplyTrackingOptions()
     {
-        // LoadOptionalModules runs before the loads below, and only when the amz[133] check
+        // LoadOptionalModules runs before the loads below, and only when the textTable[133] check
         // passes.
         if (MainForm.IsOptionSet(ref MainForm.LangStrings[133]))
         {
@@ -684,12 +684,12 @@ public sealed partial class ConfigUtil
     {
         MainForm.LoadFileEntries(StringLookup.btg(-1445268994));
         ho(StringLookup.btg(-1445269011));
-        ho(ref MainForm.aio, StringLookup.btg(-1445269028), true);
-        ho(ref MainForm.aio, StringLookup.btg(-1445265868), true);
-        ho(ref MainForm.aio, StringLookup.btg(-1445311825), true);
-        ho(ref MainForm.aio, StringLookup.btg(-1445265876), true);
-        ho(ref MainForm.aio, StringLookup.btg(-1445265916), true);
-        ho(ref MainForm.aio, StringLookup.btg(-1445265796), false);
+        ho(ref MainForm.optionEntries, StringLookup.btg(-1445269028), true);
+        ho(ref MainForm.optionEntries, StringLookup.btg(-1445265868), true);
+        ho(ref MainForm.optionEntries, StringLookup.btg(-1445311825), true);
+        ho(ref MainForm.optionEntries, StringLookup.btg(-1445265876), true);
+        ho(ref MainForm.optionEntries, StringLookup.btg(-1445265916), true);
+        ho(ref MainForm.optionEntries, StringLookup.btg(-1445265796), false);
         ho(ref MainForm.ain, StringLookup.btg(-1445265811));
         ho(ref MainForm.ain, StringLookup.btg(-1445265839));
     }

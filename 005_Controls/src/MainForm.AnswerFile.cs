@@ -22,7 +22,7 @@ public sealed partial class MainForm : Form
 
         // aqx needs a particular source choice in cbDriverSource together with a non-first pick in bfl or
         // bfs; it decides whether aqt gets the fixed name or is looked up from afm.
-        aqx = cbDriverSource.SelectedItem.Equals(amz[1435]) && (bfl.SelectedIndex > 0 || bfs.SelectedIndex > 0);
+        aqx = cbDriverSource.SelectedItem.Equals(textTable[1435]) && (bfl.SelectedIndex > 0 || bfs.SelectedIndex > 0);
         
         // try to find out the name of the ISO file or Collection
         if (aqx)
@@ -55,9 +55,9 @@ public sealed partial class MainForm : Form
 
         // DeleteFileIfExists is applied to both output files before anything is written. FileMode.Create then
         // truncates the configuration file if it already exists.
-        string cfgFile = anw + StringLookup.btg(-1445399069);
+        string cfgFile = workingFolder + StringLookup.btg(-1445399069);
         DeleteFileIfExists(cfgFile);
-        DeleteFileIfExists(anw + StringLookup.btg(-1445399085));
+        DeleteFileIfExists(workingFolder + StringLookup.btg(-1445399085));
 
         // ok is true when compParent has a non-first selection. Several sections below switch on it:
         // source selection, the installer options and the keyboard lookup.
@@ -133,7 +133,7 @@ public sealed partial class MainForm : Form
             
             #region Where to install
 
-            if (!IsOptionSet(ref amz[518]))
+            if (!IsOptionSet(ref textTable[518]))
                 tw.WriteLine(StringLookup.btg(-1445400224));
             tw.WriteLine(StringLookup.btg(-1445400237));
             tw.WriteLine(StringLookup.btg(-1445400246));
@@ -225,7 +225,7 @@ public sealed partial class MainForm : Form
             
             #region System options
 
-            if (aws.SelectedItem != null && !aws.SelectedItem.Equals(amz[549]))
+            if (aws.SelectedItem != null && !aws.SelectedItem.Equals(textTable[549]))
             {
                 tw.WriteLine();
                 tw.WriteLine(StringLookup.btg(-1445416361));
@@ -234,11 +234,11 @@ public sealed partial class MainForm : Form
 
             // ate and atg are compared without a null check, so this condition and the ones inside
             // assume both always have a selection whenever atc has one.
-            if (atc.SelectedItem != null && (!atc.SelectedItem.Equals(amz[549]) || !ate.SelectedItem.Equals(amz[549]) || !atg.SelectedItem.Equals(amz[549])))
+            if (atc.SelectedItem != null && (!atc.SelectedItem.Equals(textTable[549]) || !ate.SelectedItem.Equals(textTable[549]) || !atg.SelectedItem.Equals(textTable[549])))
             {
                 tw.WriteLine();
                 tw.WriteLine(StringLookup.btg(-1445396996));
-                if (!ate.SelectedItem.Equals(amz[549]))
+                if (!ate.SelectedItem.Equals(textTable[549]))
                 {
                     // The value is split at the first 'x' into two parts, for example "1024x768"
                     // into "1024" and "768". A selection without an 'x' leaves only one part, so
@@ -247,14 +247,14 @@ public sealed partial class MainForm : Form
                     tw.WriteLine(StringLookup.btg(-1445397012) + parts[0]);
                     tw.WriteLine(StringLookup.btg(-1445397025) + parts[1]);
                 }
-                if (!atc.SelectedItem.Equals(amz[549]))
+                if (!atc.SelectedItem.Equals(textTable[549]))
                 {
                     // The text is cut at the first space; if space is missing, IndexOf returns -1 and
                     // Substring throws.
                     string l = atc.SelectedItem.ToString().Substring(0, atc.SelectedItem.ToString().IndexOf(space)).Trim();
                     tw.WriteLine(StringLookup.btg(-1445397046) + l);
                 }
-                if (!atg.SelectedItem.Equals(amz[549]))
+                if (!atg.SelectedItem.Equals(textTable[549]))
                 {
                     string b = atg.SelectedItem.ToString().Substring(0, atg.SelectedItem.ToString().IndexOf(space)).Trim();
                     tw.WriteLine(StringLookup.btg(-1445397980) + b);
@@ -545,7 +545,7 @@ public sealed partial class MainForm : Form
                 int j;
                 for (j = 0; j < akz.Count; j++)
                 {
-                    if (akz[j].IndexOf(find, aic) > -1)
+                    if (akz[j].IndexOf(find, ignoreCase) > -1)
                     {
                         // The resolution is taken as four characters starting at index 4 of the
                         // matched akz line, so every akz line has to keep that fixed layout or
@@ -577,7 +577,7 @@ public sealed partial class MainForm : Form
                 int k;
                 for (k = 0; k < akz.Count; k++)
                 {
-                    if (akz[k].IndexOf(find, aic) > -1)
+                    if (akz[k].IndexOf(find, ignoreCase) > -1)
                     {
                         refresh = akz[k].Substring(4, 4);
                         break;
@@ -644,11 +644,11 @@ public sealed partial class MainForm : Form
                 tw.WriteLine(StringLookup.btg(-1445412249));
 
                 // Each boot extra is written only when its propertyBag flag equals the marker value
-                // amz[802].
-                if (propertyBag.vk(amz[1273]).Equals(amz[802]))
+                // textTable[802].
+                if (propertyBag.vk(textTable[1273]).Equals(textTable[802]))
                     tw.WriteLine(StringLookup.btg(-1445412270));
 
-                if (propertyBag.vk(amz[433]).Equals(amz[802]))
+                if (propertyBag.vk(textTable[433]).Equals(textTable[802]))
                 {
                     tw.WriteLine(StringLookup.btg(-1445412161));
                     tw.WriteLine(StringLookup.btg(-1445412220));
@@ -657,16 +657,16 @@ public sealed partial class MainForm : Form
 
                 tw.WriteLine();
                 tw.WriteLine(StringLookup.btg(-1445412138));
-                if (propertyBag.vk(amz[1275]).Equals(amz[802]))
+                if (propertyBag.vk(textTable[1275]).Equals(textTable[802]))
                     tw.WriteLine(StringLookup.btg(-1445412158));
-                if (propertyBag.vk(amz[231]).Equals(amz[802]))
+                if (propertyBag.vk(textTable[231]).Equals(textTable[802]))
                     tw.WriteLine(StringLookup.btg(-1445412061));
-                if (propertyBag.vk(amz[1277]).Equals(amz[802]))
+                if (propertyBag.vk(textTable[1277]).Equals(textTable[802]))
                     tw.WriteLine(StringLookup.btg(-1445412084));
 
                 tw.WriteLine();
                 tw.WriteLine(StringLookup.btg(-1445412011));
-                if (propertyBag.vk(amz[1278]).Equals(amz[802]))
+                if (propertyBag.vk(textTable[1278]).Equals(textTable[802]))
                 {
                     tw.WriteLine(StringLookup.btg(-1445412030));
                     tw.WriteLine();
@@ -682,7 +682,7 @@ public sealed partial class MainForm : Form
                         tw.WriteLine(StringLookup.btg(-1445411841) + files.TrimEnd(','));
                     }
                 }
-                if (propertyBag.vk(amz[1279]).Equals(amz[802]))
+                if (propertyBag.vk(textTable[1279]).Equals(textTable[802]))
                 {
                     tw.WriteLine(StringLookup.btg(-1445411882));
                     tw.WriteLine();
@@ -696,13 +696,13 @@ public sealed partial class MainForm : Form
                         tw.WriteLine(StringLookup.btg(-1445411841) + files.TrimEnd(','));
                     }
                 }
-                if (propertyBag.vk(amz[1280]).Equals(amz[802]))
+                if (propertyBag.vk(textTable[1280]).Equals(textTable[802]))
                     tw.WriteLine(StringLookup.btg(-1445412753));
-                if (propertyBag.vk(amz[1281]).Equals(amz[802]))
+                if (propertyBag.vk(textTable[1281]).Equals(textTable[802]))
                     tw.WriteLine(StringLookup.btg(-1445412682));
-                if (propertyBag.vk(amz[1282]).Equals(amz[802]))
+                if (propertyBag.vk(textTable[1282]).Equals(textTable[802]))
                     tw.WriteLine(StringLookup.btg(-1445412695));
-                if (propertyBag.vk(amz[1283]).Equals(amz[802]))
+                if (propertyBag.vk(textTable[1283]).Equals(textTable[802]))
                     tw.WriteLine(StringLookup.btg(-1445412620));
 
                 if (bbk.Items.Count > 0)
@@ -718,17 +718,17 @@ public sealed partial class MainForm : Form
 
                         tw.WriteLine();
                         tw.WriteLine(StringLookup.btg(-1445412564), l + 1);
-                        tw.WriteLine(biz(ref bun, StringLookup.btg(-1445412602), amz[1284]));
+                        tw.WriteLine(biz(ref bun, StringLookup.btg(-1445412602), textTable[1284]));
                         // vk results are cast to string and read through .Length, so every bundle
                         // has to store these keys as non-null strings.
-                        string o = (string)bun.vk(amz[1302]);
+                        string o = (string)bun.vk(textTable[1302]);
                         if (o.Length > 0)
                             tw.WriteLine(StringLookup.btg(-1445412482) + o + StringLookup.btg(-1445330342));
                         o = null;
 
                         tw.WriteLine(StringLookup.btg(-1445412523), l + 1);
                         tw.WriteLine(StringLookup.btg(-1445412432), l + 1);
-                        o = (string)bun.vk(amz[1285]);
+                        o = (string)bun.vk(textTable[1285]);
                         if (o.Length > 0)
                         {
                             tw.WriteLine(StringLookup.btg(-1445412460) +
@@ -740,17 +740,17 @@ public sealed partial class MainForm : Form
 
                         o = null;
 
-                        tw.WriteLine(biz(ref bun, StringLookup.btg(-1445412378), amz[1286]));
-                        tw.WriteLine(biz(ref bun, StringLookup.btg(-1445412400), amz[1287]));
+                        tw.WriteLine(biz(ref bun, StringLookup.btg(-1445412378), textTable[1286]));
+                        tw.WriteLine(biz(ref bun, StringLookup.btg(-1445412400), textTable[1287]));
 
-                        string str = (string)bun.vk(amz[1288]);
-                        string d = (string)bun.vk(amz[1371]);
+                        string str = (string)bun.vk(textTable[1288]);
+                        string d = (string)bun.vk(textTable[1371]);
                         if (str.Length > 0 && d.Length > 0)
                             tw.WriteLine(StringLookup.btg(-1445412402) + str + comma + d);
                         else if (str.Length > 0)
                             tw.WriteLine(StringLookup.btg(-1445412402) + str);
 
-                        o = (string)bun.vk(amz[1289]);
+                        o = (string)bun.vk(textTable[1289]);
                         if (o.Length > 0)
                         {
                             tw.WriteLine(StringLookup.btg(-1445409246) + o);
@@ -759,29 +759,29 @@ public sealed partial class MainForm : Form
 
                         else
                             tw.WriteLine(StringLookup.btg(-1445409271));
-                        o = (string)bun.vk(amz[1290]);
-                        if (o.Equals(amz[1291]))
+                        o = (string)bun.vk(textTable[1290]);
+                        if (o.Equals(textTable[1291]))
                             tw.WriteLine(StringLookup.btg(-1445409159));
-                        else if (o.Equals(amz[1292]))
+                        else if (o.Equals(textTable[1292]))
                             tw.WriteLine(StringLookup.btg(-1445409200));
-                        else if (o.Equals(amz[1293]))
+                        else if (o.Equals(textTable[1293]))
                             tw.WriteLine(StringLookup.btg(-1445409201));
 
-                        if (IsOptionSet(ref amz[429]))
+                        if (IsOptionSet(ref textTable[429]))
                         {
                             tw.WriteLine(StringLookup.btg(-1445409114), l + 1);
                             tw.WriteLine(StringLookup.btg(-1445412432), l + 1);
-                            tw.WriteLine(biz(ref bun, StringLookup.btg(-1445409151), amz[1294]));
-                            string w = (string)bun.vk(amz[1295]);
-                            if (w.Equals(amz[1296]))
+                            tw.WriteLine(biz(ref bun, StringLookup.btg(-1445409151), textTable[1294]));
+                            string w = (string)bun.vk(textTable[1295]);
+                            if (w.Equals(textTable[1296]))
                                 tw.WriteLine(StringLookup.btg(-1445409026));
-                            else if (w.Equals(amz[1297]))
+                            else if (w.Equals(textTable[1297]))
                                 tw.WriteLine(StringLookup.btg(-1445409047));
-                            else if (w.Equals(amz[1298]))
+                            else if (w.Equals(textTable[1298]))
                                 tw.WriteLine(StringLookup.btg(-1445409061));
-                            else if (w.Equals(amz[1299]))
+                            else if (w.Equals(textTable[1299]))
                                 tw.WriteLine(StringLookup.btg(-1445408971));
-                            else if (w.Equals(amz[1300]))
+                            else if (w.Equals(textTable[1300]))
                                 tw.WriteLine(StringLookup.btg(-1445408985));
                         }
                     }
@@ -822,7 +822,7 @@ public sealed partial class MainForm : Form
 
             // Profile files are written only when either of the first two compList items differs from
             // its default text.
-            if (!compList.Items[1].Text.Equals(amz[1433]) || !compList.Items[0].Text.Equals(amz[50]))
+            if (!compList.Items[1].Text.Equals(textTable[1433]) || !compList.Items[0].Text.Equals(textTable[50]))
                 WriteProfileFiles(compList.Items[0].Text, compList.Items[1].Text);
 
             if (biv.Checked)
@@ -830,7 +830,7 @@ public sealed partial class MainForm : Form
                 // Only the first ajq line holding the key is removed before the new value is added
                 // back, so a second line with the same key would stay.
                 for (int l = 0; l < ajq.Count; l++)
-                    if (ajq[l].IndexOf(StringLookup.btg(-1445409756), aic) > -1)
+                    if (ajq[l].IndexOf(StringLookup.btg(-1445409756), ignoreCase) > -1)
                     {
                         ajq.RemoveAt(l);
                         l--;
@@ -848,7 +848,7 @@ public sealed partial class MainForm : Form
 
             foreach (EntryListViewItem bundle in compList.Items)
             {
-                bool isHal = bundle.Key().Equals(amz[1444]);
+                bool isHal = bundle.Key().Equals(textTable[1444]);
                 string args = string.Empty;
 
                 // For the HAL bundle the flags are inverted: an unlocked, inactive or unmarked
@@ -900,8 +900,8 @@ public sealed partial class MainForm : Form
                     if (bundle.Target().Length > 0)
                         dir = space + f2 + bundle.Target() + f2;
                     AppendSetting(StringLookup.btg(-1445409483) + f2 + bundle.Title() + f2 + dir + StringLookup.btg(-1445409490) + args, false);
-                    // A key matching amz[1447] (case rule aic) gets no second entry.
-                    if (!bundle.Key().Equals(amz[1447], aic))
+                    // A key matching textTable[1447] (case rule ignoreCase) gets no second entry.
+                    if (!bundle.Key().Equals(textTable[1447], ignoreCase))
                         AppendSetting(StringLookup.btg(-1445409518) + f2 + bundle.Key() + f2 + space + f2 + bundle.Title() + f2 + StringLookup.btg(-1445409490), false);
                 }
 

@@ -18,7 +18,7 @@ public sealed partial class MainForm : Form
 				{
 					// A line is blanked on the first prefix that matches. The break stops further
 					// prefixes from being tested.
-					if (aig[i].StartsWith(aiu[j], aic))
+					if (aig[i].StartsWith(aiu[j], ignoreCase))
 					{
 						aig[i] = string.Empty;
 						break;
@@ -33,7 +33,7 @@ public sealed partial class MainForm : Form
 			// Only the first matching line is blanked because of the break.
 			for (int i = 0; i < aig.Count; i++)
 			{
-				if (aig[i].StartsWith(StringLookup.btg((-1445243613)), aic))
+				if (aig[i].StartsWith(StringLookup.btg((-1445243613)), ignoreCase))
 				{
 					aig[i] = string.Empty;
 					break;
@@ -54,7 +54,7 @@ public sealed partial class MainForm : Form
 				{
 					for (int k = 0; k < aiu.Count; k++)
 					{
-						if (lines[j].StartsWith(aiu[k], aic))
+						if (lines[j].StartsWith(aiu[k], ignoreCase))
 						{
 							lines[j] = string.Empty;
 							break;
@@ -68,11 +68,11 @@ public sealed partial class MainForm : Form
 
 			for (int i = 0; i < aik.Count; i++)
 			{
-				if (aik[i].StartsWith(StringLookup.btg((-1445434077)), aic) && ayo.Checked && AppResources.vk(amz[68]) != null)
+				if (aik[i].StartsWith(StringLookup.btg((-1445434077)), ignoreCase) && ayo.Checked && AppResources.vk(textTable[68]) != null)
 				{
-					aik[i] = StringLookup.btg((-1445420055)) + AppResources.vk(amz[68]) + StringLookup.btg((-1445330342));
+					aik[i] = StringLookup.btg((-1445420055)) + AppResources.vk(textTable[68]) + StringLookup.btg((-1445330342));
 				}
-				else if (aik[i].StartsWith(StringLookup.btg((-1445420082)), aic))
+				else if (aik[i].StartsWith(StringLookup.btg((-1445420082)), ignoreCase))
 				{
 					// The extra increment steps past the inserted line, so the loop does not
 					// examine it again.
@@ -81,19 +81,19 @@ public sealed partial class MainForm : Form
 				}
 				else
 				{
-					if (aik[i].StartsWith(StringLookup.btg((-1445420988)), aic))
+					if (aik[i].StartsWith(StringLookup.btg((-1445420988)), ignoreCase))
 					{
 						aik[i] = string.Empty;
 					}
 
-					if (aik[i].StartsWith(StringLookup.btg((-1445232891)), aic))
+					if (aik[i].StartsWith(StringLookup.btg((-1445232891)), ignoreCase))
 					{
 						// When agz inserts a line, the increment skips it. The increment also runs
 						// when agz is false.
 						if (agz) aik.Insert(i + 1, StringLookup.btg((-1445420909)));
 						i++;
 					}
-					else if (aik[i].StartsWith(StringLookup.btg((-1445420743)), aic))
+					else if (aik[i].StartsWith(StringLookup.btg((-1445420743)), ignoreCase))
 					{
 						aik[i] = string.Empty;
 					}
@@ -106,34 +106,34 @@ public sealed partial class MainForm : Form
 
 			if (HasMatchingFile(StringLookup.btg((-1445420710))))
 			{
-				for (int i = 0; i < ail.Count; i++)
+				for (int i = 0; i < secondaryEntries.Count; i++)
 				{
-					if (ail[i].StartsWith(StringLookup.btg((-1445434077)), aic) && ayo.Checked && AppResources.vk(amz[68]) != null)
+					if (secondaryEntries[i].StartsWith(StringLookup.btg((-1445434077)), ignoreCase) && ayo.Checked && AppResources.vk(textTable[68]) != null)
 					{
-						ail[i] = StringLookup.btg((-1445420055)) + AppResources.vk(amz[68]) + StringLookup.btg((-1445330342));
+						secondaryEntries[i] = StringLookup.btg((-1445420055)) + AppResources.vk(textTable[68]) + StringLookup.btg((-1445330342));
 					}
-					else if (ail[i].StartsWith(StringLookup.btg((-1445420619)), aic))
+					else if (secondaryEntries[i].StartsWith(StringLookup.btg((-1445420619)), ignoreCase))
 					{
-						ail.Insert(i + 1, StringLookup.btg((-1445420662)));
+						secondaryEntries.Insert(i + 1, StringLookup.btg((-1445420662)));
 						i++;
 					}
 					else
 					{
-						if (ail[i].StartsWith(StringLookup.btg((-1445417413)), aic))
+						if (secondaryEntries[i].StartsWith(StringLookup.btg((-1445417413)), ignoreCase))
 						{
-							ail[i] = string.Empty;
+							secondaryEntries[i] = string.Empty;
 						}
 
-						if (ail[i].StartsWith(StringLookup.btg((-1445417370)), aic))
+						if (secondaryEntries[i].StartsWith(StringLookup.btg((-1445417370)), ignoreCase))
 						{
 							if (agz)
-								ail.Insert(i + 1, StringLookup.btg((-1445417320)));
+								secondaryEntries.Insert(i + 1, StringLookup.btg((-1445417320)));
 
 							i++;
 						}
-						else if (ail[i].StartsWith(StringLookup.btg((-1445417174)), aic))
+						else if (secondaryEntries[i].StartsWith(StringLookup.btg((-1445417174)), ignoreCase))
 						{
-							ail[i] = string.Empty;
+							secondaryEntries[i] = string.Empty;
 						}
 					}
 				}
@@ -144,7 +144,7 @@ public sealed partial class MainForm : Form
 			{
 				for (int j = 0; j < aiu.Count; j++)
 				{
-					if (aih[i].StartsWith(aiu[j], aic))
+					if (aih[i].StartsWith(aiu[j], ignoreCase))
 					{
 						aih[i] = string.Empty;
                         // agv is only ever set to true in this method, so a true value from before
@@ -180,19 +180,19 @@ public sealed partial class MainForm : Form
 
 					for (int k = 0; k < entries.Length; k++)
 					{
-						if (entries[k].StartsWith(StringLookup.btg((-1445419381)), aic))
+						if (entries[k].StartsWith(StringLookup.btg((-1445419381)), ignoreCase))
 						{
 							biz(StringLookup.btg((-1445417083)), ref aie, StringLookup.btg((-1445416964)));
 							entries[k] = StringLookup.btg((-1445237342)) + entries[k];
 							changed = true;
 						}
-						else if (entries[k].StartsWith(StringLookup.btg((-1445419293)), aic))
+						else if (entries[k].StartsWith(StringLookup.btg((-1445419293)), ignoreCase))
 						{
 							biz(StringLookup.btg((-1445416980)), ref aie, StringLookup.btg((-1445416964)));
 							entries[k] = StringLookup.btg((-1445237342)) + entries[k];
 							changed = true;
 						}
-						else if (entries[k].Equals(StringLookup.btg((-1445318890)), aic) || entries[k].Equals(StringLookup.btg((-1445318873)), aic) || entries[k].Equals(StringLookup.btg((-1445270007)), aic))
+						else if (entries[k].Equals(StringLookup.btg((-1445318890)), ignoreCase) || entries[k].Equals(StringLookup.btg((-1445318873)), ignoreCase) || entries[k].Equals(StringLookup.btg((-1445270007)), ignoreCase))
 						{
 							biz(entries[k] + StringLookup.btg((-1445417020)), ref aie, StringLookup.btg((-1445416964)));
 						}
@@ -208,7 +208,7 @@ public sealed partial class MainForm : Form
 						{
 							// A line matches if it starts with a removed name, or ends with the
 							// looked-up separator followed by that name.
-							if (lines[k].StartsWith(removed, aic) || lines[k].EndsWith(StringLookup.btg((-1445239204)) + removed, aic))
+							if (lines[k].StartsWith(removed, ignoreCase) || lines[k].EndsWith(StringLookup.btg((-1445239204)) + removed, ignoreCase))
 							{
 								lines[k] = string.Empty;
 								changed = true;
@@ -229,7 +229,7 @@ public sealed partial class MainForm : Form
 			// Exceptions whose innermost type name equals the looked-up name are swallowed with no
 			// message.
 			if (!ex.GetBaseException().GetType().Name.Equals(StringLookup.btg((-1445434156))))
-				MessageBox.Show(this.Owner, StringLookup.btg((-1445417016)) + ex.Message + StringLookup.btg((-1445233652)) + amz[406], amz[624], MessageBoxButtons.OK, MessageBoxIcon.Error);
+				MessageBox.Show(this.Owner, StringLookup.btg((-1445417016)) + ex.Message + StringLookup.btg((-1445233652)) + textTable[406], textTable[624], MessageBoxButtons.OK, MessageBoxIcon.Error);
 		}
 	}
 
@@ -239,9 +239,9 @@ public sealed partial class MainForm : Form
         // "abc.in" plus the suffix. An empty fileName throws here because the length becomes -1.
         string compressedName = fileName.Substring(0, fileName.Length - 1) + (StringLookup.btg((-1445446493)));
         string appendedName = fileName + (StringLookup.btg((-1445446493)));
-        string primaryFolder = aoj + (StringLookup.btg((-1445439731)));
-        string secondaryFolder = aoj + (StringLookup.btg((-1445439713)));
-        string targetPath = aoj + System.IO.Path.DirectorySeparatorChar + fileName;
+        string primaryFolder = sourcePath + (StringLookup.btg((-1445439731)));
+        string secondaryFolder = sourcePath + (StringLookup.btg((-1445439713)));
+        string targetPath = sourcePath + System.IO.Path.DirectorySeparatorChar + fileName;
         int extensionLength = 0;
         // extensionLength stays 0 unless the name contains dot, and 0 counts as a short extension.
         // GetExtension gives ".inf" for "abc.inf", so the length is 3. A name without an extension
@@ -273,7 +273,7 @@ public sealed partial class MainForm : Form
         }
 		else if (System.IO.File.Exists(primaryFolder + compressedName) && hasFullExtension)
 		{
-            MainForm.bja(primaryFolder + compressedName, aoj);
+            MainForm.bja(primaryFolder + compressedName, sourcePath);
 
             if (!System.IO.File.Exists(targetPath))
 			{
@@ -290,7 +290,7 @@ public sealed partial class MainForm : Form
         }
 		else if (System.IO.File.Exists(primaryFolder + appendedName) && hasShortExtension)
 		{
-            MainForm.bja(primaryFolder + appendedName, aoj);
+            MainForm.bja(primaryFolder + appendedName, sourcePath);
         }
 		else if (System.IO.File.Exists(secondaryFolder + fileName))
 		{
@@ -299,41 +299,41 @@ public sealed partial class MainForm : Form
         }
 		else if (System.IO.File.Exists(secondaryFolder + compressedName) && hasFullExtension)
 		{
-            MainForm.bja(secondaryFolder + compressedName, aoj);
+            MainForm.bja(secondaryFolder + compressedName, sourcePath);
         }
 		else if (System.IO.File.Exists(secondaryFolder + appendedName) && hasShortExtension)
 		{
-            MainForm.bja(secondaryFolder + appendedName, aoj);
+            MainForm.bja(secondaryFolder + appendedName, sourcePath);
         }
-		else if (System.IO.File.Exists(aoj + (StringLookup.btg((-1445419215))) + fileName))
+		else if (System.IO.File.Exists(sourcePath + (StringLookup.btg((-1445419215))) + fileName))
         {
             MainForm.DeleteFileIfExists(targetPath);
-            System.IO.File.Copy(aoj + (StringLookup.btg((-1445419215))) + fileName, targetPath);
+            System.IO.File.Copy(sourcePath + (StringLookup.btg((-1445419215))) + fileName, targetPath);
         }
-		else if (System.IO.File.Exists(aoj + (StringLookup.btg((-1445419246))) + fileName))
+		else if (System.IO.File.Exists(sourcePath + (StringLookup.btg((-1445419246))) + fileName))
         {
             MainForm.DeleteFileIfExists(targetPath);
-            System.IO.File.Copy(aoj + (StringLookup.btg((-1445419246))) + fileName, targetPath);
+            System.IO.File.Copy(sourcePath + (StringLookup.btg((-1445419246))) + fileName, targetPath);
         }
-		else if (System.IO.File.Exists(aoj + (StringLookup.btg((-1445419152))) + fileName))
+		else if (System.IO.File.Exists(sourcePath + (StringLookup.btg((-1445419152))) + fileName))
         {
             MainForm.DeleteFileIfExists(targetPath);
-            System.IO.File.Copy(aoj + (StringLookup.btg((-1445419152))) + fileName, targetPath);
+            System.IO.File.Copy(sourcePath + (StringLookup.btg((-1445419152))) + fileName, targetPath);
         }
-		else if (System.IO.File.Exists(aoj + (StringLookup.btg((-1445419229))) + fileName))
+		else if (System.IO.File.Exists(sourcePath + (StringLookup.btg((-1445419229))) + fileName))
         {
             MainForm.DeleteFileIfExists(targetPath);
-            System.IO.File.Copy(aoj + (StringLookup.btg((-1445419229))) + fileName, targetPath);
+            System.IO.File.Copy(sourcePath + (StringLookup.btg((-1445419229))) + fileName, targetPath);
         }
-		else if (System.IO.File.Exists(aoj + (StringLookup.btg((-1445419263))) + fileName))
+		else if (System.IO.File.Exists(sourcePath + (StringLookup.btg((-1445419263))) + fileName))
         {
             MainForm.DeleteFileIfExists(targetPath);
-            System.IO.File.Copy(aoj + (StringLookup.btg((-1445419263))) + fileName, targetPath);
+            System.IO.File.Copy(sourcePath + (StringLookup.btg((-1445419263))) + fileName, targetPath);
         }
-		else if (System.IO.File.Exists(aoj + (StringLookup.btg((-1445419161))) + fileName))
+		else if (System.IO.File.Exists(sourcePath + (StringLookup.btg((-1445419161))) + fileName))
         {
             MainForm.DeleteFileIfExists(targetPath);
-            System.IO.File.Copy(aoj + (StringLookup.btg((-1445419161))) + fileName, targetPath);
+            System.IO.File.Copy(sourcePath + (StringLookup.btg((-1445419161))) + fileName, targetPath);
         }
 		else
 		{
@@ -428,7 +428,7 @@ public sealed partial class MainForm : Form
         {
             // A key matches either directly followed by equalsSign, or followed by whitespace with equalsSign
             // later on the line. Only lines that also hold the looked-up quote text are used.
-            if (lines[i].StartsWith(prefix, aic) || (lines[i].StartsWith(key, aic) && lines[i].Length > key.Length && Char.IsWhiteSpace(lines[i], key.Length) && lines[i].IndexOf(equalsSign) > -1))
+            if (lines[i].StartsWith(prefix, ignoreCase) || (lines[i].StartsWith(key, ignoreCase) && lines[i].Length > key.Length && Char.IsWhiteSpace(lines[i], key.Length) && lines[i].IndexOf(equalsSign) > -1))
             {
                 if (lines[i].IndexOf(StringLookup.btg((-1445330342))) > -1)
                 {
@@ -449,7 +449,7 @@ public sealed partial class MainForm : Form
         
         for (int i = 0; i < lines.Count; i++)
         {
-            if (lines[i].StartsWith(prefix, aic) || (lines[i].StartsWith(key, aic) && lines[i].Length > key.Length && Char.IsWhiteSpace(lines[i], key.Length) && lines[i].IndexOf(StringLookup.btg((-1445417940))) > -1))
+            if (lines[i].StartsWith(prefix, ignoreCase) || (lines[i].StartsWith(key, ignoreCase) && lines[i].Length > key.Length && Char.IsWhiteSpace(lines[i], key.Length) && lines[i].IndexOf(StringLookup.btg((-1445417940))) > -1))
             {
                 if (lines[i].IndexOf(StringLookup.btg((-1445330342))) > -1)
                 {
@@ -467,7 +467,7 @@ public sealed partial class MainForm : Form
         
         for (int i = 0; i < lines.Length; i++)
         {
-            if (lines[i].StartsWith(prefix, aic) || (lines[i].StartsWith(key, aic) && lines[i].Length > key.Length && Char.IsWhiteSpace(lines[i], key.Length) && lines[i].IndexOf(equalsSign) > -1))
+            if (lines[i].StartsWith(prefix, ignoreCase) || (lines[i].StartsWith(key, ignoreCase) && lines[i].Length > key.Length && Char.IsWhiteSpace(lines[i], key.Length) && lines[i].IndexOf(equalsSign) > -1))
             {
                 if (lines[i].IndexOf(StringLookup.btg((-1445330342))) > -1)
                 {
@@ -487,7 +487,7 @@ public sealed partial class MainForm : Form
         {
             // Unlike the StringCollection overloads, no quote text is required here. The first
             // matching line is returned.
-            if (lines[i].StartsWith(prefix, aic) || (lines[i].StartsWith(key, aic) && lines[i].Length > key.Length && Char.IsWhiteSpace(lines[i], key.Length) && lines[i].IndexOf(equalsSign) > -1))
+            if (lines[i].StartsWith(prefix, ignoreCase) || (lines[i].StartsWith(key, ignoreCase) && lines[i].Length > key.Length && Char.IsWhiteSpace(lines[i], key.Length) && lines[i].IndexOf(equalsSign) > -1))
             {
                 return lines[i].Substring(lines[i].IndexOf(equalsSign) + 1).Trim().Trim('"');
             }
@@ -502,7 +502,7 @@ public sealed partial class MainForm : Form
         
         for (int i = 0; i < lines.Count; i++)
         {
-            if (lines[i].StartsWith(prefix, aic) || (lines[i].StartsWith(key, aic) && lines[i].Length > key.Length && Char.IsWhiteSpace(lines[i], key.Length) && lines[i].IndexOf(equalsSign) > -1))
+            if (lines[i].StartsWith(prefix, ignoreCase) || (lines[i].StartsWith(key, ignoreCase) && lines[i].Length > key.Length && Char.IsWhiteSpace(lines[i], key.Length) && lines[i].IndexOf(equalsSign) > -1))
             {
                 return lines[i].Substring(lines[i].IndexOf(equalsSign) + 1).Trim().Trim('"');
             }
@@ -521,7 +521,7 @@ public sealed partial class MainForm : Form
             
             for (int i = 0; i < lines.Count; i++)
             {
-                if (lines[i].StartsWith(spacedPrefix, aic) || lines[i].StartsWith(prefix, aic))
+                if (lines[i].StartsWith(spacedPrefix, ignoreCase) || lines[i].StartsWith(prefix, ignoreCase))
                 {
                     if (lines[i].IndexOf(StringLookup.btg((-1445330342))) > -1)
                     {
@@ -548,9 +548,9 @@ public sealed partial class MainForm : Form
         
         for (int i = 0; i < lines.Count; i++)
         {
-            if (lines[i].StartsWith(prefix, aic))
+            if (lines[i].StartsWith(prefix, ignoreCase))
             {
-                if (lines[i].IndexOf(marker, aic) > -1)
+                if (lines[i].IndexOf(marker, ignoreCase) > -1)
                 {
                     string target = lines[i].Substring(lines[i].LastIndexOf(comma) + 1).Trim().Trim('"');
 
@@ -562,7 +562,7 @@ public sealed partial class MainForm : Form
                     // The length stops two characters short of the marker. With the last separator
                     // at index 5 and the marker at 15, this takes indices 6 to 12, seven
                     // characters.
-                    string name = lines[i].Substring(lines[i].LastIndexOf(System.IO.Path.DirectorySeparatorChar) + 1, lines[i].IndexOf(marker, aic) - lines[i].LastIndexOf(System.IO.Path.DirectorySeparatorChar) - 3);
+                    string name = lines[i].Substring(lines[i].LastIndexOf(System.IO.Path.DirectorySeparatorChar) + 1, lines[i].IndexOf(marker, ignoreCase) - lines[i].LastIndexOf(System.IO.Path.DirectorySeparatorChar) - 3);
                     entries.Add(name + (StringLookup.btg((-1445459727))) + target);
                 }
             }
@@ -576,13 +576,13 @@ public sealed partial class MainForm : Form
 
         for (int i = 0; i < lines.Count; i++)
         {
-            // The prefix is compared without aic here, unlike the other searches.
-            if (lines[i].StartsWith(prefix) && lines[i].IndexOf(marker, aic) > -1)
+            // The prefix is compared without ignoreCase here, unlike the other searches.
+            if (lines[i].StartsWith(prefix) && lines[i].IndexOf(marker, ignoreCase) > -1)
             {
                 string name = lines[i].Substring(0, lines[i].IndexOf(StringLookup.btg((-1445417872)))).Trim();
                 // The key starts 11 characters after the found text and is looked up in the same
                 // lines. If it is not found, the key itself is used as the target.
-                string target = GetSettingValue(ref lines, lines[i].Substring(lines[i].IndexOf(StringLookup.btg((-1445431650)), aic) + 11).Trim().Trim('"').Trim(new char[]{'%'}));
+                string target = GetSettingValue(ref lines, lines[i].Substring(lines[i].IndexOf(StringLookup.btg((-1445431650)), ignoreCase) + 11).Trim().Trim('"').Trim(new char[]{'%'}));
 
                 entries.Add(name + (StringLookup.btg((-1445459727))) + target.Trim(new char[]{'&'}));
             }
@@ -595,28 +595,28 @@ public sealed partial class MainForm : Form
         ProcessList(fileName, ref lines);
 
         // A key missing from the file leaves the key name itself in that slot.
-        amz[50] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417862)));
-        amz[1433] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417892)));
-        amz[1443] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417906)));
-        amz[1444] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417799)));
-        amz[1445] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417836)));
-        amz[1446] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417853)));
-        amz[1447] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417734)));
-        amz[1448] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417772)));
-        amz[1449] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417791)));
-        amz[1450] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417666)));
-        amz[1451] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417705)));
-        amz[1452] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417720)));
-        amz[1453] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417632)));
-        amz[1454] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417636)));
+        textTable[50] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417862)));
+        textTable[1433] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417892)));
+        textTable[1443] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417906)));
+        textTable[1444] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417799)));
+        textTable[1445] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417836)));
+        textTable[1446] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417853)));
+        textTable[1447] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417734)));
+        textTable[1448] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417772)));
+        textTable[1449] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417791)));
+        textTable[1450] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417666)));
+        textTable[1451] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417705)));
+        textTable[1452] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417720)));
+        textTable[1453] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417632)));
+        textTable[1454] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417636)));
        
         if (HasMatchingFile(StringLookup.btg((-1445438310))))
         {
             MainForm.CopyFileWithFallback((StringLookup.btg((-1445438310))));
-            aqc = new FileEntry(string.Empty, aoj + (StringLookup.btg((-1445417655))));
+            aqc = new FileEntry(string.Empty, sourcePath + (StringLookup.btg((-1445417655))));
             // The copied file is read with a 5000-character limit and then deleted.
-            amz[1435] = ReadPathBuffer(aqc.ResolvedPath, 5000u);
-            MainForm.DeleteFileIfExists(aoj + (StringLookup.btg((-1445417655))));
+            textTable[1435] = ReadPathBuffer(aqc.ResolvedPath, 5000u);
+            MainForm.DeleteFileIfExists(sourcePath + (StringLookup.btg((-1445417655))));
         }
 	}
 	
@@ -687,15 +687,15 @@ public sealed partial class MainForm : Form
         azg.Text = System.IO.Path.DirectorySeparatorChar + ank;
 
         // Each test accepts either of two names, but always loads the second name of the pair.
-        if (System.IO.File.Exists(anw + (StringLookup.btg((-1445418252)))) || System.IO.File.Exists(anw + (StringLookup.btg((-1445320164)))))
+        if (System.IO.File.Exists(workingFolder + (StringLookup.btg((-1445418252)))) || System.IO.File.Exists(workingFolder + (StringLookup.btg((-1445320164)))))
         {
             LoadConfigFile(StringLookup.btg((-1445320164)));
         }
-        else if (System.IO.File.Exists(anw + (StringLookup.btg((-1445418266)))) || System.IO.File.Exists(anw + (StringLookup.btg((-1445320065)))))
+        else if (System.IO.File.Exists(workingFolder + (StringLookup.btg((-1445418266)))) || System.IO.File.Exists(workingFolder + (StringLookup.btg((-1445320065)))))
         {
             LoadConfigFile(StringLookup.btg((-1445320065)));
         }
-        else if (System.IO.File.Exists(anw + (StringLookup.btg((-1445418288)))) || System.IO.File.Exists(anw + (StringLookup.btg((-1445418302)))))
+        else if (System.IO.File.Exists(workingFolder + (StringLookup.btg((-1445418288)))) || System.IO.File.Exists(workingFolder + (StringLookup.btg((-1445418302)))))
         {
             LoadConfigFile((StringLookup.btg((-1445418302))));
         }
@@ -769,17 +769,17 @@ public sealed partial class MainForm : Form
 		
 		if (this.avp.InvokeRequired)
 		{
-			this.avp.Invoke(new SetLabelTextHandler(biz), new object[]{this.avp, amz[437]});
+			this.avp.Invoke(new SetLabelTextHandler(biz), new object[]{this.avp, textTable[437]});
 		}
 		else
 		{
-			this.avp.Text = amz[437];
+			this.avp.Text = textTable[437];
 		}
 
 		// agu is cleared before the copy starts. The confirmed branch of OnActionButtonClick sets
 		// it back to true.
 		this.agu = false;
-        this.CopyDirectoryTree(aoj, this.aol, true, true);
+        this.CopyDirectoryTree(sourcePath, this.aol, true, true);
 	}
 	
 	private string FindEntryValue(string name)
@@ -791,7 +791,7 @@ public sealed partial class MainForm : Form
         // wherever it appears. null means neither was found.
         for (int i = 0; i < ajh.Count; i++)
         {
-            if (ajh[i].StartsWith(primaryKey, aic))
+            if (ajh[i].StartsWith(primaryKey, ignoreCase))
             {
                 return ajh[i].Substring(ajh[i].IndexOf(StringLookup.btg((-1445330342)))).Trim('"');
             }
@@ -799,7 +799,7 @@ public sealed partial class MainForm : Form
 
         for (int i = 0; i < ajh.Count; i++)
         {
-            if (ajh[i].StartsWith(secondaryKey, aic))
+            if (ajh[i].StartsWith(secondaryKey, ignoreCase))
             {
                 return ajh[i].Substring(ajh[i].IndexOf(StringLookup.btg((-1445330342)))).Trim('"');
             }
@@ -821,7 +821,7 @@ public sealed partial class MainForm : Form
         // The first three keys take precedence over the last two regardless of line order.
         for (int i = 0; i < aji.Count; i++)
         {
-            if (aji[i].StartsWith(firstKey, aic) || aji[i].StartsWith(secondKey, aic) || aji[i].StartsWith(thirdKey, aic))
+            if (aji[i].StartsWith(firstKey, ignoreCase) || aji[i].StartsWith(secondKey, ignoreCase) || aji[i].StartsWith(thirdKey, ignoreCase))
             {
                 return aji[i].Substring(aji[i].IndexOf(StringLookup.btg((-1445330342)))).Trim('"');
             }
@@ -829,7 +829,7 @@ public sealed partial class MainForm : Form
 
         for (int i = 0; i < aji.Count; i++)
         {
-            if (aji[i].StartsWith(fourthKey, aic) || aji[i].StartsWith(fifthKey, aic))
+            if (aji[i].StartsWith(fourthKey, ignoreCase) || aji[i].StartsWith(fifthKey, ignoreCase))
             {
                 return aji[i].Substring(aji[i].IndexOf(StringLookup.btg((-1445330342)))).Trim('"');
             }
@@ -846,7 +846,7 @@ public sealed partial class MainForm : Form
         
         for (int i = 0; i < ajj.Count; i++)
         {
-            if (ajj[i].StartsWith(firstKey, aic))
+            if (ajj[i].StartsWith(firstKey, ignoreCase))
             {
                 return ajj[i].Substring(ajj[i].IndexOf(StringLookup.btg((-1445330342)))).Trim('"');
             }
@@ -854,7 +854,7 @@ public sealed partial class MainForm : Form
 
         for (int i = 0; i < ajj.Count; i++)
         {
-            if (ajj[i].StartsWith(secondKey, aic))
+            if (ajj[i].StartsWith(secondKey, ignoreCase))
             {
                 return ajj[i].Substring(ajj[i].IndexOf(StringLookup.btg((-1445330342)))).Trim('"');
             }
@@ -871,7 +871,7 @@ public sealed partial class MainForm : Form
 
         for (int i = 0; i < ajk.Count; i++)
         {
-            if (ajk[i].StartsWith(firstKey, aic))
+            if (ajk[i].StartsWith(firstKey, ignoreCase))
             {
                 return ajk[i].Substring(ajk[i].IndexOf(StringLookup.btg((-1445330342)))).Trim('"');
             }
@@ -879,7 +879,7 @@ public sealed partial class MainForm : Form
 
         for (int i = 0; i < ajk.Count; i++)
         {
-            if (ajk[i].StartsWith(secondKey, aic))
+            if (ajk[i].StartsWith(secondKey, ignoreCase))
             {
                 return ajk[i].Substring(ajk[i].IndexOf(StringLookup.btg((-1445330342)))).Trim('"');
             }
@@ -890,18 +890,18 @@ public sealed partial class MainForm : Form
 
     private void OnActionButtonClick(object sender, EventArgs e)
     {
-        if (this.auu.Text.Equals(amz[34]))
+        if (this.auu.Text.Equals(textTable[34]))
         {
             // Button2 is the default, so pressing Enter answers No.
-            DialogResult result = MessageBox.Show(this.Owner, amz[1149], amz[7], MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2);
+            DialogResult result = MessageBox.Show(this.Owner, textTable[1149], textTable[7], MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2);
 
             if (((Object)result).Equals(System.Windows.Forms.DialogResult.Yes))
             {
                 this.agu = true;
-                this.auu.Text = amz[436];
+                this.auu.Text = textTable[436];
                 this.atr.Hide();
                 this.ask.Enabled = true;
-                this.avp.Text = amz[24];
+                this.avp.Text = textTable[24];
                 return;
             }
         }
@@ -977,7 +977,7 @@ public sealed partial class MainForm : Form
             // true.
             if (Convert.ToInt32(ch) > 255)
             {
-                MessageBox.Show(this.Owner, amz[925] + (StringLookup.btg((-1445439494))) + text + (StringLookup.btg((-1445233652))) + amz[926], amz[7], MessageBoxButtons.OK, MessageBoxIcon.Error);
+                MessageBox.Show(this.Owner, textTable[925] + (StringLookup.btg((-1445439494))) + text + (StringLookup.btg((-1445233652))) + textTable[926], textTable[7], MessageBoxButtons.OK, MessageBoxIcon.Error);
                 return false;
             }
         }

@@ -31,7 +31,7 @@ public sealed partial class MainForm : Form
 	// The source's subfolder key -1445424115 is looked up under sourcePath (MainForm.ListHandlers:635) and sourceFolder (MainForm.InstallPackage:285).
 	static string sourceFolder { get { return sourcePath; } }
 	static string appDirectory { get { return startupPath; } }
-	// ignoreCase is the one declared StringComparison (as aic, SC ... in MainForm.Joins.cs).
+	// ignoreCase is the one declared StringComparison (as ignoreCase, SC ... in MainForm.Joins.cs).
 	static StringComparison comparison { get { return ignoreCase; } }
 	StringComparison pathComparison { get { return ignoreCase; } }
 	// optionsBag holds the specs of texts[1485]/texts[1486] (MainForm.Startup:417-418) that these read;

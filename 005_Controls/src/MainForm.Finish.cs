@@ -11,7 +11,7 @@ public sealed partial class MainForm
 
 	// OnActionButtonClick's other branch (MainForm.ConfigFiles:909): the confirmed cancel sets agu, enables
 	// ask and puts avp back; ShowBusyState, which nothing calls, does the opposite and starts the
-	// copy of aoj to aol.
+	// copy of sourcePath to aol.
 	void bja(bool start) { ShowBusyState(); }
 
 	// The handler AddListEntry hands the finished package's name and queue index to (MainForm.UpdateQueue:328):

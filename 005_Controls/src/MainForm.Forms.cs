@@ -36,7 +36,7 @@ public sealed partial class MainForm : Form
 		string header = marker + section + StringLookup.btg(-1445281426);
 		int start = -1;
 		for (int i = 0; i < list.Count && start < 0; i++)
-			if (list[i].StartsWith(header, aic))
+			if (list[i].StartsWith(header, ignoreCase))
 				start = i;
 		if (start < 0)
 		{

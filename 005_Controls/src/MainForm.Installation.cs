@@ -24,15 +24,15 @@ public sealed partial class MainForm : Form
 		StringCollection extraFiles = new StringCollection();
 		if (aiu.Contains(StringLookup.btg(-1445237334)))
 		{
-			extraFiles.AddRange(bwg(anw + StringLookup.btg(-1445441100)));
+			extraFiles.AddRange(bwg(workingFolder + StringLookup.btg(-1445441100)));
 		}
 		if (aiu.Contains(StringLookup.btg(-1445237258)))
 		{
-			extraFiles.AddRange(bwg(anw + StringLookup.btg(-1445441114)));
+			extraFiles.AddRange(bwg(workingFolder + StringLookup.btg(-1445441114)));
 		}
 		if (aiu.Contains(StringLookup.btg(-1445306933)))
 		{
-			extraFiles.AddRange(bwg(anw + StringLookup.btg(-1445441136)));
+			extraFiles.AddRange(bwg(workingFolder + StringLookup.btg(-1445441136)));
 		}
 		for (int i = 0; i < extraFiles.Count; i++)
 		{
@@ -386,12 +386,12 @@ public sealed partial class MainForm : Form
 		// Runs only when the first two settings are on and the third is off. Each matching entry
 		// is tried bare and with the prefix. At most one prefix is applied per line of the scanned
 		// list, because of the break.
-		if (IsOptionSet(ref amz[159]) && IsOptionSet(ref amz[149]) && !IsOptionSet(ref amz[1437]))
+		if (IsOptionSet(ref textTable[159]) && IsOptionSet(ref textTable[149]) && !IsOptionSet(ref textTable[1437]))
 		{
 			StringCollection prefixes = new StringCollection();
 			for (int j = 0; j < aiu.Count; j++)
 			{
-				if (aiu[j].EndsWith(StringLookup.btg(-1445284423), MainForm.aic) || aiu[j].EndsWith(StringLookup.btg(-1445284457), MainForm.aic))
+				if (aiu[j].EndsWith(StringLookup.btg(-1445284423), MainForm.ignoreCase) || aiu[j].EndsWith(StringLookup.btg(-1445284457), MainForm.ignoreCase))
 				{
 					prefixes.Add(aiu[j]);
 					prefixes.Add(StringLookup.btg(-1445419365) + aiu[j]);
@@ -403,7 +403,7 @@ public sealed partial class MainForm : Form
 				{
 					for (int l = 0; l < prefixes.Count; l++)
 					{
-						if (ais[k].StartsWith(prefixes[l], MainForm.aic))
+						if (ais[k].StartsWith(prefixes[l], MainForm.ignoreCase))
 						{
 							RemoveEntryFiles(prefixes[l]);
 							break;
@@ -488,7 +488,7 @@ public sealed partial class MainForm : Form
 					{
 						for (int n = 0; n < aig.Count; n++)
 						{
-							if (aig[n].StartsWith(aiu[m], MainForm.aic))
+							if (aig[n].StartsWith(aiu[m], MainForm.ignoreCase))
 							{
 								entries.Add(aiu[m]);
 								break;
@@ -515,7 +515,7 @@ public sealed partial class MainForm : Form
 		foreach (string kept in entries)
 		{
 			aiu.Add(kept);
-			if (kept.EndsWith(StringLookup.btg(-1445259762), MainForm.aic) || kept.EndsWith(StringLookup.btg(-1445259663), MainForm.aic))
+			if (kept.EndsWith(StringLookup.btg(-1445259762), MainForm.ignoreCase) || kept.EndsWith(StringLookup.btg(-1445259663), MainForm.ignoreCase))
 			{
 				aiz.Add(kept);
 			}
@@ -546,25 +546,25 @@ public sealed partial class MainForm : Form
 				// loop over the remaining entries.
 				try
 				{
-					MainForm.DeleteFileIfExists(aoj + StringLookup.btg(-1445419323) + fileName);
-					MainForm.DeleteFileIfExists(aoj + StringLookup.btg(-1445419215) + fileName);
-					MainForm.DeleteFileIfExists(aoj + StringLookup.btg(-1445419229) + fileName);
-					MainForm.DeleteFileIfExists(aoj + StringLookup.btg(-1445419246) + fileName);
-					MainForm.DeleteFileIfExists(aoj + StringLookup.btg(-1445419263) + fileName);
-					MainForm.DeleteFileIfExists(aoj + StringLookup.btg(-1445419152) + fileName);
-					MainForm.DeleteFileIfExists(aoj + StringLookup.btg(-1445419161) + fileName);
-					MainForm.DeleteFileIfExists(aoj + StringLookup.btg(-1445439731) + fileName);
-					MainForm.DeleteFileIfExists(aoj + StringLookup.btg(-1445439731) + suffixedName);
-					MainForm.DeleteFileIfExists(aoj + StringLookup.btg(-1445419178) + suffixedName);
-					MainForm.DeleteFileIfExists(aoj + StringLookup.btg(-1445439731) + replacedName);
-					MainForm.DeleteFileIfExists(aoj + StringLookup.btg(-1445419178) + replacedName);
+					MainForm.DeleteFileIfExists(sourcePath + StringLookup.btg(-1445419323) + fileName);
+					MainForm.DeleteFileIfExists(sourcePath + StringLookup.btg(-1445419215) + fileName);
+					MainForm.DeleteFileIfExists(sourcePath + StringLookup.btg(-1445419229) + fileName);
+					MainForm.DeleteFileIfExists(sourcePath + StringLookup.btg(-1445419246) + fileName);
+					MainForm.DeleteFileIfExists(sourcePath + StringLookup.btg(-1445419263) + fileName);
+					MainForm.DeleteFileIfExists(sourcePath + StringLookup.btg(-1445419152) + fileName);
+					MainForm.DeleteFileIfExists(sourcePath + StringLookup.btg(-1445419161) + fileName);
+					MainForm.DeleteFileIfExists(sourcePath + StringLookup.btg(-1445439731) + fileName);
+					MainForm.DeleteFileIfExists(sourcePath + StringLookup.btg(-1445439731) + suffixedName);
+					MainForm.DeleteFileIfExists(sourcePath + StringLookup.btg(-1445419178) + suffixedName);
+					MainForm.DeleteFileIfExists(sourcePath + StringLookup.btg(-1445439731) + replacedName);
+					MainForm.DeleteFileIfExists(sourcePath + StringLookup.btg(-1445419178) + replacedName);
 					if (includeSecondaryFolders)
 					{
-						MainForm.DeleteFileIfExists(aoj + StringLookup.btg(-1445439713) + fileName);
-						MainForm.DeleteFileIfExists(aoj + StringLookup.btg(-1445439713) + suffixedName);
-						MainForm.DeleteFileIfExists(aoj + StringLookup.btg(-1445419200) + suffixedName);
-						MainForm.DeleteFileIfExists(aoj + StringLookup.btg(-1445439713) + replacedName);
-						MainForm.DeleteFileIfExists(aoj + StringLookup.btg(-1445419200) + replacedName);
+						MainForm.DeleteFileIfExists(sourcePath + StringLookup.btg(-1445439713) + fileName);
+						MainForm.DeleteFileIfExists(sourcePath + StringLookup.btg(-1445439713) + suffixedName);
+						MainForm.DeleteFileIfExists(sourcePath + StringLookup.btg(-1445419200) + suffixedName);
+						MainForm.DeleteFileIfExists(sourcePath + StringLookup.btg(-1445439713) + replacedName);
+						MainForm.DeleteFileIfExists(sourcePath + StringLookup.btg(-1445419200) + replacedName);
 					}
 				}
 				catch
@@ -576,7 +576,7 @@ public sealed partial class MainForm : Form
 		ahx = false;
 		for (int i = 0; i < air.Count; i++)
 		{
-			if (auk.Checked && air[i].IndexOf(StringLookup.btg(-1445419085), MainForm.aic) > -1)
+			if (auk.Checked && air[i].IndexOf(StringLookup.btg(-1445419085), MainForm.ignoreCase) > -1)
 			{
 				foreach (TreeNode parentNode in azd.Nodes)
 				{
@@ -593,7 +593,7 @@ public sealed partial class MainForm : Form
 					}
 				}
 			}
-			if (auk.Checked && (air[i].StartsWith(StringLookup.btg(-1445310093), MainForm.aic) || air[i].StartsWith(StringLookup.btg(-1445419096), MainForm.aic)))
+			if (auk.Checked && (air[i].StartsWith(StringLookup.btg(-1445310093), MainForm.ignoreCase) || air[i].StartsWith(StringLookup.btg(-1445419096), MainForm.ignoreCase)))
 			{
 				foreach (TreeNode parentNode in azd.Nodes)
 				{
@@ -607,7 +607,7 @@ public sealed partial class MainForm : Form
 					}
 				}
 			}
-			if (air[i].StartsWith(StringLookup.btg(-1445419131), MainForm.aic))
+			if (air[i].StartsWith(StringLookup.btg(-1445419131), MainForm.ignoreCase))
 			{
 				if (!ahx)
 				{
@@ -695,7 +695,7 @@ public sealed partial class MainForm : Form
 		{
 			for (int j = 0; j < aiu.Count; j++)
 			{
-				if (aie[i].StartsWith(aiu[j], MainForm.aic))
+				if (aie[i].StartsWith(aiu[j], MainForm.ignoreCase))
 				{
 					aie[i] = string.Empty;
 					break;
@@ -719,7 +719,7 @@ public sealed partial class MainForm : Form
 			{
 				for (int j = 0; j < entries.Count; j++)
 				{
-					if (aif[i].StartsWith(entries[j], MainForm.aic))
+					if (aif[i].StartsWith(entries[j], MainForm.ignoreCase))
 					{
 						aif[i] = string.Empty;
 						break;
@@ -739,7 +739,7 @@ public sealed partial class MainForm : Form
 			{
 				for (int j = 0; j < entries.Count; j++)
 				{
-					if (aif[i].StartsWith(entries[j], MainForm.aic))
+					if (aif[i].StartsWith(entries[j], MainForm.ignoreCase))
 					{
 						aif[i] = string.Empty;
 						break;
@@ -750,7 +750,7 @@ public sealed partial class MainForm : Form
 		entries.Clear();
 		MainForm.biz(ref aif);
 		avo.aei(avo.bvm() + 1);
-		if (biz(optionsBag, amz[489]) && ayo.Checked)
+		if (biz(optionsBag, textTable[489]) && ayo.Checked)
 		{
 			SetEntryMode(StringLookup.btg(-1445419825), 1);
 			// Snapshots the list before clearing it, so lines starting with either prefix can be
@@ -760,7 +760,7 @@ public sealed partial class MainForm : Form
 			aip.Clear();
 			for (int i = 0; i < amk.Length; i++)
 			{
-				if (amk[i].StartsWith(StringLookup.btg(-1445419767), MainForm.aic) || amk[i].StartsWith(StringLookup.btg(-1445419593), MainForm.aic))
+				if (amk[i].StartsWith(StringLookup.btg(-1445419767), MainForm.ignoreCase) || amk[i].StartsWith(StringLookup.btg(-1445419593), MainForm.ignoreCase))
 				{
 					aip.Add(StringLookup.btg(-1445419825));
 				}
@@ -772,7 +772,7 @@ public sealed partial class MainForm : Form
 		}
 		if (ayo.Checked)
 		{
-			string rawValue = (string)optionsBag.vk(amz[1022]);
+			string rawValue = (string)optionsBag.vk(textTable[1022]);
 			string value = rawValue.Trim();
 			// An empty value, or one equal to anb, leaves the list untouched.
 			if (value.Length > 0 && !value.Equals(anb))
@@ -782,7 +782,7 @@ public sealed partial class MainForm : Form
 				string marker = StringLookup.btg(-1445420509);
 				// When the value holds the marker, the marker is replaced with aqw.g() before use.
 				// If aqw is null, only the first line is written and nothing is passed to AppendSetting.
-				if (value.IndexOf(marker, MainForm.aic) > -1)
+				if (value.IndexOf(marker, MainForm.ignoreCase) > -1)
 				{
 					SetEntryMode(StringLookup.btg(-1445420516) + value + StringLookup.btg(-1445420384), 5);
 					if (aqw != null)
@@ -804,12 +804,12 @@ public sealed partial class MainForm : Form
 			SetEntryMode(StringLookup.btg(-1445420416), 1);
 			SetEntryMode(apa, 1);
 		}
-		if (biz(optionsBag, amz[804]) && ayo.Checked)
+		if (biz(optionsBag, textTable[804]) && ayo.Checked)
 		{
 			byl(StringLookup.btg(-1445420346));
 			for (int i = 0; i < ain.Count; i++)
 			{
-				if (ain[i].StartsWith(StringLookup.btg(-1445420239), MainForm.aic))
+				if (ain[i].StartsWith(StringLookup.btg(-1445420239), MainForm.ignoreCase))
 				{
 					ain[i] = string.Empty;
 					// Removes the matched section header line and every line after it until the
@@ -839,11 +839,11 @@ public sealed partial class MainForm : Form
 			}
 			for (int i = 0; i < ain.Count; i++)
 			{
-				if (ain[i].StartsWith(StringLookup.btg(-1445420239), MainForm.aic))
+				if (ain[i].StartsWith(StringLookup.btg(-1445420239), MainForm.ignoreCase))
 				{
 					for (int j = 0; j < sectionPrefixes.Count; j++)
 					{
-						if (ain[i].StartsWith(sectionPrefixes[j], MainForm.aic))
+						if (ain[i].StartsWith(sectionPrefixes[j], MainForm.ignoreCase))
 						{
 							ain[i] = string.Empty;
 							// Same section sweep as the branch above, but only for sections whose
@@ -863,28 +863,28 @@ public sealed partial class MainForm : Form
 			sectionPrefixes.Clear();
 		}
 		avo.aei(avo.bvm() + 1);
-		MainForm.SaveList(StringLookup.btg(-1445420109), ref aiq);
+		MainForm.SaveList(StringLookup.btg(-1445420109), ref extraEntries);
 		avo.aei(avo.bvm() + 1);
 		if (MainForm.HasMatchingFile(StringLookup.btg(-1445420115)))
 		{
-			MainForm.SaveList(StringLookup.btg(-1445420115), ref aim);
+			MainForm.SaveList(StringLookup.btg(-1445420115), ref primaryEntries);
 		}
 		avo.aei(avo.bvm() + 1);
-		MainForm.SaveList(StringLookup.btg(-1445420136), ref aio);
+		MainForm.SaveList(StringLookup.btg(-1445420136), ref optionEntries);
 		avo.aei(avo.bvm() + 1);
 		// The first folder is removed when it has no subfolders, even if it still holds files. The
 		// other two are removed only when they have neither subfolders nor files.
-		if (Directory.Exists(aoj + StringLookup.btg(-1445420150)) && Directory.GetDirectories(aoj + StringLookup.btg(-1445420150)).Length < 1)
+		if (Directory.Exists(sourcePath + StringLookup.btg(-1445420150)) && Directory.GetDirectories(sourcePath + StringLookup.btg(-1445420150)).Length < 1)
 		{
-			MainForm.DeleteDirectoryForce(aoj + StringLookup.btg(-1445420150));
+			MainForm.DeleteDirectoryForce(sourcePath + StringLookup.btg(-1445420150));
 		}
-		if (Directory.Exists(aoj + StringLookup.btg(-1445295867)) && Directory.GetDirectories(aoj + StringLookup.btg(-1445295867)).Length == 0 && Directory.GetFiles(aoj + StringLookup.btg(-1445295867)).Length == 0)
+		if (Directory.Exists(sourcePath + StringLookup.btg(-1445295867)) && Directory.GetDirectories(sourcePath + StringLookup.btg(-1445295867)).Length == 0 && Directory.GetFiles(sourcePath + StringLookup.btg(-1445295867)).Length == 0)
 		{
-			MainForm.DeleteDirectoryForce(aoj + StringLookup.btg(-1445295867));
+			MainForm.DeleteDirectoryForce(sourcePath + StringLookup.btg(-1445295867));
 		}
-		if (Directory.Exists(aoj + StringLookup.btg(-1445295754)) && Directory.GetDirectories(aoj + StringLookup.btg(-1445295754)).Length == 0 && Directory.GetFiles(aoj + StringLookup.btg(-1445295754)).Length == 0)
+		if (Directory.Exists(sourcePath + StringLookup.btg(-1445295754)) && Directory.GetDirectories(sourcePath + StringLookup.btg(-1445295754)).Length == 0 && Directory.GetFiles(sourcePath + StringLookup.btg(-1445295754)).Length == 0)
 		{
-			MainForm.DeleteDirectoryForce(aoj + StringLookup.btg(-1445295754));
+			MainForm.DeleteDirectoryForce(sourcePath + StringLookup.btg(-1445295754));
 		}
 		avo.aei(avo.bvm() + 1);
 		entries.Clear();
@@ -898,18 +898,18 @@ public sealed partial class MainForm : Form
 	}
 
     /// <summary>
-    /// Deletes the name from each of the seven folders under aoj. It then removes every copy of it
+    /// Deletes the name from each of the seven folders under sourcePath. It then removes every copy of it
     /// from aih and sets agv only when at least one copy was present.
     /// </summary>
     public static void RemoveEntryFiles(string name)
     {
-        MainForm.DeleteFileIfExists(MainForm.aoj + StringLookup.btg(-1445419323) + name);
-        MainForm.DeleteFileIfExists(MainForm.aoj + StringLookup.btg(-1445419215) + name);
-        MainForm.DeleteFileIfExists(MainForm.aoj + StringLookup.btg(-1445419229) + name);
-        MainForm.DeleteFileIfExists(MainForm.aoj + StringLookup.btg(-1445419246) + name);
-        MainForm.DeleteFileIfExists(MainForm.aoj + StringLookup.btg(-1445419263) + name);
-        MainForm.DeleteFileIfExists(MainForm.aoj + StringLookup.btg(-1445419152) + name);
-        MainForm.DeleteFileIfExists(MainForm.aoj + StringLookup.btg(-1445419161) + name);
+        MainForm.DeleteFileIfExists(MainForm.sourcePath + StringLookup.btg(-1445419323) + name);
+        MainForm.DeleteFileIfExists(MainForm.sourcePath + StringLookup.btg(-1445419215) + name);
+        MainForm.DeleteFileIfExists(MainForm.sourcePath + StringLookup.btg(-1445419229) + name);
+        MainForm.DeleteFileIfExists(MainForm.sourcePath + StringLookup.btg(-1445419246) + name);
+        MainForm.DeleteFileIfExists(MainForm.sourcePath + StringLookup.btg(-1445419263) + name);
+        MainForm.DeleteFileIfExists(MainForm.sourcePath + StringLookup.btg(-1445419152) + name);
+        MainForm.DeleteFileIfExists(MainForm.sourcePath + StringLookup.btg(-1445419161) + name);
         while (MainForm.aih.Contains(name))
         {
             MainForm.agv = true;

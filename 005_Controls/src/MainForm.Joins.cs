@@ -15,7 +15,6 @@ public sealed partial class MainForm : Form
 	static string[] langStrings { get { return textTable; } }
 	static string[] strLabels { get { return textTable; } }
 	internal static string[] LangStrings { get { return textTable; } }
-	string[] amz { get { return textTable; } }
 	string[] stringTable { get { return textTable; } }
 	string[] lang { get { return textTable; } }
 	internal static string[] options { get { return textTable; } }
@@ -71,28 +70,21 @@ public sealed partial class MainForm : Form
 	TreeView trTarget => bfq;
 
 	// ignoreCase (MainForm.cs) is the one declared StringComparison; the slices pass it under these names.
-	internal static StringComparison aic { get { return ignoreCase; } }
 	static StringComparison ignoreCaseComparison { get { return ignoreCase; } }
 	static StringComparison ComparisonType { get { return ignoreCase; } }
 	static StringComparison SC { get { return ignoreCase; } }
 
 	// Lists and folders that one slice fills and another reads, joined by the file key each is
 	// loaded from or saved to (SaveList/ProcessList), by the loader that fills them, or by case.
-	internal static ref StringCollection aim => ref primaryEntries;
-	internal static ref StringCollection aiq => ref extraEntries;
 	internal static ref StringCollection ExtraEntries => ref extraEntries;
-	internal static ref StringCollection aio => ref optionEntries;
 	internal static ref StringCollection layoutLines => ref LayoutLines;
 	internal static ref StringCollection setupLines => ref SetupLines;
 	internal static ref StringCollection linelist => ref fileEntries;
-	ref StringCollection ail => ref secondaryEntries;
 	ref StringCollection recentSources => ref recentSourcePaths;
 	ref StringCollection recentPaths => ref recentSourcePaths;
-	internal static ref string aoj => ref sourcePath;
 	internal static ref string baseDir => ref sourcePath;
 	internal static ref string stagingFolder => ref sourcePath;
 	internal static ref string nLite_WorkingFilesPath => ref sourcePath;
-	internal static ref string anw => ref workingFolder;
 	internal static ref string SourceFolder => ref sourcePath;
 	internal static ref string SourcePath => ref sourcePath;
 	internal static ref string TargetPath => ref sourcePath;
@@ -139,9 +131,6 @@ public sealed partial class MainForm : Form
 	// runs before a burn (eraseBeforeBurn), the erase's end goes on to the references and the burn.
 	ref int radioAction => ref burnMethod;
 	ref bool mGenerateReferences => ref eraseBeforeBurn;
-	// The task page's "Integrate" box: RunUpdate (MainForm.RunUpdate) runs the update queue only while auq is
-	// checked, and chkIntegrate is read only by OnOptionsChanged's "is any task ticked" test (MainForm.Wizard).
-	ref CheckBox auq => ref chkIntegrate;
 	// ApplyOptions (MainForm.Options) copies the run's own preset (textTable[450]) from tRoot, the presets
 	// folder, to nBase + separator + the same names, after moving files of those names there aside. So
 	// nBase is a folder stored without its separator, as sourcePath is, and not the presets folder (the
@@ -189,7 +178,7 @@ public sealed partial class MainForm : Form
 	// LoadNewTweakDefaults (MainForm.Session:523-527) takes each default from the settings list that the
 	// run later writes the same option back to, under the same key:
 	// key -1445434063 with optionsBag's [56] into aie's line (MainForm.RunUpdate:674-681),
-	// key -1445434077 with AppResources' [68] into aik's line (MainForm.ConfigFiles:71-73; ail's too, at :111,
+	// key -1445434077 with AppResources' [68] into aik's line (MainForm.ConfigFiles:71-73; secondaryEntries' too, at :111,
 	// when its file is there), key -1445434106 with optionsBag's [1022] into aip (MainForm.Installation:775-780);
 	// AppResources and Nt are optionsBag too.
 	static ref StringCollection userListSetting => ref aie;
@@ -214,7 +203,7 @@ public sealed partial class MainForm : Form
 	// more group ClearSystemLogs hands to RemoveEntryGroup beside those.
 	void ReportStatus(string section) { ConfigUtil.RemoveEntryGroup(section); }
 	// A string-table text before a step and string.Empty after it (MainForm.InstallPackage:692-697): the status
-	// line, as SetStatusText(amz[867]) ... SetStatusText(String.Empty) around RunTool (MainForm.UpdateQueue:119-121) and
+	// line, as SetStatusText(textTable[867]) ... SetStatusText(String.Empty) around RunTool (MainForm.UpdateQueue:119-121) and
 	// SetStatusText(elems[867]) ... SetStatusText(string.Empty) (MainForm.CompressAndBurn:523, 590).
 	void SetCurrentSection(string text) { SetStatusText(text); }
 }

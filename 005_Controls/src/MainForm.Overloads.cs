@@ -19,13 +19,13 @@ public sealed partial class MainForm : Form
 	bool biz(string package, string source, string target, ref StringCollection lines) { return CopyTreeFiltered(package, source, target); }
 
 	/// <summary>
-	/// Replaces every occurrence of marker in text, compared with aic as MainForm.Installation:785 tests for
+	/// Replaces every occurrence of marker in text, compared with ignoreCase as MainForm.Installation:785 tests for
 	/// it, with replacement (MainForm.Installation:790).
 	/// </summary>
 	static void biz(ref string text, string marker, string replacement)
 	{
 		int position;
-		while (marker.Length > 0 && (position = text.IndexOf(marker, aic)) > -1)
+		while (marker.Length > 0 && (position = text.IndexOf(marker, ignoreCase)) > -1)
 			text = text.Substring(0, position) + replacement + text.Substring(position + marker.Length);
 	}
 
@@ -41,7 +41,7 @@ public sealed partial class MainForm : Form
 	/// <summary>
 	/// The pass over one section of a settings list, after loading (header false: MainForm.ConfigFiles:630-653)
 	/// and before writing (header true: MainForm.RunUpdate:812-835, MainForm.UpdateQueue:749). Repeated entries of
-	/// the section are blanked (the first stays, compared with aic; the writer leaves blank lines
+	/// the section are blanked (the first stays, compared with ignoreCase; the writer leaves blank lines
 	/// out), since the slices add to these sections without testing first (MainForm.RunUpdate:138-168,
 	/// 449-455). With header set, a section that is missing, or was blanked with ConfigUtil.hp
 	/// before (MainForm.UpdateQueue:727, MainForm.ConfigFiles's mirrored branches), is appended as its header, so the
@@ -53,7 +53,7 @@ public sealed partial class MainForm : Form
 		string head = marker + section + StringLookup.btg(-1445281426);
 		int start = -1;
 		for (int i = 0; i < lines.Count && start < 0; i++)
-			if (lines[i].StartsWith(head, aic))
+			if (lines[i].StartsWith(head, ignoreCase))
 				start = i;
 		if (start < 0)
 		{
@@ -67,7 +67,7 @@ public sealed partial class MainForm : Form
 			string entry = lines[i].Trim();
 			bool repeated = false;
 			foreach (string earlier in seen)
-				if (earlier.Equals(entry, aic))
+				if (earlier.Equals(entry, ignoreCase))
 					repeated = true;
 			if (repeated)
 				lines[i] = string.Empty;
@@ -78,14 +78,14 @@ public sealed partial class MainForm : Form
 
 	/// <summary>
 	/// One top-level file of an update package into the source (MainForm.UpdateQueue:279): the file step of
-	/// CopyTreeFiltered with anw as the target, the folder the package's subfolders go to
+	/// CopyTreeFiltered with workingFolder as the target, the folder the package's subfolders go to
 	/// (MainForm.UpdateQueue:247). False only when DecideFileCopy answers Abort.
 	/// </summary>
 	bool biz(string package, FileInfo file)
 	{
-		CopyDecision decision = DecideFileCopy(package, file.FullName, anw);
+		CopyDecision decision = DecideFileCopy(package, file.FullName, workingFolder);
 		if (decision == CopyDecision.Copy)
-			file.CopyTo(Path.Combine(anw, file.Name), true);
+			file.CopyTo(Path.Combine(workingFolder, file.Name), true);
 		return decision != CopyDecision.Abort;
 	}
 }

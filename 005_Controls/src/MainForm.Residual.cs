@@ -52,7 +52,7 @@ public sealed partial class MainForm : Form
 
 	// ConfigUtil.ApplyOptions:662 and ConfigUtil.Writer:788 end the same step with the same key (-1445268865) under
 	// RemoveEntryFiles and AppendCommand. Both take a file name (a section taken from scriptLines, MainForm.Installation:408's
-	// prefixes from aiu); RemoveEntryFiles (MainForm.Installation) removes that name from the seven folders under aoj.
+	// prefixes from aiu); RemoveEntryFiles (MainForm.Installation) removes that name from the seven folders under sourcePath.
 	internal static void AppendCommand(string name) { RemoveEntryFiles(name); }
 
 	/// <summary>
@@ -91,7 +91,7 @@ public sealed partial class MainForm : Form
 	internal static void bjd(string key, ref StringCollection lines)
 	{
 		for (int i = lines.Count - 1; i >= 0; i--)
-			if (lines[i].StartsWith(key + equalsSign, aic) || lines[i].StartsWith(key + space, aic))
+			if (lines[i].StartsWith(key + equalsSign, ignoreCase) || lines[i].StartsWith(key + space, ignoreCase))
 				lines.RemoveAt(i);
 	}
 
@@ -106,7 +106,7 @@ public sealed partial class MainForm : Form
 		ProcessList(path, ref lines);
 		for (int i = 0; i < lines.Count; i++)
 			foreach (string entry in entries)
-				if (lines[i].StartsWith(entry, aic))
+				if (lines[i].StartsWith(entry, ignoreCase))
 				{
 					lines[i] = string.Empty;
 					break;
@@ -130,7 +130,7 @@ public sealed partial class MainForm : Form
 
 	// Read by ConfigUtil. workFolder: ConfigUtil.Writer deletes its subfolders with DeleteDirectoryForce as
 	// ConfigUtil.cs and .CleanupPasses do under TargetPath and nLite_WorkingFilesPath, and lists the source's
-	// packed files in it: the working copy of the source, sourcePath (= aoj). Linked by kind (no key
+	// packed files in it: the working copy of the source, sourcePath. Linked by kind (no key
 	// is shared).
 	internal static string workFolder => sourcePath;
 	// SourceBuild is the loaded source's build, as targetBuild that the other slices gate on;
@@ -142,7 +142,7 @@ public sealed partial class MainForm : Form
 	// Set or filled by ConfigUtil only (ConfigUtil.Writer:51, .Cleanups:467, .Filters:36); nothing reads them back.
 	internal static bool freeMode, userTracesCleared;
 	internal static StringCollection messages = new StringCollection();
-	// ItemPickerForm searches the file lists with it: the one declared comparison (as aic, SC).
+	// ItemPickerForm searches the file lists with it: the one declared comparison (as ignoreCase, SC).
 	internal static StringComparison Culture => ignoreCase;
 
 	/// <summary>

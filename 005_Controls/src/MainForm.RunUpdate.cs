@@ -39,7 +39,7 @@ public sealed partial class MainForm : Form
 
             // A marker file is created at the start and deleted near the end. If the run throws in
             // between, the marker stays behind.
-            using (TextWriter textWriter = File.CreateText(anw + StringLookup.btg(-1445407719)))
+            using (TextWriter textWriter = File.CreateText(workingFolder + StringLookup.btg(-1445407719)))
             {
                 textWriter.WriteLine(StringLookup.btg(-1445407733));
             }
@@ -47,7 +47,7 @@ public sealed partial class MainForm : Form
             // The checkbox helper runs first. The count tests are only evaluated when it returns
             // true.
             bool isNLiteDropAutoruns = biz(ref aui) && ( (fileListEnabled && fileListCount > 0) || aqx );
-            bool nLiteDropDrivers = biz(ref auq) && afk.Length > 0;
+            bool nLiteDropDrivers = biz(ref chkIntegrate) && afk.Length > 0;
 
             if (nLiteDropDrivers || isNLiteDropAutoruns)
             {
@@ -95,9 +95,9 @@ public sealed partial class MainForm : Form
                 }
             }
 
-            if (ahe && Directory.Exists(anw + StringLookup.btg(-1445416396)))
+            if (ahe && Directory.Exists(workingFolder + StringLookup.btg(-1445416396)))
             {
-                foreach (string infFile in Directory.GetFiles(anw + StringLookup.btg(-1445416396), StringLookup.btg(-1445403697)))
+                foreach (string infFile in Directory.GetFiles(workingFolder + StringLookup.btg(-1445416396), StringLookup.btg(-1445403697)))
                 {
                     DeleteFileIfExists(infFile);
                 }
@@ -125,15 +125,15 @@ public sealed partial class MainForm : Form
 
             if (ahg || aht)
             {
-                if (File.Exists(anw + StringLookup.btg(-1445407677)) == false)
+                if (File.Exists(workingFolder + StringLookup.btg(-1445407677)) == false)
                 {
                     CopyFileWithFallback(StringLookup.btg(-1445293066));
                     // The attribute is cleared first, because File.Move and later edits can fail
                     // on a read-only or hidden file.
-                    File.SetAttributes(aoj + StringLookup.btg(-1445407555), FileAttributes.Normal);
-                    File.Move(aoj + StringLookup.btg(-1445407555), aoj + StringLookup.btg(-1445407575));
+                    File.SetAttributes(sourcePath + StringLookup.btg(-1445407555), FileAttributes.Normal);
+                    File.Move(sourcePath + StringLookup.btg(-1445407555), sourcePath + StringLookup.btg(-1445407575));
                     ApplyPendingFile(StringLookup.btg(-1445407612));
-                    DeleteFileIfExists(aoj + StringLookup.btg(-1445407575));
+                    DeleteFileIfExists(sourcePath + StringLookup.btg(-1445407575));
                     biz(StringLookup.btg(-1445407498), ref aif, StringLookup.btg(-1445417558));
                     biz(StringLookup.btg(-1445407517), ref aie, StringLookup.btg(-1445417535));
                     biz(StringLookup.btg(-1445407538), ref aie, StringLookup.btg(-1445418384));
@@ -141,28 +141,28 @@ public sealed partial class MainForm : Form
                 else
                 {
                     CopyFileWithFallback(StringLookup.btg(-1445407612));
-                    Version existingVersion = biz(aoj + StringLookup.btg(-1445407575));
-                    DeleteFileIfExists(aoj + StringLookup.btg(-1445407575));
+                    Version existingVersion = biz(sourcePath + StringLookup.btg(-1445407575));
+                    DeleteFileIfExists(sourcePath + StringLookup.btg(-1445407575));
                     CopyFileWithFallback(StringLookup.btg(-1445293066));
-                    Version newVersion = biz(aoj + StringLookup.btg(-1445407555));
+                    Version newVersion = biz(sourcePath + StringLookup.btg(-1445407555));
                     // The existing copy is replaced only by a strictly newer version. For an equal
                     // or older version, only the extracted copy is deleted afterwards.
                     if (newVersion > existingVersion)
                     {
-                        DeleteFileIfExists(anw + StringLookup.btg(-1445407451));
-                        File.SetAttributes(aoj + StringLookup.btg(-1445407555), FileAttributes.Normal);
-                        File.Move(aoj + StringLookup.btg(-1445407555), aoj + StringLookup.btg(-1445407575));
+                        DeleteFileIfExists(workingFolder + StringLookup.btg(-1445407451));
+                        File.SetAttributes(sourcePath + StringLookup.btg(-1445407555), FileAttributes.Normal);
+                        File.Move(sourcePath + StringLookup.btg(-1445407555), sourcePath + StringLookup.btg(-1445407575));
                         ApplyPendingFile(StringLookup.btg(-1445407612));
-                        DeleteFileIfExists(aoj + StringLookup.btg(-1445407575));
+                        DeleteFileIfExists(sourcePath + StringLookup.btg(-1445407575));
                     }
-                    DeleteFileIfExists(aoj + StringLookup.btg(-1445407555));
+                    DeleteFileIfExists(sourcePath + StringLookup.btg(-1445407555));
                 }
-                if (File.Exists(anw + StringLookup.btg(-1445407465)) == false)
+                if (File.Exists(workingFolder + StringLookup.btg(-1445407465)) == false)
                 {
                     CopyFileWithFallback(StringLookup.btg(-1445443417));
-                    File.Move(aoj + StringLookup.btg(-1445407487), aoj + StringLookup.btg(-1445407363));
+                    File.Move(sourcePath + StringLookup.btg(-1445407487), sourcePath + StringLookup.btg(-1445407363));
                     ApplyPendingFile(StringLookup.btg(-1445407384));
-                    DeleteFileIfExists(aoj + StringLookup.btg(-1445407363));
+                    DeleteFileIfExists(sourcePath + StringLookup.btg(-1445407363));
                     biz(StringLookup.btg(-1445407398), ref aif, StringLookup.btg(-1445417558));
                     biz(StringLookup.btg(-1445407305), ref aie, StringLookup.btg(-1445417535));
                     biz(StringLookup.btg(-1445407342), ref aie, StringLookup.btg(-1445418384));
@@ -175,11 +175,11 @@ public sealed partial class MainForm : Form
                     // Otherwise the present copy is left as is.
                     if (!entries.Contains(aou))
                     {
-                        DeleteFileIfExists(anw + StringLookup.btg(-1445407351));
+                        DeleteFileIfExists(workingFolder + StringLookup.btg(-1445407351));
                         CopyFileWithFallback(StringLookup.btg(-1445443417));
-                        File.Move(aoj + StringLookup.btg(-1445407487), aoj + StringLookup.btg(-1445407363));
+                        File.Move(sourcePath + StringLookup.btg(-1445407487), sourcePath + StringLookup.btg(-1445407363));
                         ApplyPendingFile(StringLookup.btg(-1445407384));
-                        DeleteFileIfExists(aoj + StringLookup.btg(-1445407363));
+                        DeleteFileIfExists(sourcePath + StringLookup.btg(-1445407363));
                     }
                 }
             }
@@ -188,7 +188,7 @@ public sealed partial class MainForm : Form
                 bkg();
             }
             // Errors from bjz are reported to the user and do not stop the remaining steps.
-            if (biz(optionsBag, amz[410]) && ayo.Checked)
+            if (biz(optionsBag, textTable[410]) && ayo.Checked)
             {
                 try
                 {
@@ -196,13 +196,13 @@ public sealed partial class MainForm : Form
                 }
                 catch (Exception ex)
                 {
-                    MessageBox.Show(Owner, ex.Message, amz[624], MessageBoxButtons.OK, MessageBoxIcon.Hand);
+                    MessageBox.Show(Owner, ex.Message, textTable[624], MessageBoxButtons.OK, MessageBoxIcon.Hand);
                 }
             }
-            if (biz(optionsBag, amz[1487]) && ayo.Checked)
+            if (biz(optionsBag, textTable[1487]) && ayo.Checked)
             {
-                DeleteMatchingFiles(aoj + StringLookup.btg(-1445455724));
-                DeleteMatchingFiles(aoj + StringLookup.btg(-1445315225));
+                DeleteMatchingFiles(sourcePath + StringLookup.btg(-1445455724));
+                DeleteMatchingFiles(sourcePath + StringLookup.btg(-1445315225));
             }
             // ahk is set here and read later to decide the extra entries and bjt. Any of these
             // conditions triggers the installation step.
@@ -213,7 +213,7 @@ public sealed partial class MainForm : Form
             }
             // In one branch the helper files are processed with PrepareFolderFiles, in the other with CompressFolderToCab. The
             // same fixed names and every name in aiy are included either way.
-            if (biz(optionsBag, amz[1486]) && ayo.Checked)
+            if (biz(optionsBag, textTable[1486]) && ayo.Checked)
             {
                 foreach (string fileName in aiy)
                 {
@@ -260,7 +260,7 @@ public sealed partial class MainForm : Form
                 SetEntryMode(aqu + StringLookup.btg(-1445408063), 5);
                 SetEntryMode(aqu + StringLookup.btg(-1445407974), 5);
             }
-            if (aue.Checked && auj.Checked && Directory.Exists(anw + StringLookup.btg(-1445407907)))
+            if (aue.Checked && auj.Checked && Directory.Exists(workingFolder + StringLookup.btg(-1445407907)))
             {
                 ConfigUtil.iq(StringLookup.btg(-1445407935));
                 SetEntryMode(StringLookup.btg(-1445407814), 1);
@@ -286,9 +286,9 @@ public sealed partial class MainForm : Form
                         else if (azd.bzp(node) == NodeKind.NodeCheckState.Checked)
                         {
                             // This node kind gets a composed entry instead of its own brf() value.
-                            if (node.bqz().Equals(amz[1730]))
+                            if (node.bqz().Equals(textTable[1730]))
                             {
-                                SetEntryMode(StringLookup.btg(-1445407804) + amz[50] + StringLookup.btg(-1445408646), node.bqy());
+                                SetEntryMode(StringLookup.btg(-1445407804) + textTable[50] + StringLookup.btg(-1445408646), node.bqy());
                             }
                             else
                             {
@@ -310,9 +310,9 @@ public sealed partial class MainForm : Form
                         foreach (object obj in ayv.Items)
                         {
                             ListEntry2 value = (ListEntry2)obj;
-                            // Entries whose zw() equals amz[549] are skipped. All others get both
+                            // Entries whose zw() equals textTable[549] are skipped. All others get both
                             // an added entry and a line in the file.
-                            if (value.zw().Equals(amz[549]) == false)
+                            if (value.zw().Equals(textTable[549]) == false)
                             {
                                 SetEntryMode(StringLookup.btg(-1445408664) + value.zu() + StringLookup.btg(-1445408677) + StatusTextFor(value.zw()), 1);
                                 biz(value.zu() + comma + StatusTextFor(value.zw()) + StringLookup.btg(-1445281771), ref destination3, StringLookup.btg(-1445398060));
@@ -322,11 +322,11 @@ public sealed partial class MainForm : Form
                     }
                 }
             }
-            if (File.Exists(anw + StringLookup.btg(-1445408577)))
+            if (File.Exists(workingFolder + StringLookup.btg(-1445408577)))
             {
                 SetEntryMode(aqu + StringLookup.btg(-1445408599), 5);
             }
-            if (File.Exists(anw + StringLookup.btg(-1445408549)))
+            if (File.Exists(workingFolder + StringLookup.btg(-1445408549)))
             {
                 SetEntryMode(aqu + StringLookup.btg(-1445408459), 5);
             }
@@ -339,7 +339,7 @@ public sealed partial class MainForm : Form
                 bool flag = false;
                 // FileMode.Create truncates any earlier file. Encoding.Unicode writes UTF-16
                 // little-endian with a byte order mark.
-                using (StreamWriter streamWriter = new StreamWriter(new FileStream(aoj + StringLookup.btg(-1445408296), FileMode.Create), Encoding.Unicode))
+                using (StreamWriter streamWriter = new StreamWriter(new FileStream(sourcePath + StringLookup.btg(-1445408296), FileMode.Create), Encoding.Unicode))
                 {
                     streamWriter.WriteLine(StringLookup.btg(-1445277592));
                     streamWriter.WriteLine(StringLookup.btg(-1445408311));
@@ -406,7 +406,7 @@ public sealed partial class MainForm : Form
                             // flag is set if any line in ajp or ajq contains the marker. It is not
                             // reset between the two loops, so a hit in ajp also triggers the extra
                             // entry inside the ajq block.
-                            if (line.IndexOf(StringLookup.btg(-1445404746), aic) > -1)
+                            if (line.IndexOf(StringLookup.btg(-1445404746), ignoreCase) > -1)
                             {
                                 flag = true;
                             }
@@ -418,7 +418,7 @@ public sealed partial class MainForm : Form
                         streamWriter.WriteLine(StringLookup.btg(-1445404764));
                         foreach (string line in ajq)
                         {
-                            if (line.IndexOf(StringLookup.btg(-1445404746), aic) > -1)
+                            if (line.IndexOf(StringLookup.btg(-1445404746), ignoreCase) > -1)
                             {
                                 flag = true;
                             }
@@ -453,7 +453,7 @@ public sealed partial class MainForm : Form
                     biz(StringLookup.btg(-1445405666), ref aif, StringLookup.btg(-1445417558));
                     biz(StringLookup.btg(-1445405685), ref aie, StringLookup.btg(-1445417535));
                     biz(StringLookup.btg(-1445405611), ref aie, StringLookup.btg(-1445418384));
-                    DeleteFileIfExists(anw + StringLookup.btg(-1445405620));
+                    DeleteFileIfExists(workingFolder + StringLookup.btg(-1445405620));
                     // The loop repeats until the source file exists, which is then copied, or the
                     // user picks Cancel. Cancel ends the whole process with exit code 1.
                     DialogResult result = DialogResult.Retry;
@@ -463,12 +463,12 @@ public sealed partial class MainForm : Form
                         {
                             // File.Copy without overwrite throws if the target already exists. The
                             // delete just above removes a file in that folder first.
-                            File.Copy(aop + StringLookup.btg(-1445405506), anw + StringLookup.btg(-1445405527));
+                            File.Copy(aop + StringLookup.btg(-1445405506), workingFolder + StringLookup.btg(-1445405527));
                             result = DialogResult.Yes;
                         }
                         else
                         {
-                            result = MessageBox.Show(Owner, StringLookup.btg(-1445405541), amz[624], MessageBoxButtons.RetryCancel, MessageBoxIcon.Hand);
+                            result = MessageBox.Show(Owner, StringLookup.btg(-1445405541), textTable[624], MessageBoxButtons.RetryCancel, MessageBoxIcon.Hand);
                         }
                     }
                     if (result == DialogResult.Cancel)
@@ -502,35 +502,35 @@ public sealed partial class MainForm : Form
                 {
                     bhv.Invoke(new SetEnabledDelegate(biz), new object[] { bhv, true });
 
-                    avo.Invoke(new SetTextDelegate(biz), new object[] { avo, amz[1201] });
+                    avo.Invoke(new SetTextDelegate(biz), new object[] { avo, textTable[1201] });
                     avo.aej(avo.bvr() + 1);
 
-                    if (Directory.Exists(aoj + StringLookup.btg(-1445455204)))
+                    if (Directory.Exists(sourcePath + StringLookup.btg(-1445455204)))
                     {
                         avo.aej(avo.bvr() + 1);
                     }
 
-                    if (Directory.Exists(aoj + StringLookup.btg(-1445455112)))
+                    if (Directory.Exists(sourcePath + StringLookup.btg(-1445455112)))
                     {
                         avo.aej(avo.bvr() + 1);
                     }
 
-                    if (Directory.Exists(aoj + StringLookup.btg(-1445455122)))
+                    if (Directory.Exists(sourcePath + StringLookup.btg(-1445455122)))
                     {
                         avo.aej(avo.bvr() + 1);
                     }
 
-                    if (Directory.Exists(aoj + StringLookup.btg(-1445455140)))
+                    if (Directory.Exists(sourcePath + StringLookup.btg(-1445455140)))
                     {
                         avo.aej(avo.bvr() + 1);
                     }
 
-                    if (Directory.Exists(aoj + StringLookup.btg(-1445455166)))
+                    if (Directory.Exists(sourcePath + StringLookup.btg(-1445455166)))
                     {
                         avo.aej(avo.bvr() + 1);
                     }
 
-                    if (Directory.Exists(aoj + StringLookup.btg(-1445455056)))
+                    if (Directory.Exists(sourcePath + StringLookup.btg(-1445455056)))
                     {
                         avo.aej(avo.bvr() + 1);
                     }
@@ -554,7 +554,7 @@ public sealed partial class MainForm : Form
                     // silently. Any other exception is shown to the user, and the run continues.
                     if (!ex3.GetBaseException().GetType().Name.Equals(StringLookup.btg(-1445434156)))
                     {
-                        MessageBox.Show(Owner, ex3.Message, amz[624], MessageBoxButtons.OK, MessageBoxIcon.Hand);
+                        MessageBox.Show(Owner, ex3.Message, textTable[624], MessageBoxButtons.OK, MessageBoxIcon.Hand);
                     }
                 }
             }
@@ -588,37 +588,37 @@ public sealed partial class MainForm : Form
                     {
                         if (ahg)
                         {
-                            if (line.StartsWith(StringLookup.btg(-1445407050)) && !IsOptionSet(ref amz[307]) && aid.Contains(StringLookup.btg(-1445407050)))
+                            if (line.StartsWith(StringLookup.btg(-1445407050)) && !IsOptionSet(ref textTable[307]) && aid.Contains(StringLookup.btg(-1445407050)))
                             {
                                 aie.Add(StringLookup.btg(-1445405212));
                                 continue;
                             }
-                            if (line.StartsWith(StringLookup.btg(-1445410613)) && IsOptionSet(ref amz[307]) && !IsOptionSet(ref amz[1437]))
+                            if (line.StartsWith(StringLookup.btg(-1445410613)) && IsOptionSet(ref textTable[307]) && !IsOptionSet(ref textTable[1437]))
                             {
                                 aie.Add(StringLookup.btg(-1445405241));
                                 continue;
                             }
-                            if (line.StartsWith(StringLookup.btg(-1445265945)) && HasComponent(ref amz[259]))
+                            if (line.StartsWith(StringLookup.btg(-1445265945)) && HasComponent(ref textTable[259]))
                             {
                                 aie.Add(StringLookup.btg(-1445406163));
                                 continue;
                             }
-                            if (line.StartsWith(StringLookup.btg(-1445265967)) && HasComponent(ref amz[259]))
+                            if (line.StartsWith(StringLookup.btg(-1445265967)) && HasComponent(ref textTable[259]))
                             {
                                 aie.Add(StringLookup.btg(-1445406200));
                                 continue;
                             }
-                            if (line.StartsWith(StringLookup.btg(-1445406101)) && HasComponent(ref amz[259]))
+                            if (line.StartsWith(StringLookup.btg(-1445406101)) && HasComponent(ref textTable[259]))
                             {
                                 aie.Add(StringLookup.btg(-1445406138));
                                 continue;
                             }
-                            if (line.StartsWith(StringLookup.btg(-1445406057)) && HasComponent(ref amz[259]))
+                            if (line.StartsWith(StringLookup.btg(-1445406057)) && HasComponent(ref textTable[259]))
                             {
                                 aie.Add(StringLookup.btg(-1445406077));
                                 continue;
                             }
-                            if (line.StartsWith(StringLookup.btg(-1445287793)) && IsOptionSet(ref amz[207]) && HasComponent(ref amz[291]))
+                            if (line.StartsWith(StringLookup.btg(-1445287793)) && IsOptionSet(ref textTable[207]) && HasComponent(ref textTable[291]))
                             {
                                 aie.Add(StringLookup.btg(-1445405987));
                                 continue;
@@ -626,11 +626,11 @@ public sealed partial class MainForm : Form
                             if (line.StartsWith(StringLookup.btg(-1445405893)))
                             {
                                 aie.Add(amk[index]);
-                                if (IsOptionSet(ref amz[307]) && !IsOptionSet(ref amz[1437]) && targetBuild >= apc)
+                                if (IsOptionSet(ref textTable[307]) && !IsOptionSet(ref textTable[1437]) && targetBuild >= apc)
                                 {
                                     aie.Add(StringLookup.btg(-1445405924));
                                 }
-                                if (HasComponent(ref amz[291]) && IsOptionSet(ref amz[207]))
+                                if (HasComponent(ref textTable[291]) && IsOptionSet(ref textTable[207]))
                                 {
                                     aie.Add(StringLookup.btg(-1445405829));
                                 }
@@ -641,13 +641,13 @@ public sealed partial class MainForm : Form
                                 aie.Add(StringLookup.btg(-1445405879));
                                 continue;
                             }
-                            if (line.StartsWith(StringLookup.btg(-1445445426), aic) && HasComponent(ref amz[327]))
+                            if (line.StartsWith(StringLookup.btg(-1445445426), ignoreCase) && HasComponent(ref textTable[327]))
                             {
                                 aii.Add(StringLookup.btg(-1445445426));
                                 aie.Add(StringLookup.btg(-1445405804));
                                 continue;
                             }
-                            if (line.StartsWith(StringLookup.btg(-1445405705)) && HasComponent(ref amz[327]))
+                            if (line.StartsWith(StringLookup.btg(-1445405705)) && HasComponent(ref textTable[327]))
                             {
                                 aie.Add(StringLookup.btg(-1445405725));
                                 continue;
@@ -655,12 +655,12 @@ public sealed partial class MainForm : Form
                         }
                         if (ayo.Checked)
                         {
-                            if (line.StartsWith(StringLookup.btg(-1445406658)) && !biz(optionsBag, amz[93]))
+                            if (line.StartsWith(StringLookup.btg(-1445406658)) && !biz(optionsBag, textTable[93]))
                             {
                                 aie.Add(StringLookup.btg(-1445406677));
                                 continue;
                             }
-                            if (!biz(optionsBag, amz[408]))
+                            if (!biz(optionsBag, textTable[408]))
                             {
                                 if (line.StartsWith(StringLookup.btg(-1445406709)) || line.StartsWith(StringLookup.btg(-1445406617)) || line.StartsWith(StringLookup.btg(-1445406628)) || line.StartsWith(StringLookup.btg(-1445406648)) || line.StartsWith(StringLookup.btg(-1445406556)) || line.StartsWith(StringLookup.btg(-1445406569)) || line.StartsWith(StringLookup.btg(-1445406591)) || line.StartsWith(StringLookup.btg(-1445406493)))
                                 {
@@ -676,7 +676,7 @@ public sealed partial class MainForm : Form
                                 // Spaces become underscores so the value stays one token. An empty
                                 // or whitespace-only value falls through and keeps the original
                                 // line.
-                                string displayVersion = ((string)optionsBag.vk(amz[56])).Trim().Replace(' ', '_');
+                                string displayVersion = ((string)optionsBag.vk(textTable[56])).Trim().Replace(' ', '_');
                                 if (displayVersion.Length > 0)
                                 {
                                     aie.Add(StringLookup.btg(-1445406513) + displayVersion);
@@ -687,13 +687,13 @@ public sealed partial class MainForm : Form
                         aie.Add(amk[index]);
                     }
                 }
-                if (biz(optionsBag, amz[957]) && ayo.Checked)
+                if (biz(optionsBag, textTable[957]) && ayo.Checked)
                 {
                     bkh();
                 }
                 for (int fileIndex = 0; fileIndex < aig.Count; fileIndex++)
                 {
-                    if (aig[fileIndex].StartsWith(StringLookup.btg(-1445287734), aic) && aig[fileIndex].EndsWith(StringLookup.btg(-1445284423), aic))
+                    if (aig[fileIndex].StartsWith(StringLookup.btg(-1445287734), ignoreCase) && aig[fileIndex].EndsWith(StringLookup.btg(-1445284423), ignoreCase))
                     {
                         // Only the text after the first comma separator is kept. Names without a
                         // separator are used whole.
@@ -716,7 +716,7 @@ public sealed partial class MainForm : Form
                         AddUniqueEntry(entry);
                     }
                 }
-                if (IsOptionSet(ref amz[267]) && HasMatchingFile(StringLookup.btg(-1445406341)))
+                if (IsOptionSet(ref textTable[267]) && HasMatchingFile(StringLookup.btg(-1445406341)))
                 {
                     biz(StringLookup.btg(-1445406378), ref destination5);
                     foreach (string entry in GetSectionLines(ref destination5, StringLookup.btg(-1445406399)))
@@ -733,7 +733,7 @@ public sealed partial class MainForm : Form
                         }
                     }
                 }
-                if (IsOptionSet(ref amz[299]) && HasMatchingFile(StringLookup.btg(-1445277681)))
+                if (IsOptionSet(ref textTable[299]) && HasMatchingFile(StringLookup.btg(-1445277681)))
                 {
                     biz(StringLookup.btg(-1445406276), ref destination5);
                     foreach (string entry in GetSectionLines(ref destination5, StringLookup.btg(-1445406292)))
@@ -741,7 +741,7 @@ public sealed partial class MainForm : Form
                         AddUniqueEntry(entry);
                     }
                 }
-                if (IsOptionSet(ref amz[1437]))
+                if (IsOptionSet(ref textTable[1437]))
                 {
                     if (HasMatchingFile(StringLookup.btg(-1445406317)))
                     {
@@ -790,14 +790,14 @@ public sealed partial class MainForm : Form
                     }
                 }
                 // Snapshot of the section after the rewrite. Every key collected in akx that no
-                // existing entry starts with (compared with aic) is appended once.
+                // existing entry starts with (compared with ignoreCase) is appended once.
                 string[] existingEntries = GetSectionLines(ref aie, StringLookup.btg(-1445418384));
                 foreach (string requiredEntry in akx)
                 {
                     bool found = false;
                     foreach (string existingEntry in existingEntries)
                     {
-                        if (existingEntry.StartsWith(requiredEntry, aic))
+                        if (existingEntry.StartsWith(requiredEntry, ignoreCase))
                         {
                             found = true;
                         }
@@ -823,7 +823,7 @@ public sealed partial class MainForm : Form
                 {
                     // Only the matching entry is replaced, and only when the optionsBag check fails and
                     // ayo is checked. All other entries keep their order.
-                    if (entry.StartsWith(StringLookup.btg(-1445386722), aic) && !biz(optionsBag, amz[93]) && ayo.Checked)
+                    if (entry.StartsWith(StringLookup.btg(-1445386722), ignoreCase) && !biz(optionsBag, textTable[93]) && ayo.Checked)
                     {
                         aif.Add(StringLookup.btg(-1445386742));
                     }
@@ -851,7 +851,7 @@ public sealed partial class MainForm : Form
             }
             if (HasMatchingFile(StringLookup.btg(-1445420710)))
             {
-                SaveList(StringLookup.btg(-1445420710), ref ail);
+                SaveList(StringLookup.btg(-1445420710), ref secondaryEntries);
             }
             SaveList(StringLookup.btg(-1445418400), ref aip);
             SaveList(StringLookup.btg(-1445418588), ref aik);
@@ -860,9 +860,9 @@ public sealed partial class MainForm : Form
                 if (aii.Count > 0 || aiu.Count > 0)
                 {
                     FileList.va(aos);
-                    // The full path is built from aoj, the separator and aos. It is also the path
+                    // The full path is built from sourcePath, the separator and aos. It is also the path
                     // the file is extracted to when missing.
-                    string targetPath = string.Concat(aoj, System.IO.Path.DirectorySeparatorChar, aos);
+                    string targetPath = string.Concat(sourcePath, System.IO.Path.DirectorySeparatorChar, aos);
                     if (!File.Exists(targetPath))
                     {
                         CopyFileWithFallback(aos);
@@ -887,9 +887,9 @@ public sealed partial class MainForm : Form
             }
             avo.aei(avo.bvm() + 1);
             // Runs only when ahf is set, the folder exists and targetBuild is at least apd.
-            if (ahf && Directory.Exists(anw + StringLookup.btg(-1445424115)) && targetBuild >= apd)
+            if (ahf && Directory.Exists(workingFolder + StringLookup.btg(-1445424115)) && targetBuild >= apd)
             {
-                byk(anw + StringLookup.btg(-1445424115));
+                byk(workingFolder + StringLookup.btg(-1445424115));
             }
             avo.aei(avo.bvm() + 1);
 
@@ -898,30 +898,30 @@ public sealed partial class MainForm : Form
 
             // This removes the marker written at the start. Everything after this line is
             // interface and summary work.
-            DeleteFileIfExists(anw + StringLookup.btg(-1445407719));
+            DeleteFileIfExists(workingFolder + StringLookup.btg(-1445407719));
 
             biz(false);
             avo.aei(avo.bvm() + 1);
 
             // The summary begins with the label from node 6 of bfq. Folder sizes and the net
             // change are appended in that order.
-            string summary = amz[113] + space + ((LabelProvider)bfq.Nodes[6]).Value;
+            string summary = textTable[113] + space + ((LabelProvider)bfq.Nodes[6]).Value;
             double firstFolderSize = 0.0; double secondFolderSize = 0.0;
-            if (Directory.Exists(anw + StringLookup.btg(-1445455277)))
+            if (Directory.Exists(workingFolder + StringLookup.btg(-1445455277)))
             {
-                firstFolderSize = biz(new DirectoryInfo(anw + StringLookup.btg(-1445455277)));
-                summary = string.Concat(summary, StringLookup.btg(-1445233652), amz[1582], space, firstFolderSize.ToString(StringLookup.btg(-1445455066)), amz[473]);
+                firstFolderSize = biz(new DirectoryInfo(workingFolder + StringLookup.btg(-1445455277)));
+                summary = string.Concat(summary, StringLookup.btg(-1445233652), textTable[1582], space, firstFolderSize.ToString(StringLookup.btg(-1445455066)), textTable[473]);
             }
-            if (Directory.Exists(anw + StringLookup.btg(-1445455058)))
+            if (Directory.Exists(workingFolder + StringLookup.btg(-1445455058)))
             {
-                secondFolderSize = biz(new DirectoryInfo(anw + StringLookup.btg(-1445455058)));
+                secondFolderSize = biz(new DirectoryInfo(workingFolder + StringLookup.btg(-1445455058)));
                 // When the first folder was absent or measured 0.0, one extra separator is added
                 // before the second folder's entry.
                 if (firstFolderSize == 0.0)
                 {
                     summary += StringLookup.btg(-1445439494);
                 }
-                summary = string.Concat(summary, StringLookup.btg(-1445439494), amz[1581], space, secondFolderSize.ToString(StringLookup.btg(-1445455066)), amz[473]);
+                summary = string.Concat(summary, StringLookup.btg(-1445439494), textTable[1581], space, secondFolderSize.ToString(StringLookup.btg(-1445455066)), textTable[473]);
             }
             // Net size change: agb minus the old total (aga) plus how much each measured folder
             // grew from its baseline (apv, apw). For example, agb=600, aga=500, first=120,
@@ -933,13 +933,13 @@ public sealed partial class MainForm : Form
             {
                 if (sizeDifference > 0.0)
                 {
-                    summary = string.Concat(summary, StringLookup.btg(-1445233652), amz[114], space, sizeDifference.ToString(StringLookup.btg(-1445455066)));
+                    summary = string.Concat(summary, StringLookup.btg(-1445233652), textTable[114], space, sizeDifference.ToString(StringLookup.btg(-1445455066)));
                 }
                 else
                 {
-                    summary = string.Concat(summary, StringLookup.btg(-1445233652), amz[1580], space, (sizeDifference * -1.0).ToString(StringLookup.btg(-1445455066)));
+                    summary = string.Concat(summary, StringLookup.btg(-1445233652), textTable[1580], space, (sizeDifference * -1.0).ToString(StringLookup.btg(-1445455066)));
                 }
-                summary += amz[473];
+                summary += textTable[473];
             }
             summary += dot;
             SetStatusText(summary);

@@ -98,7 +98,7 @@ public sealed partial class MainForm : Form
 	}
 
 	/// <summary>
-	/// The status line of the process page (lMessage), set from any thread: slot amz[867]/elems[867]
+	/// The status line of the process page (lMessage), set from any thread: slot textTable[867]/elems[867]
 	/// around the same tool run (MainForm.UpdateQueue:119, MainForm.CompressAndBurn:523).
 	/// </summary>
 	void SetStatusText(string text)
@@ -167,8 +167,8 @@ public sealed partial class MainForm : Form
 	static char MulticharChar => space;
 	// MainForm.RunUpdate:972's Invoke target; its own-thread branch calls aur.c(value), the wizard's GoToPage.
 	void bja(int page) { wizard.GoToPage(page); }
-	// CopyFileWithFallback (MainForm.ConfigFiles) hands a packed file and aoj to bja where it needs the file
-	// unpacked into aoj: ExtractCab(cabFile, folder).
+	// CopyFileWithFallback (MainForm.ConfigFiles) hands a packed file and sourcePath to bja where it needs the file
+	// unpacked into sourcePath: ExtractCab(cabFile, folder).
 	static void bja(string cabFile, string folder) { ExtractCab(cabFile, folder); }
 	// MainForm.UpdateQueue:172 reads the unpacked file into a list with the read-lines helper's shape.
 	static void bja(string filename, ref System.Collections.Specialized.StringCollection list, bool lowerCase, bool trimLines) { ProcessList(filename, ref list, lowerCase, trimLines); }

@@ -44,21 +44,21 @@ public sealed partial class MainForm : Form
 			SetStatusText(StringLookup.btg(-1445403259));
 			avo.Invoke(new SetTextDelegate(biz), avo, StringLookup.btg(-1445403164));
 
-			if (HasComponent(ref amz[319]))
-				this.bja(ref amz[319]);
-			if (HasComponent(ref amz[321]))
-				this.bja(ref amz[321]);
+			if (HasComponent(ref textTable[319]))
+				this.bja(ref textTable[319]);
+			if (HasComponent(ref textTable[321]))
+				this.bja(ref textTable[321]);
 
 			// The same two names and lists go through SaveList before the tool starts and through
 			// ProcessList after it exits. Keep them on both sides of the process.
 			SaveList(StringLookup.btg(-1445417543), ref aif);
 			SaveList(StringLookup.btg(-1445417570), ref aie);
 
-			helperProcess.StartInfo.WorkingDirectory = aoj;
+			helperProcess.StartInfo.WorkingDirectory = sourcePath;
 			helperProcess.StartInfo.UseShellExecute = false;
 			helperProcess.StartInfo.CreateNoWindow = true;
 			helperProcess.StartInfo.FileName = aop + StringLookup.btg(-1445425954);
-			helperProcess.StartInfo.Arguments = StringLookup.btg(-1445403174) + lineCopy + StringLookup.btg(-1445404107) + aoj + StringLookup.btg(-1445404126);
+			helperProcess.StartInfo.Arguments = StringLookup.btg(-1445403174) + lineCopy + StringLookup.btg(-1445404107) + sourcePath + StringLookup.btg(-1445404126);
 			helperProcess.Start();
 			// WaitForExit has no timeout, so a tool that never exits stalls the run here.
 			helperProcess.WaitForExit();
@@ -97,7 +97,7 @@ public sealed partial class MainForm : Form
 		// The working folder is wiped first so files from an earlier package never mix into this
 		// one.
 		bool rv = true;
-		string dir = aoj + StringLookup.btg(-1445404033);
+		string dir = sourcePath + StringLookup.btg(-1445404033);
 		DeleteDirectoryForce(dir);
 		Directory.CreateDirectory(dir);
 		DialogResult res;
@@ -116,7 +116,7 @@ public sealed partial class MainForm : Form
 		}
 		else if (HasInstallerExtension(dest))
 		{
-			SetStatusText(amz[867]);
+			SetStatusText(textTable[867]);
 			RunTool(dest, dir);
 			SetStatusText(String.Empty);
 		}
@@ -138,14 +138,14 @@ public sealed partial class MainForm : Form
 			}
 			if (File.Exists(dir + StringLookup.btg(-1445403773)) || File.Exists(dir + StringLookup.btg(-1445403652)) || File.Exists(dir + StringLookup.btg(-1445403665)))
 			{
-				if (HasComponent(ref amz[319]))
-					this.bja(ref amz[319]);
-				if (HasComponent(ref amz[321]))
-					this.bja(ref amz[321]);
-				if (HasComponent(ref amz[949]))
-					this.bja(ref amz[949]);
-				if (HasComponent(ref amz[185]))
-					this.bja(ref amz[185]);
+				if (HasComponent(ref textTable[319]))
+					this.bja(ref textTable[319]);
+				if (HasComponent(ref textTable[321]))
+					this.bja(ref textTable[321]);
+				if (HasComponent(ref textTable[949]))
+					this.bja(ref textTable[949]);
+				if (HasComponent(ref textTable[185]))
+					this.bja(ref textTable[185]);
 			}
 
 			if (Directory.Exists(dir + StringLookup.btg(-1445403688)))
@@ -159,8 +159,8 @@ public sealed partial class MainForm : Form
 				DirectoryInfo di = new DirectoryInfo(dir + StringLookup.btg(-1445403688));
 				foreach (FileInfo fi in di.GetFiles())
 				{
-					DeleteFileIfExists(anw + StringLookup.btg(-1445413847) + fi.Name);
-					File.Move(fi.FullName, anw + StringLookup.btg(-1445413847) + fi.Name);
+					DeleteFileIfExists(workingFolder + StringLookup.btg(-1445413847) + fi.Name);
+					File.Move(fi.FullName, workingFolder + StringLookup.btg(-1445413847) + fi.Name);
 				}
 				DeleteDirectoryForce(dir + StringLookup.btg(-1445403688));
 			}
@@ -168,14 +168,14 @@ public sealed partial class MainForm : Form
 			if (File.Exists(dir + StringLookup.btg(-1445404621)))
 			{
 				StringCollection lines = new StringCollection();
-				bja(dir + StringLookup.btg(-1445404621), aoj);
-				bja(aoj + StringLookup.btg(-1445404626), ref lines, false, true);
-				DeleteFileIfExists(aoj + StringLookup.btg(-1445404626));
+				bja(dir + StringLookup.btg(-1445404621), sourcePath);
+				bja(sourcePath + StringLookup.btg(-1445404626), ref lines, false, true);
+				DeleteFileIfExists(sourcePath + StringLookup.btg(-1445404626));
 				string[] section = GetFilteredSectionLines(ref lines, StringLookup.btg(-1445404647), String.Empty);
 				ProcessList(StringLookup.btg(-1445416212), ref lines);
 				for (int q = 0; q < lines.Count; q++)
 				{
-					if (lines[q].StartsWith(StringLookup.btg(-1445413873), aic))
+					if (lines[q].StartsWith(StringLookup.btg(-1445413873), ignoreCase))
 					{
 						// Inserting at q + 1 from the last element backwards keeps the section's
 						// order. For a section a, b, c, inserting c, then b, then a leaves a, b, c
@@ -230,7 +230,7 @@ public sealed partial class MainForm : Form
 			if (Directory.Exists(dir + StringLookup.btg(-1445404510)) && includeSecondaryFolders)
 			{
 				agj = false;
-				rv = this.biz(adir, dir + StringLookup.btg(-1445404510), aoj + StringLookup.btg(-1445455724), ref s);
+				rv = this.biz(adir, dir + StringLookup.btg(-1445404510), sourcePath + StringLookup.btg(-1445455724), ref s);
 				if (rv)
 					DeleteDirectoryForce(dir + StringLookup.btg(-1445404510));
 			}
@@ -240,11 +240,11 @@ public sealed partial class MainForm : Form
 				foreach (string subDir in Directory.GetDirectories(dir))
 				{
 					agj = false;
-					// The target is anw joined to the last path segment of subDir with no
-					// separator added, so anw has to end with one. For a subDir ending in "\x" the
-					// target is anw + "x". The first failure stops the loop and leaves the
+					// The target is workingFolder joined to the last path segment of subDir with no
+					// separator added, so workingFolder has to end with one. For a subDir ending in "\x" the
+					// target is workingFolder + "x". The first failure stops the loop and leaves the
 					// remaining subfolders in place.
-					rv = CopyTreeFiltered(adir, subDir, anw + subDir.Substring(subDir.LastIndexOf(Path.DirectorySeparatorChar) + 1));
+					rv = CopyTreeFiltered(adir, subDir, workingFolder + subDir.Substring(subDir.LastIndexOf(Path.DirectorySeparatorChar) + 1));
 					if (!rv)
 						break;
 					DeleteDirectoryForce(subDir);
@@ -264,7 +264,7 @@ public sealed partial class MainForm : Form
 				{
 					if (strCmd.StartsWith(StringLookup.btg(-1445404354)))
 					{
-						if (strCmd.IndexOf(StringLookup.btg(-1445404382), aic) > -1)
+						if (strCmd.IndexOf(StringLookup.btg(-1445404382), ignoreCase) > -1)
 							agi = true;
 						break;
 					}
@@ -310,12 +310,12 @@ public sealed partial class MainForm : Form
 	{
 		string tmp = Path.GetFileName(ufile);
 		// Only the file name is tested, so folder names in the path never match.
-		return tmp.IndexOf(StringLookup.btg(-1445404389), aic) > -1 && tmp.EndsWith(StringLookup.btg(-1445447072), aic);
+		return tmp.IndexOf(StringLookup.btg(-1445404389), ignoreCase) > -1 && tmp.EndsWith(StringLookup.btg(-1445447072), ignoreCase);
 	}
 
 	private bool HasInstallerExtension(string ufile)
 	{
-		return ufile.EndsWith(StringLookup.btg(-1445404407), aic) || ufile.EndsWith(StringLookup.btg(-1445404292), aic) || ufile.EndsWith(StringLookup.btg(-1445404314), aic) || ufile.EndsWith(StringLookup.btg(-1445404311), aic);
+		return ufile.EndsWith(StringLookup.btg(-1445404407), ignoreCase) || ufile.EndsWith(StringLookup.btg(-1445404292), ignoreCase) || ufile.EndsWith(StringLookup.btg(-1445404314), ignoreCase) || ufile.EndsWith(StringLookup.btg(-1445404311), ignoreCase);
 	}
 
 	private void AddListEntry(string text, int index)
@@ -340,20 +340,20 @@ public sealed partial class MainForm : Form
 	{
 		try
 		{
-			if (!Directory.Exists(anw + StringLookup.btg(-1445416396)))
-				Directory.CreateDirectory(anw + StringLookup.btg(-1445404324));
+			if (!Directory.Exists(workingFolder + StringLookup.btg(-1445416396)))
+				Directory.CreateDirectory(workingFolder + StringLookup.btg(-1445404324));
 
 			TextWriter tw;
 			// When exactly one of the two files exists, neither branch runs and both files are
 			// left as they are.
-			if (File.Exists(anw + StringLookup.btg(-1445412874)) && File.Exists(anw + StringLookup.btg(-1445443500)))
+			if (File.Exists(workingFolder + StringLookup.btg(-1445412874)) && File.Exists(workingFolder + StringLookup.btg(-1445443500)))
 			{
-				CompressToCabinet(anw + StringLookup.btg(-1445416212), anw);
-				DeleteFileIfExists(anw + StringLookup.btg(-1445443500));
+				CompressToCabinet(workingFolder + StringLookup.btg(-1445416212), workingFolder);
+				DeleteFileIfExists(workingFolder + StringLookup.btg(-1445443500));
 			}
-			else if (!File.Exists(anw + StringLookup.btg(-1445412874)) && !File.Exists(anw + StringLookup.btg(-1445443500)))
+			else if (!File.Exists(workingFolder + StringLookup.btg(-1445412874)) && !File.Exists(workingFolder + StringLookup.btg(-1445443500)))
 			{
-				tw = new StreamWriter(new FileStream(aoj + StringLookup.btg(-1445416401), FileMode.Create), Encoding.Default);
+				tw = new StreamWriter(new FileStream(sourcePath + StringLookup.btg(-1445416401), FileMode.Create), Encoding.Default);
 				try
 				{
 					tw.WriteLine(StringLookup.btg(-1445416422));
@@ -372,10 +372,10 @@ public sealed partial class MainForm : Form
 
 			// ait is read here, before any package is applied, because ApplyUpdatePackage consults
 			// it.
-			ait = bwh(anw + StringLookup.btg(-1445415535));
+			ait = bwh(workingFolder + StringLookup.btg(-1445415535));
 
 			Process proc = new Process();
-			proc.StartInfo.WorkingDirectory = aoj;
+			proc.StartInfo.WorkingDirectory = sourcePath;
 			proc.StartInfo.UseShellExecute = false;
 			proc.StartInfo.CreateNoWindow = true;
 
@@ -415,7 +415,7 @@ public sealed partial class MainForm : Form
 					{
 						bzd(String.Empty, true);
 						proc.StartInfo.WorkingDirectory = kj;
-						proc.StartInfo.Arguments = aoj;
+						proc.StartInfo.Arguments = sourcePath;
 						proc.StartInfo.FileName = kj + StringLookup.btg(-1445430290);
 						proc.Start();
 						proc.WaitForExit();
@@ -428,7 +428,7 @@ public sealed partial class MainForm : Form
 						WriteUpdateManifest();
 						// proc is reused, so its working directory is put back for the later
 						// passes.
-						proc.StartInfo.WorkingDirectory = aoj;
+						proc.StartInfo.WorkingDirectory = sourcePath;
 					}
 					else
 					{
@@ -444,7 +444,7 @@ public sealed partial class MainForm : Form
 			for (int k = 0; k < afk.Length; k++)
 			{
 				dq = afk[k].Split('|');
-				if (dq[1].Length == 0 || !IsUpdatePayload(dq[1]) || !dq[0].StartsWith(StringLookup.btg(-1445404207), aic))
+				if (dq[1].Length == 0 || !IsUpdatePayload(dq[1]) || !dq[0].StartsWith(StringLookup.btg(-1445404207), ignoreCase))
 					continue;
 				avo.Invoke(new SetTextDelegate(biz), avo, dq[0]);
 				// A false result ends the whole queue.
@@ -460,7 +460,7 @@ public sealed partial class MainForm : Form
 				dq = afk[i1].Split('|');
 				if (dq[1].Length == 0)
 					continue;
-				if (!IsUpdatePayload(dq[1]) || dq[0].StartsWith(StringLookup.btg(-1445404207), aic))
+				if (!IsUpdatePayload(dq[1]) || dq[0].StartsWith(StringLookup.btg(-1445404207), ignoreCase))
 					continue;
 				avo.Invoke(new SetTextDelegate(biz), avo, dq[0]);
 				if (!this.ApplyUpdatePackage(dq[0], dq[1]))
@@ -476,7 +476,7 @@ public sealed partial class MainForm : Form
 				if (dq[1].Length == 0)
 					continue;
 				FileVersionInfo kml = FileVersionInfo.GetVersionInfo(dq[1]);
-				if (kml.FileDescription != null && kml.FileDescription.Trim().StartsWith(StringLookup.btg(-1445404214), aic))
+				if (kml.FileDescription != null && kml.FileDescription.Trim().StartsWith(StringLookup.btg(-1445404214), ignoreCase))
 				{
 					avo.Invoke(new SetTextDelegate(biz), avo, StringLookup.btg(-1445401062));
 					this.RunInstallerProcess(dq[1]);
@@ -488,17 +488,17 @@ public sealed partial class MainForm : Form
 			for (int i3 = 0; i3 < afk.Length; i3++)
 			{
 				dq = afk[i3].Split('|');
-				if (dq[1].EndsWith(StringLookup.btg(-1445234777), aic) && !dq[0].StartsWith(StringLookup.btg(-1445400963), aic) && !dq[0].StartsWith(StringLookup.btg(-1445400991), aic) && !dq[0].StartsWith(StringLookup.btg(-1445401006), aic))
+				if (dq[1].EndsWith(StringLookup.btg(-1445234777), ignoreCase) && !dq[0].StartsWith(StringLookup.btg(-1445400963), ignoreCase) && !dq[0].StartsWith(StringLookup.btg(-1445400991), ignoreCase) && !dq[0].StartsWith(StringLookup.btg(-1445401006), ignoreCase))
 				{
-					proc.StartInfo.Arguments = StringLookup.btg(-1445425750) + aoj + StringLookup.btg(-1445401021);
+					proc.StartInfo.Arguments = StringLookup.btg(-1445425750) + sourcePath + StringLookup.btg(-1445401021);
 					if (ahc)
 					{
-						this.InstallPackage(dq, i3, aoj + StringLookup.btg(-1445413864), true);
+						this.InstallPackage(dq, i3, sourcePath + StringLookup.btg(-1445413864), true);
 					}
 					else
 					{
 						avo.Invoke(new SetTextDelegate(biz), avo, dq[0]);
-						string targetDirName = aoj + StringLookup.btg(-1445413864);
+						string targetDirName = sourcePath + StringLookup.btg(-1445413864);
 						string szCatNa = anq;
 						DeleteDirectoryForce(targetDirName);
 						proc.StartInfo.FileName = dq[1];
@@ -507,13 +507,13 @@ public sealed partial class MainForm : Form
 						proc.Close();
 						// Only the first pair that matches changes szCatNa. Otherwise it keeps
 						// anq's value.
-						if (Directory.Exists(targetDirName + StringLookup.btg(-1445400909)) && anq.Equals(StringLookup.btg(-1445413657), aic))
+						if (Directory.Exists(targetDirName + StringLookup.btg(-1445400909)) && anq.Equals(StringLookup.btg(-1445413657), ignoreCase))
 							szCatNa = StringLookup.btg(-1445413655);
-						else if (Directory.Exists(targetDirName + StringLookup.btg(-1445400922)) && anq.Equals(StringLookup.btg(-1445413635), aic))
+						else if (Directory.Exists(targetDirName + StringLookup.btg(-1445400922)) && anq.Equals(StringLookup.btg(-1445413635), ignoreCase))
 							szCatNa = StringLookup.btg(-1445413657);
-						else if (Directory.Exists(targetDirName + StringLookup.btg(-1445400919)) && anq.Equals(StringLookup.btg(-1445413749), aic))
+						else if (Directory.Exists(targetDirName + StringLookup.btg(-1445400919)) && anq.Equals(StringLookup.btg(-1445413749), ignoreCase))
 							szCatNa = StringLookup.btg(-1445413635);
-						else if (Directory.Exists(targetDirName + StringLookup.btg(-1445400932)) && anq.Equals(StringLookup.btg(-1445413759), aic))
+						else if (Directory.Exists(targetDirName + StringLookup.btg(-1445400932)) && anq.Equals(StringLookup.btg(-1445413759), ignoreCase))
 							szCatNa = StringLookup.btg(-1445413749);
 						// The descent into the szCatNa subfolder happens only when that folder
 						// exists and the other folder checked here does not.
@@ -529,23 +529,23 @@ public sealed partial class MainForm : Form
 				}
 			}
 
-			if (File.Exists(anw + StringLookup.btg(-1445444023)))
+			if (File.Exists(workingFolder + StringLookup.btg(-1445444023)))
 			{
-				CompressToCabinet(anw + StringLookup.btg(-1445400953), anw);
-				DeleteFileIfExists(anw + StringLookup.btg(-1445444023));
+				CompressToCabinet(workingFolder + StringLookup.btg(-1445400953), workingFolder);
+				DeleteFileIfExists(workingFolder + StringLookup.btg(-1445444023));
 			}
 
-			string listFile = anw + StringLookup.btg(-1445443500);
+			string listFile = workingFolder + StringLookup.btg(-1445443500);
 			if (File.Exists(listFile))
 			{
 				// listFile is moved aside, read back and rewritten under its own name with the
-				// encoding from DetectEncoding, then moved to aoj for ApplyPendingFile. Each line is trimmed.
+				// encoding from DetectEncoding, then moved to sourcePath for ApplyPendingFile. Each line is trimmed.
 				// A line holding the first string but not the second is lowercased in full before
 				// the replace.
-				DeleteFileIfExists(aoj + StringLookup.btg(-1445404626));
+				DeleteFileIfExists(sourcePath + StringLookup.btg(-1445404626));
 				Encoding vfdv = DetectEncoding(listFile);
-				File.Move(listFile, aoj + StringLookup.btg(-1445404626));
-				using (TextReader sld = new StreamReader(new FileStream(aoj + StringLookup.btg(-1445404626), FileMode.Open, FileAccess.Read), vfdv))
+				File.Move(listFile, sourcePath + StringLookup.btg(-1445404626));
+				using (TextReader sld = new StreamReader(new FileStream(sourcePath + StringLookup.btg(-1445404626), FileMode.Open, FileAccess.Read), vfdv))
 				{
 					using (TextWriter wd = new StreamWriter(new FileStream(listFile, FileMode.Create), vfdv))
 					{
@@ -553,27 +553,27 @@ public sealed partial class MainForm : Form
 						while ((je = sld.ReadLine()) != null)
 						{
 							je = je.Trim();
-							if (je.IndexOf(StringLookup.btg(-1445400841), aic) > -1 && je.IndexOf(StringLookup.btg(-1445400858), aic) == -1)
+							if (je.IndexOf(StringLookup.btg(-1445400841), ignoreCase) > -1 && je.IndexOf(StringLookup.btg(-1445400858), ignoreCase) == -1)
 								wd.WriteLine(je.ToLowerInvariant().Replace(StringLookup.btg(-1445400841), StringLookup.btg(-1445426225)));
 							else
 								wd.WriteLine(je);
 						}
 					}
 				}
-				DeleteFileIfExists(aoj + StringLookup.btg(-1445404626));
-				File.Move(listFile, aoj + StringLookup.btg(-1445416401));
+				DeleteFileIfExists(sourcePath + StringLookup.btg(-1445404626));
+				File.Move(listFile, sourcePath + StringLookup.btg(-1445416401));
 				ApplyPendingFile(StringLookup.btg(-1445416212));
 			}
 
 			// At most one entry is added. It goes after the first line with one prefix, or else as
 			// a header plus entry before the first line with the other prefix. If neither line
 			// exists, aif stays unchanged.
-			if (Directory.Exists(anw + StringLookup.btg(-1445416396)))
+			if (Directory.Exists(workingFolder + StringLookup.btg(-1445416396)))
 			{
 				bool hasEntry = false;
 				for (int cj = 0; cj < aif.Count; cj++)
 				{
-					if (aif[cj].StartsWith(StringLookup.btg(-1445416396), aic))
+					if (aif[cj].StartsWith(StringLookup.btg(-1445416396), ignoreCase))
 					{
 						hasEntry = true;
 						break;
@@ -583,7 +583,7 @@ public sealed partial class MainForm : Form
 				{
 					for (int dg = 0; dg < aif.Count; dg++)
 					{
-						if (aif[dg].StartsWith(StringLookup.btg(-1445400849), aic))
+						if (aif[dg].StartsWith(StringLookup.btg(-1445400849), ignoreCase))
 						{
 							aif.Insert(dg + 1, StringLookup.btg(-1445416396));
 							hasEntry = true;
@@ -595,7 +595,7 @@ public sealed partial class MainForm : Form
 				{
 					for (int pos = 0; pos < aif.Count; pos++)
 					{
-						if (aif[pos].StartsWith(StringLookup.btg(-1445400889), aic))
+						if (aif[pos].StartsWith(StringLookup.btg(-1445400889), ignoreCase))
 						{
 							aif.Insert(pos, StringLookup.btg(-1445400779));
 							aif.Insert(pos + 1, StringLookup.btg(-1445416396));
@@ -609,9 +609,9 @@ public sealed partial class MainForm : Form
 			for (int i4 = 0; i4 < afk.Length; i4++)
 			{
 				dq = afk[i4].Split('|');
-				if (dq[0].StartsWith(StringLookup.btg(-1445400963), aic) || dq[0].StartsWith(StringLookup.btg(-1445400787), aic))
+				if (dq[0].StartsWith(StringLookup.btg(-1445400963), ignoreCase) || dq[0].StartsWith(StringLookup.btg(-1445400787), ignoreCase))
 				{
-					if (dq[1].EndsWith(StringLookup.btg(-1445234777), aic))
+					if (dq[1].EndsWith(StringLookup.btg(-1445234777), ignoreCase))
 					{
 						avo.Invoke(new SetTextDelegate(biz), avo, dq[0]);
 						Process installer = new Process();
@@ -619,8 +619,8 @@ public sealed partial class MainForm : Form
 						installer.StartInfo.WindowStyle = ProcessWindowStyle.Hidden;
 						installer.StartInfo.CreateNoWindow = true;
 						installer.StartInfo.UseShellExecute = false;
-						installer.StartInfo.WorkingDirectory = aoj;
-						installer.StartInfo.Arguments = StringLookup.btg(-1445400802) + aoj + StringLookup.btg(-1445330342);
+						installer.StartInfo.WorkingDirectory = sourcePath;
+						installer.StartInfo.Arguments = StringLookup.btg(-1445400802) + sourcePath + StringLookup.btg(-1445330342);
 						installer.Start();
 						installer.WaitForExit();
 						installer.Close();
@@ -634,7 +634,7 @@ public sealed partial class MainForm : Form
 			for (int i5 = 0; i5 < afk.Length; i5++)
 			{
 				dq = afk[i5].Split('|');
-				if (dq[0].StartsWith(StringLookup.btg(-1445400708), aic) && dq[1].EndsWith(StringLookup.btg(-1445234777), aic))
+				if (dq[0].StartsWith(StringLookup.btg(-1445400708), ignoreCase) && dq[1].EndsWith(StringLookup.btg(-1445234777), ignoreCase))
 				{
 					avo.Invoke(new SetTextDelegate(biz), avo, dq[0]);
 					Process installer = new Process();
@@ -642,8 +642,8 @@ public sealed partial class MainForm : Form
 					installer.StartInfo.WindowStyle = ProcessWindowStyle.Hidden;
 					installer.StartInfo.CreateNoWindow = true;
 					installer.StartInfo.UseShellExecute = false;
-					installer.StartInfo.WorkingDirectory = aoj;
-					installer.StartInfo.Arguments = StringLookup.btg(-1445400723) + aoj + StringLookup.btg(-1445330342);
+					installer.StartInfo.WorkingDirectory = sourcePath;
+					installer.StartInfo.Arguments = StringLookup.btg(-1445400723) + sourcePath + StringLookup.btg(-1445330342);
 					installer.Start();
 					installer.WaitForExit();
 					installer.Close();
@@ -657,7 +657,7 @@ public sealed partial class MainForm : Form
 		{
 			// Exceptions whose base type name matches this string are swallowed without a message.
 			if (!ex.GetBaseException().GetType().Name.Equals(StringLookup.btg(-1445434156)))
-				MessageBox.Show(Owner, StringLookup.btg(-1445400752) + ex.Message + StringLookup.btg(-1445233652) + amz[406], amz[624], MessageBoxButtons.OK, MessageBoxIcon.Error);
+				MessageBox.Show(Owner, StringLookup.btg(-1445400752) + ex.Message + StringLookup.btg(-1445233652) + textTable[406], textTable[624], MessageBoxButtons.OK, MessageBoxIcon.Error);
 		}
 	}
 
@@ -674,11 +674,11 @@ public sealed partial class MainForm : Form
 		FileInfo fi = new FileInfo(p);
 		// Any staged copy of the same name is removed first. The manifest is rewritten after every
 		// staged file.
-		DeleteFileIfExists(anw + StringLookup.btg(-1445413847) + fi.Name);
+		DeleteFileIfExists(workingFolder + StringLookup.btg(-1445413847) + fi.Name);
 		if (!p.EndsWith(StringLookup.btg(-1445446493)))
-			CompressToCabinet(p, anw + StringLookup.btg(-1445416396));
+			CompressToCabinet(p, workingFolder + StringLookup.btg(-1445416396));
 		else
-			File.Copy(p, anw + StringLookup.btg(-1445413847) + fi.Name);
+			File.Copy(p, workingFolder + StringLookup.btg(-1445413847) + fi.Name);
 		WriteUpdateManifest();
 	}
 
@@ -695,11 +695,11 @@ public sealed partial class MainForm : Form
 			ProcessList(fileName, ref lines);
 			for (int j = 0; j < lines.Count; j++)
 			{
-				if (lines[j].StartsWith(StringLookup.btg(-1445425180), aic))
+				if (lines[j].StartsWith(StringLookup.btg(-1445425180), ignoreCase))
 					hasFirstSection = true;
-				else if (lines[j].StartsWith(StringLookup.btg(-1445413873), aic))
+				else if (lines[j].StartsWith(StringLookup.btg(-1445413873), ignoreCase))
 					hasSecondSection = true;
-				else if (lines[j].StartsWith(StringLookup.btg(-1445425211), aic))
+				else if (lines[j].StartsWith(StringLookup.btg(-1445425211), ignoreCase))
 					hasThirdSection = true;
 			}
 		}
@@ -724,7 +724,7 @@ public sealed partial class MainForm : Form
 		if (!hasThirdSection)
 			lines.Add(StringLookup.btg(-1445416422));
 
-		DirectoryInfo di = new DirectoryInfo(anw + StringLookup.btg(-1445404324));
+		DirectoryInfo di = new DirectoryInfo(workingFolder + StringLookup.btg(-1445404324));
 		FileInfo[] files = di.GetFiles(StringLookup.btg(-1445403697));
 		ConfigUtil.hp(ref lines, StringLookup.btg(-1445400649));
 		// Entries go directly under the first-section header line, and i moves past each insert so
@@ -732,7 +732,7 @@ public sealed partial class MainForm : Form
 		// already listed is not added twice.
 		for (int i = 0; i < lines.Count; i++)
 		{
-			if (lines[i].StartsWith(StringLookup.btg(-1445425180), aic))
+			if (lines[i].StartsWith(StringLookup.btg(-1445425180), ignoreCase))
 			{
 				i++;
 				foreach (FileInfo fi in files)
@@ -768,7 +768,7 @@ public sealed partial class MainForm : Form
 		string header = StringLookup.btg(-1445322295) + section + StringLookup.btg(-1445281426);
 		for (int i = 0; i < lines.Length; i++)
 		{
-			if (lines[i].StartsWith(header, aic))
+			if (lines[i].StartsWith(header, ignoreCase))
 			{
 				inSection = true;
 			}
@@ -777,7 +777,7 @@ public sealed partial class MainForm : Form
 				if (!lines[i].StartsWith(StringLookup.btg(-1445322295)) && lines[i].Length != 0)
 					found.Add(lines[i]);
 				if (lines[i].StartsWith(StringLookup.btg(-1445322295)))
-					inSection = lines[i].StartsWith(header, aic);
+					inSection = lines[i].StartsWith(header, ignoreCase);
 			}
 		}
 		string[] result = new string[found.Count];
@@ -797,7 +797,7 @@ public sealed partial class MainForm : Form
 		bool filtered = filter.Length > 0;
 		for (int i = 0; i < lines.Count; i++)
 		{
-			if (!inSection && lines[i].StartsWith(header, aic))
+			if (!inSection && lines[i].StartsWith(header, ignoreCase))
 			{
 				inSection = true;
 			}
@@ -806,7 +806,7 @@ public sealed partial class MainForm : Form
 				if (!lines[i].StartsWith(StringLookup.btg(-1445322295)) && lines[i].Length != 0 && (!filtered || lines[i].IndexOf(filter) > -1))
 					found.Add(lines[i]);
 				if (lines[i].StartsWith(StringLookup.btg(-1445322295)))
-					inSection = lines[i].StartsWith(header, aic);
+					inSection = lines[i].StartsWith(header, ignoreCase);
 			}
 		}
 		string[] result = new string[found.Count];

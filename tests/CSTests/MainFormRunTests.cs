@@ -112,7 +112,7 @@ public class MainFormRunTests
 		try
 		{
 			MainFormHarness.Call(form, "HandleLoadClick", form, EventArgs.Empty);
-			MainForm.aoj = dir;
+			MainForm.sourcePath = dir;
 			C<CheckBox>(form, "firstSettingCheck").Checked = true;
 			typeof(MainForm).GetField("processing", Static).SetValue(null, true); // the run is over
 			// Next on the wizard's last page raises ExitRequested, which the designer joins to OnExitRequested
