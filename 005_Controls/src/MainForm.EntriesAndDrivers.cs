@@ -407,7 +407,7 @@ public sealed partial class MainForm : Form
 	{
 		// The first two entries are never deleted from the keyboard, and only a single selection
 		// is deleted.
-		if (e.KeyValue.Equals(46) && compList.SelectedItems.Count == 1 && compList.SelectedItems[0].Index > 1)
+		if (e.KeyCode.Equals(Keys.Delete) && compList.SelectedItems.Count == 1 && compList.SelectedItems[0].Index > 1)
 		{
 			DeleteSelectedEntry(null, null);
 		}
@@ -562,7 +562,7 @@ public sealed partial class MainForm : Form
 
 	private void DeleteFilesOnKey(object sender, KeyEventArgs e)
 	{
-		if (e.KeyValue.Equals(46))
+		if (e.KeyCode.Equals(Keys.Delete))
 		{
 			foreach (FileEntry li in integrationAddonsList.SelectedItems)
 				RemoveFileEntry(li);

@@ -117,7 +117,7 @@ public sealed partial class MainForm : Form
     {
         // KeyValue 0x2e is the Delete key. Here it calls DeleteSelectedFiles rather than just
         // removing list items.
-        if (b.KeyValue.Equals(0x2e))
+        if (b.KeyCode.Equals(Keys.Delete))
         {
             this.DeleteSelectedFiles();
         }
@@ -734,7 +734,7 @@ public sealed partial class MainForm : Form
 
     public void HandleSelectAllKey(ref ListView a, ref KeyEventArgs b)
     {
-        if (b.KeyValue.Equals(0x2e))
+        if (b.KeyCode.Equals(Keys.Delete))
         {
             this.RemoveSelectedItems(ref a);
         }
