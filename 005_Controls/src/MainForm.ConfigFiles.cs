@@ -33,17 +33,17 @@ public sealed partial class MainForm : Form
 			// Only the first matching line is blanked because of the break.
 			for (int i = 0; i < aig.Count; i++)
 			{
-				if (aig[i].StartsWith(StringLookup.btg((-1445243613)), ignoreCase))
+				if (aig[i].StartsWith(StringLookup.btg(-1445243613), ignoreCase))
 				{
 					aig[i] = string.Empty;
 					break;
 				}
 			}
 
-			SaveList(StringLookup.btg((-1445439643)), ref aig);
+			SaveList(StringLookup.btg(-1445439643), ref aig);
 
             avo.aei(avo.bvm() + 1);
-			string listFile = (StringLookup.btg((-1445420038)));
+			string listFile = (StringLookup.btg(-1445420038));
 
             if (HasMatchingFile(listFile))
 			{
@@ -68,32 +68,32 @@ public sealed partial class MainForm : Form
 
 			for (int i = 0; i < aik.Count; i++)
 			{
-				if (aik[i].StartsWith(StringLookup.btg((-1445434077)), ignoreCase) && ayo.Checked && AppResources.vk(textTable[68]) != null)
+				if (aik[i].StartsWith(StringLookup.btg(-1445434077), ignoreCase) && ayo.Checked && AppResources.vk(textTable[68]) != null)
 				{
-					aik[i] = StringLookup.btg((-1445420055)) + AppResources.vk(textTable[68]) + StringLookup.btg((-1445330342));
+					aik[i] = StringLookup.btg(-1445420055) + AppResources.vk(textTable[68]) + StringLookup.btg(-1445330342);
 				}
-				else if (aik[i].StartsWith(StringLookup.btg((-1445420082)), ignoreCase))
+				else if (aik[i].StartsWith(StringLookup.btg(-1445420082), ignoreCase))
 				{
 					// The extra increment steps past the inserted line, so the loop does not
 					// examine it again.
-					aik.Insert(i + 1, StringLookup.btg((-1445421025)));
+					aik.Insert(i + 1, StringLookup.btg(-1445421025));
 					i++;
 				}
 				else
 				{
-					if (aik[i].StartsWith(StringLookup.btg((-1445420988)), ignoreCase))
+					if (aik[i].StartsWith(StringLookup.btg(-1445420988), ignoreCase))
 					{
 						aik[i] = string.Empty;
 					}
 
-					if (aik[i].StartsWith(StringLookup.btg((-1445232891)), ignoreCase))
+					if (aik[i].StartsWith(StringLookup.btg(-1445232891), ignoreCase))
 					{
 						// When agz inserts a line, the increment skips it. The increment also runs
 						// when agz is false.
-						if (agz) aik.Insert(i + 1, StringLookup.btg((-1445420909)));
+						if (agz) aik.Insert(i + 1, StringLookup.btg(-1445420909));
 						i++;
 					}
-					else if (aik[i].StartsWith(StringLookup.btg((-1445420743)), ignoreCase))
+					else if (aik[i].StartsWith(StringLookup.btg(-1445420743), ignoreCase))
 					{
 						aik[i] = string.Empty;
 					}
@@ -101,37 +101,37 @@ public sealed partial class MainForm : Form
 			}
             avo.aei(avo.bvm() + 1);
 
-			SaveList(StringLookup.btg((-1445420696)), ref ain);
+			SaveList(StringLookup.btg(-1445420696), ref ain);
             avo.aei(avo.bvm() + 1);
 
-			if (HasMatchingFile(StringLookup.btg((-1445420710))))
+			if (HasMatchingFile(StringLookup.btg(-1445420710)))
 			{
 				for (int i = 0; i < secondaryEntries.Count; i++)
 				{
-					if (secondaryEntries[i].StartsWith(StringLookup.btg((-1445434077)), ignoreCase) && ayo.Checked && AppResources.vk(textTable[68]) != null)
+					if (secondaryEntries[i].StartsWith(StringLookup.btg(-1445434077), ignoreCase) && ayo.Checked && AppResources.vk(textTable[68]) != null)
 					{
-						secondaryEntries[i] = StringLookup.btg((-1445420055)) + AppResources.vk(textTable[68]) + StringLookup.btg((-1445330342));
+						secondaryEntries[i] = StringLookup.btg(-1445420055) + AppResources.vk(textTable[68]) + StringLookup.btg(-1445330342);
 					}
-					else if (secondaryEntries[i].StartsWith(StringLookup.btg((-1445420619)), ignoreCase))
+					else if (secondaryEntries[i].StartsWith(StringLookup.btg(-1445420619), ignoreCase))
 					{
-						secondaryEntries.Insert(i + 1, StringLookup.btg((-1445420662)));
+						secondaryEntries.Insert(i + 1, StringLookup.btg(-1445420662));
 						i++;
 					}
 					else
 					{
-						if (secondaryEntries[i].StartsWith(StringLookup.btg((-1445417413)), ignoreCase))
+						if (secondaryEntries[i].StartsWith(StringLookup.btg(-1445417413), ignoreCase))
 						{
 							secondaryEntries[i] = string.Empty;
 						}
 
-						if (secondaryEntries[i].StartsWith(StringLookup.btg((-1445417370)), ignoreCase))
+						if (secondaryEntries[i].StartsWith(StringLookup.btg(-1445417370), ignoreCase))
 						{
 							if (agz)
-								secondaryEntries.Insert(i + 1, StringLookup.btg((-1445417320)));
+								secondaryEntries.Insert(i + 1, StringLookup.btg(-1445417320));
 
 							i++;
 						}
-						else if (secondaryEntries[i].StartsWith(StringLookup.btg((-1445417174)), ignoreCase))
+						else if (secondaryEntries[i].StartsWith(StringLookup.btg(-1445417174), ignoreCase))
 						{
 							secondaryEntries[i] = string.Empty;
 						}
@@ -157,16 +157,16 @@ public sealed partial class MainForm : Form
 
 			if (agv == true)
 			{
-				SaveList(StringLookup.btg((-1445417139)), ref aih);
+				SaveList(StringLookup.btg(-1445417139), ref aih);
                 if (targetBuild < apc)
 				{
-					FileList.va(StringLookup.btg((-1445445391)));
+					FileList.va(StringLookup.btg(-1445445391));
 				}
 			}
             avo.aei(avo.bvm() + 1);
 			if (targetBuild == apf)
 			{
-				listFile = (StringLookup.btg((-1445417032)));
+				listFile = (StringLookup.btg(-1445417032));
 
 				if (HasMatchingFile(listFile))
 				{
@@ -175,31 +175,31 @@ public sealed partial class MainForm : Form
 					bool changed = false;
 					// Section lines are captured before ConfigUtil.hp runs on the same section.
 					// Reversing the two calls would lose them.
-					string[] entries = GetSectionLines(ref lines, StringLookup.btg((-1445417047)));
-					ConfigUtil.hp(ref lines, StringLookup.btg((-1445417047)));
+					string[] entries = GetSectionLines(ref lines, StringLookup.btg(-1445417047));
+					ConfigUtil.hp(ref lines, StringLookup.btg(-1445417047));
 
 					for (int k = 0; k < entries.Length; k++)
 					{
-						if (entries[k].StartsWith(StringLookup.btg((-1445419381)), ignoreCase))
+						if (entries[k].StartsWith(StringLookup.btg(-1445419381), ignoreCase))
 						{
-							biz(StringLookup.btg((-1445417083)), ref aie, StringLookup.btg((-1445416964)));
-							entries[k] = StringLookup.btg((-1445237342)) + entries[k];
+							biz(StringLookup.btg(-1445417083), ref aie, StringLookup.btg(-1445416964));
+							entries[k] = StringLookup.btg(-1445237342) + entries[k];
 							changed = true;
 						}
-						else if (entries[k].StartsWith(StringLookup.btg((-1445419293)), ignoreCase))
+						else if (entries[k].StartsWith(StringLookup.btg(-1445419293), ignoreCase))
 						{
-							biz(StringLookup.btg((-1445416980)), ref aie, StringLookup.btg((-1445416964)));
-							entries[k] = StringLookup.btg((-1445237342)) + entries[k];
+							biz(StringLookup.btg(-1445416980), ref aie, StringLookup.btg(-1445416964));
+							entries[k] = StringLookup.btg(-1445237342) + entries[k];
 							changed = true;
 						}
-						else if (entries[k].Equals(StringLookup.btg((-1445318890)), ignoreCase) || entries[k].Equals(StringLookup.btg((-1445318873)), ignoreCase) || entries[k].Equals(StringLookup.btg((-1445270007)), ignoreCase))
+						else if (entries[k].Equals(StringLookup.btg(-1445318890), ignoreCase) || entries[k].Equals(StringLookup.btg(-1445318873), ignoreCase) || entries[k].Equals(StringLookup.btg(-1445270007), ignoreCase))
 						{
-							biz(entries[k] + StringLookup.btg((-1445417020)), ref aie, StringLookup.btg((-1445416964)));
+							biz(entries[k] + StringLookup.btg(-1445417020), ref aie, StringLookup.btg(-1445416964));
 						}
 
 						// Every captured entry is passed back to biz for the section, including
 						// those prefixed above and those no branch matched.
-						biz(entries[k], ref lines, StringLookup.btg((-1445417047)));
+						biz(entries[k], ref lines, StringLookup.btg(-1445417047));
 					}
 
 					for (int k = 0; k < lines.Count; k++)
@@ -208,7 +208,7 @@ public sealed partial class MainForm : Form
 						{
 							// A line matches if it starts with a removed name, or ends with the
 							// looked-up separator followed by that name.
-							if (lines[k].StartsWith(removed, ignoreCase) || lines[k].EndsWith(StringLookup.btg((-1445239204)) + removed, ignoreCase))
+							if (lines[k].StartsWith(removed, ignoreCase) || lines[k].EndsWith(StringLookup.btg(-1445239204) + removed, ignoreCase))
 							{
 								lines[k] = string.Empty;
 								changed = true;
@@ -228,8 +228,8 @@ public sealed partial class MainForm : Form
 		{
 			// Exceptions whose innermost type name equals the looked-up name are swallowed with no
 			// message.
-			if (!ex.GetBaseException().GetType().Name.Equals(StringLookup.btg((-1445434156))))
-				MessageBox.Show(this.Owner, StringLookup.btg((-1445417016)) + ex.Message + StringLookup.btg((-1445233652)) + textTable[406], textTable[624], MessageBoxButtons.OK, MessageBoxIcon.Error);
+			if (!ex.GetBaseException().GetType().Name.Equals(StringLookup.btg(-1445434156)))
+				MessageBox.Show(this.Owner, StringLookup.btg(-1445417016) + ex.Message + StringLookup.btg(-1445233652) + textTable[406], textTable[624], MessageBoxButtons.OK, MessageBoxIcon.Error);
 		}
 	}
 
@@ -237,10 +237,10 @@ public sealed partial class MainForm : Form
     {
         // The last character of the name is replaced by the looked-up suffix; "abc.inf" becomes
         // "abc.in" plus the suffix. An empty fileName throws here because the length becomes -1.
-        string compressedName = fileName.Substring(0, fileName.Length - 1) + (StringLookup.btg((-1445446493)));
-        string appendedName = fileName + (StringLookup.btg((-1445446493)));
-        string primaryFolder = sourcePath + (StringLookup.btg((-1445439731)));
-        string secondaryFolder = sourcePath + (StringLookup.btg((-1445439713)));
+        string compressedName = fileName.Substring(0, fileName.Length - 1) + (StringLookup.btg(-1445446493));
+        string appendedName = fileName + (StringLookup.btg(-1445446493));
+        string primaryFolder = sourcePath + (StringLookup.btg(-1445439731));
+        string secondaryFolder = sourcePath + (StringLookup.btg(-1445439713));
         string targetPath = sourcePath + System.IO.Path.DirectorySeparatorChar + fileName;
         int extensionLength = 0;
         // extensionLength stays 0 unless the name contains dot, and 0 counts as a short extension.
@@ -277,7 +277,7 @@ public sealed partial class MainForm : Form
 
             if (!System.IO.File.Exists(targetPath))
 			{
-                if (MessageBox.Show(LangStrings[1555] + space + fileName + (StringLookup.btg((-1445417935))) + LangStrings[1549] + (StringLookup.btg((-1445233652))) + LangStrings[1556], LangStrings[624], MessageBoxButtons.YesNo, MessageBoxIcon.Error) == DialogResult.Yes)
+                if (MessageBox.Show(LangStrings[1555] + space + fileName + (StringLookup.btg(-1445417935)) + LangStrings[1549] + (StringLookup.btg(-1445233652)) + LangStrings[1556], LangStrings[624], MessageBoxButtons.YesNo, MessageBoxIcon.Error) == DialogResult.Yes)
 				{
                     // File.Move throws if the destination exists, so any plain-named file is
                     // removed first. After the move the replaced-suffix file is gone from the
@@ -305,46 +305,46 @@ public sealed partial class MainForm : Form
 		{
             MainForm.bja(secondaryFolder + appendedName, sourcePath);
         }
-		else if (System.IO.File.Exists(sourcePath + (StringLookup.btg((-1445419215))) + fileName))
+		else if (System.IO.File.Exists(sourcePath + (StringLookup.btg(-1445419215)) + fileName))
         {
             MainForm.DeleteFileIfExists(targetPath);
-            System.IO.File.Copy(sourcePath + (StringLookup.btg((-1445419215))) + fileName, targetPath);
+            System.IO.File.Copy(sourcePath + (StringLookup.btg(-1445419215)) + fileName, targetPath);
         }
-		else if (System.IO.File.Exists(sourcePath + (StringLookup.btg((-1445419246))) + fileName))
+		else if (System.IO.File.Exists(sourcePath + (StringLookup.btg(-1445419246)) + fileName))
         {
             MainForm.DeleteFileIfExists(targetPath);
-            System.IO.File.Copy(sourcePath + (StringLookup.btg((-1445419246))) + fileName, targetPath);
+            System.IO.File.Copy(sourcePath + (StringLookup.btg(-1445419246)) + fileName, targetPath);
         }
-		else if (System.IO.File.Exists(sourcePath + (StringLookup.btg((-1445419152))) + fileName))
+		else if (System.IO.File.Exists(sourcePath + (StringLookup.btg(-1445419152)) + fileName))
         {
             MainForm.DeleteFileIfExists(targetPath);
-            System.IO.File.Copy(sourcePath + (StringLookup.btg((-1445419152))) + fileName, targetPath);
+            System.IO.File.Copy(sourcePath + (StringLookup.btg(-1445419152)) + fileName, targetPath);
         }
-		else if (System.IO.File.Exists(sourcePath + (StringLookup.btg((-1445419229))) + fileName))
+		else if (System.IO.File.Exists(sourcePath + (StringLookup.btg(-1445419229)) + fileName))
         {
             MainForm.DeleteFileIfExists(targetPath);
-            System.IO.File.Copy(sourcePath + (StringLookup.btg((-1445419229))) + fileName, targetPath);
+            System.IO.File.Copy(sourcePath + (StringLookup.btg(-1445419229)) + fileName, targetPath);
         }
-		else if (System.IO.File.Exists(sourcePath + (StringLookup.btg((-1445419263))) + fileName))
+		else if (System.IO.File.Exists(sourcePath + (StringLookup.btg(-1445419263)) + fileName))
         {
             MainForm.DeleteFileIfExists(targetPath);
-            System.IO.File.Copy(sourcePath + (StringLookup.btg((-1445419263))) + fileName, targetPath);
+            System.IO.File.Copy(sourcePath + (StringLookup.btg(-1445419263)) + fileName, targetPath);
         }
-		else if (System.IO.File.Exists(sourcePath + (StringLookup.btg((-1445419161))) + fileName))
+		else if (System.IO.File.Exists(sourcePath + (StringLookup.btg(-1445419161)) + fileName))
         {
             MainForm.DeleteFileIfExists(targetPath);
-            System.IO.File.Copy(sourcePath + (StringLookup.btg((-1445419161))) + fileName, targetPath);
+            System.IO.File.Copy(sourcePath + (StringLookup.btg(-1445419161)) + fileName, targetPath);
         }
 		else
 		{
-            MessageBox.Show(LangStrings[888] + (StringLookup.btg((-1445439494))) + fileName, LangStrings[624], MessageBoxButtons.OK, MessageBoxIcon.Error);
+            MessageBox.Show(LangStrings[888] + (StringLookup.btg(-1445439494)) + fileName, LangStrings[624], MessageBoxButtons.OK, MessageBoxIcon.Error);
         }
 
         // This check runs after every branch, so a file found nowhere produces this message as
         // well as the one above.
         if (!System.IO.File.Exists(targetPath))
 		{
-            MessageBox.Show(LangStrings[1555] + space + fileName + (StringLookup.btg((-1445417925))) + LangStrings[1549], LangStrings[624], MessageBoxButtons.OK, MessageBoxIcon.Error);
+            MessageBox.Show(LangStrings[1555] + space + fileName + (StringLookup.btg(-1445417925)) + LangStrings[1549], LangStrings[624], MessageBoxButtons.OK, MessageBoxIcon.Error);
         }
     }
 
@@ -409,7 +409,7 @@ public sealed partial class MainForm : Form
         }
         catch (Exception ex)
         {
-			if (!ex.GetBaseException().GetType().Name.Equals(StringLookup.btg((-1445434156))))
+			if (!ex.GetBaseException().GetType().Name.Equals(StringLookup.btg(-1445434156)))
 				MessageBox.Show(this.Owner, ex.Message);
             return;
         }
@@ -430,7 +430,7 @@ public sealed partial class MainForm : Form
             // later on the line. Only lines that also hold the looked-up quote text are used.
             if (lines[i].StartsWith(prefix, ignoreCase) || (lines[i].StartsWith(key, ignoreCase) && lines[i].Length > key.Length && Char.IsWhiteSpace(lines[i], key.Length) && lines[i].IndexOf(equalsSign) > -1))
             {
-                if (lines[i].IndexOf(StringLookup.btg((-1445330342))) > -1)
+                if (lines[i].IndexOf(StringLookup.btg(-1445330342)) > -1)
                 {
                     return lines[i].Substring(lines[i].IndexOf(equalsSign) + 1).Trim().Trim('"');
                 }
@@ -445,15 +445,15 @@ public sealed partial class MainForm : Form
     public string ReadKeyValue(ref StringCollection lines, string key)
     {
         // This overload splits on a different separator from the other lookups.
-        string prefix = key + (StringLookup.btg((-1445417940)));
+        string prefix = key + (StringLookup.btg(-1445417940));
         
         for (int i = 0; i < lines.Count; i++)
         {
-            if (lines[i].StartsWith(prefix, ignoreCase) || (lines[i].StartsWith(key, ignoreCase) && lines[i].Length > key.Length && Char.IsWhiteSpace(lines[i], key.Length) && lines[i].IndexOf(StringLookup.btg((-1445417940))) > -1))
+            if (lines[i].StartsWith(prefix, ignoreCase) || (lines[i].StartsWith(key, ignoreCase) && lines[i].Length > key.Length && Char.IsWhiteSpace(lines[i], key.Length) && lines[i].IndexOf(StringLookup.btg(-1445417940)) > -1))
             {
-                if (lines[i].IndexOf(StringLookup.btg((-1445330342))) > -1)
+                if (lines[i].IndexOf(StringLookup.btg(-1445330342)) > -1)
                 {
-                    return lines[i].Substring(lines[i].IndexOf(StringLookup.btg((-1445417940))) + 1).Trim().Trim('"');
+                    return lines[i].Substring(lines[i].IndexOf(StringLookup.btg(-1445417940)) + 1).Trim().Trim('"');
                 }
             }
         }
@@ -469,7 +469,7 @@ public sealed partial class MainForm : Form
         {
             if (lines[i].StartsWith(prefix, ignoreCase) || (lines[i].StartsWith(key, ignoreCase) && lines[i].Length > key.Length && Char.IsWhiteSpace(lines[i], key.Length) && lines[i].IndexOf(equalsSign) > -1))
             {
-                if (lines[i].IndexOf(StringLookup.btg((-1445330342))) > -1)
+                if (lines[i].IndexOf(StringLookup.btg(-1445330342)) > -1)
                 {
                     return lines[i].Substring(lines[i].IndexOf(equalsSign) + 1).Trim().Trim('"');
                 }
@@ -523,7 +523,7 @@ public sealed partial class MainForm : Form
             {
                 if (lines[i].StartsWith(spacedPrefix, ignoreCase) || lines[i].StartsWith(prefix, ignoreCase))
                 {
-                    if (lines[i].IndexOf(StringLookup.btg((-1445330342))) > -1)
+                    if (lines[i].IndexOf(StringLookup.btg(-1445330342)) > -1)
                     {
                         // Everything up to and including the first equalsSign is kept. raw writes the
                         // value as given; otherwise it is wrapped in the looked-up quote text.
@@ -531,7 +531,7 @@ public sealed partial class MainForm : Form
                         if (raw)
 						    lines[i] = lines[i].Substring(0, lines[i].IndexOf(equalsSign) + 1) + value;
                         else
-                            lines[i] = lines[i].Substring(0, lines[i].IndexOf(equalsSign) + 1) + (StringLookup.btg((-1445330342))) + value + (StringLookup.btg((-1445330342)));
+                            lines[i] = lines[i].Substring(0, lines[i].IndexOf(equalsSign) + 1) + (StringLookup.btg(-1445330342)) + value + (StringLookup.btg(-1445330342));
                         
                         break;
                     }
@@ -544,7 +544,7 @@ public sealed partial class MainForm : Form
     {
         // Output is cleared first, so the collection holds only this call's results.
         entries.Clear();
-        string marker = (StringLookup.btg((-1445417964)));
+        string marker = (StringLookup.btg(-1445417964));
         
         for (int i = 0; i < lines.Count; i++)
         {
@@ -556,14 +556,14 @@ public sealed partial class MainForm : Form
 
                     // A target starting with the looked-up marker is resolved through ain with '%'
                     // trimmed, so ain must already be loaded.
-                    if (target.StartsWith((StringLookup.btg((-1445258816)))))
+                    if (target.StartsWith((StringLookup.btg(-1445258816))))
                         target = GetSettingValue(ref ain, target.Trim(new char[]{'%'}));
 
                     // The length stops two characters short of the marker. With the last separator
                     // at index 5 and the marker at 15, this takes indices 6 to 12, seven
                     // characters.
                     string name = lines[i].Substring(lines[i].LastIndexOf(System.IO.Path.DirectorySeparatorChar) + 1, lines[i].IndexOf(marker, ignoreCase) - lines[i].LastIndexOf(System.IO.Path.DirectorySeparatorChar) - 3);
-                    entries.Add(name + (StringLookup.btg((-1445459727))) + target);
+                    entries.Add(name + (StringLookup.btg(-1445459727)) + target);
                 }
             }
         }
@@ -572,19 +572,19 @@ public sealed partial class MainForm : Form
     private void CollectPathEntries(ref StringCollection lines, string prefix, ref StringCollection entries)
     {
         entries.Clear();
-        string marker = (StringLookup.btg((-1445417984)));
+        string marker = (StringLookup.btg(-1445417984));
 
         for (int i = 0; i < lines.Count; i++)
         {
             // The prefix is compared without ignoreCase here, unlike the other searches.
             if (lines[i].StartsWith(prefix) && lines[i].IndexOf(marker, ignoreCase) > -1)
             {
-                string name = lines[i].Substring(0, lines[i].IndexOf(StringLookup.btg((-1445417872)))).Trim();
+                string name = lines[i].Substring(0, lines[i].IndexOf(StringLookup.btg(-1445417872))).Trim();
                 // The key starts 11 characters after the found text and is looked up in the same
                 // lines. If it is not found, the key itself is used as the target.
-                string target = GetSettingValue(ref lines, lines[i].Substring(lines[i].IndexOf(StringLookup.btg((-1445431650)), ignoreCase) + 11).Trim().Trim('"').Trim(new char[]{'%'}));
+                string target = GetSettingValue(ref lines, lines[i].Substring(lines[i].IndexOf(StringLookup.btg(-1445431650), ignoreCase) + 11).Trim().Trim('"').Trim(new char[]{'%'}));
 
-                entries.Add(name + (StringLookup.btg((-1445459727))) + target.Trim(new char[]{'&'}));
+                entries.Add(name + (StringLookup.btg(-1445459727)) + target.Trim(new char[]{'&'}));
             }
         }
     }
@@ -595,81 +595,81 @@ public sealed partial class MainForm : Form
         ProcessList(fileName, ref lines);
 
         // A key missing from the file leaves the key name itself in that slot.
-        textTable[50] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417862)));
-        textTable[1433] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417892)));
-        textTable[1443] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417906)));
-        textTable[1444] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417799)));
-        textTable[1445] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417836)));
-        textTable[1446] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417853)));
-        textTable[1447] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417734)));
-        textTable[1448] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417772)));
-        textTable[1449] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417791)));
-        textTable[1450] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417666)));
-        textTable[1451] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417705)));
-        textTable[1452] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417720)));
-        textTable[1453] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417632)));
-        textTable[1454] = ReadKeyValueStatic(ref lines, StringLookup.btg((-1445417636)));
+        textTable[50] = ReadKeyValueStatic(ref lines, StringLookup.btg(-1445417862));
+        textTable[1433] = ReadKeyValueStatic(ref lines, StringLookup.btg(-1445417892));
+        textTable[1443] = ReadKeyValueStatic(ref lines, StringLookup.btg(-1445417906));
+        textTable[1444] = ReadKeyValueStatic(ref lines, StringLookup.btg(-1445417799));
+        textTable[1445] = ReadKeyValueStatic(ref lines, StringLookup.btg(-1445417836));
+        textTable[1446] = ReadKeyValueStatic(ref lines, StringLookup.btg(-1445417853));
+        textTable[1447] = ReadKeyValueStatic(ref lines, StringLookup.btg(-1445417734));
+        textTable[1448] = ReadKeyValueStatic(ref lines, StringLookup.btg(-1445417772));
+        textTable[1449] = ReadKeyValueStatic(ref lines, StringLookup.btg(-1445417791));
+        textTable[1450] = ReadKeyValueStatic(ref lines, StringLookup.btg(-1445417666));
+        textTable[1451] = ReadKeyValueStatic(ref lines, StringLookup.btg(-1445417705));
+        textTable[1452] = ReadKeyValueStatic(ref lines, StringLookup.btg(-1445417720));
+        textTable[1453] = ReadKeyValueStatic(ref lines, StringLookup.btg(-1445417632));
+        textTable[1454] = ReadKeyValueStatic(ref lines, StringLookup.btg(-1445417636));
        
-        if (HasMatchingFile(StringLookup.btg((-1445438310))))
+        if (HasMatchingFile(StringLookup.btg(-1445438310)))
         {
-            MainForm.CopyFileWithFallback((StringLookup.btg((-1445438310))));
-            aqc = new FileEntry(string.Empty, sourcePath + (StringLookup.btg((-1445417655))));
+            MainForm.CopyFileWithFallback((StringLookup.btg(-1445438310)));
+            aqc = new FileEntry(string.Empty, sourcePath + (StringLookup.btg(-1445417655)));
             // The copied file is read with a 5000-character limit and then deleted.
             textTable[1435] = ReadPathBuffer(aqc.ResolvedPath, 5000u);
-            MainForm.DeleteFileIfExists(sourcePath + (StringLookup.btg((-1445417655))));
+            MainForm.DeleteFileIfExists(sourcePath + (StringLookup.btg(-1445417655)));
         }
 	}
 	
 	private void LoadAllSettings()
 	{
 	    // ain is loaded first because CollectLinkEntries later resolves targets through it.
-	    ProcessList(StringLookup.btg((-1445420696)), ref ain);
+	    ProcessList(StringLookup.btg(-1445420696), ref ain);
         
-        ProcessList(StringLookup.btg((-1445417543)), ref aif);
+        ProcessList(StringLookup.btg(-1445417543), ref aif);
         RemoveDuplicateSections(ref aif);
-        biz(ref aif, StringLookup.btg((-1445417558)), false);
+        biz(ref aif, StringLookup.btg(-1445417558), false);
 
-        ProcessList(StringLookup.btg((-1445417570)), ref aie);
+        ProcessList(StringLookup.btg(-1445417570), ref aie);
         RemoveDuplicateSections(ref aie);
-        ConfigUtil.hp(ref aie, StringLookup.btg((-1445417591)));
-        ConfigUtil.hp(ref aie, StringLookup.btg((-1445417491)));
-        biz(ref aie, StringLookup.btg((-1445417535)), false);
+        ConfigUtil.hp(ref aie, StringLookup.btg(-1445417591));
+        ConfigUtil.hp(ref aie, StringLookup.btg(-1445417491));
+        biz(ref aie, StringLookup.btg(-1445417535), false);
 
         // The two branches mirror each other, swapping which section names go to ConfigUtil.hp and
         // which to biz.
         if (includeSecondaryFolders)
         {
-            ConfigUtil.hp(ref aie, StringLookup.btg((-1445418440)));
-            ConfigUtil.hp(ref aie, StringLookup.btg((-1445460208)));
-            biz(ref aie, StringLookup.btg((-1445418477)), false);
+            ConfigUtil.hp(ref aie, StringLookup.btg(-1445418440));
+            ConfigUtil.hp(ref aie, StringLookup.btg(-1445460208));
+            biz(ref aie, StringLookup.btg(-1445418477), false);
         }
         else
         {
-            ConfigUtil.hp(ref aie, StringLookup.btg((-1445418477)));
-            ConfigUtil.hp(ref aie, StringLookup.btg((-1445460173)));
-            biz(ref aie, StringLookup.btg((-1445418440)), false);
+            ConfigUtil.hp(ref aie, StringLookup.btg(-1445418477));
+            ConfigUtil.hp(ref aie, StringLookup.btg(-1445460173));
+            biz(ref aie, StringLookup.btg(-1445418440), false);
         }
 
-        biz(ref aie, StringLookup.btg((-1445418384)), false);
+        biz(ref aie, StringLookup.btg(-1445418384), false);
 
-        ProcessList(StringLookup.btg((-1445418400)), ref aip);
-        ProcessList(StringLookup.btg((-1445417139)), ref aih);
-        ProcessList(StringLookup.btg((-1445419891)), ref ajh);
-        ProcessList(StringLookup.btg((-1445419777)), ref aji);
-        ProcessList(StringLookup.btg((-1445419798)), ref ajj);
-        ProcessList(StringLookup.btg((-1445418414)), ref ajk);
+        ProcessList(StringLookup.btg(-1445418400), ref aip);
+        ProcessList(StringLookup.btg(-1445417139), ref aih);
+        ProcessList(StringLookup.btg(-1445419891), ref ajh);
+        ProcessList(StringLookup.btg(-1445419777), ref aji);
+        ProcessList(StringLookup.btg(-1445419798), ref ajj);
+        ProcessList(StringLookup.btg(-1445418414), ref ajk);
 
-        ProcessList(StringLookup.btg((-1445439643)), ref aig);
-        ProcessList(StringLookup.btg((-1445419886)), ref air);
+        ProcessList(StringLookup.btg(-1445439643), ref aig);
+        ProcessList(StringLookup.btg(-1445419886), ref air);
 
         // Duplicates are removed before air is searched, so the first section of each name is the
         // one read.
         RemoveDuplicateSections(ref air);
 
-        anj = GetSettingValue(ref air, StringLookup.btg((-1445418420)));
-        if (anj.Equals(StringLookup.btg((-1445418420))))
+        anj = GetSettingValue(ref air, StringLookup.btg(-1445418420));
+        if (anj.Equals(StringLookup.btg(-1445418420)))
         {
-            anj = StringLookup.btg((-1445418306));
+            anj = StringLookup.btg(-1445418306);
         }
         else
         {
@@ -678,42 +678,42 @@ public sealed partial class MainForm : Form
                 anj = anj.Substring(0, anj.IndexOf(System.IO.Path.DirectorySeparatorChar));
         }
 
-        ank = GetSettingValue(ref air, StringLookup.btg((-1445418327)));
-        if (ank.Equals(StringLookup.btg((-1445418327))))
+        ank = GetSettingValue(ref air, StringLookup.btg(-1445418327));
+        if (ank.Equals(StringLookup.btg(-1445418327)))
         {
-            ank = StringLookup.btg((-1445418344));
+            ank = StringLookup.btg(-1445418344);
         }
         
         azg.Text = System.IO.Path.DirectorySeparatorChar + ank;
 
         // Each test accepts either of two names, but always loads the second name of the pair.
-        if (System.IO.File.Exists(workingFolder + (StringLookup.btg((-1445418252)))) || System.IO.File.Exists(workingFolder + (StringLookup.btg((-1445320164)))))
+        if (System.IO.File.Exists(workingFolder + (StringLookup.btg(-1445418252))) || System.IO.File.Exists(workingFolder + (StringLookup.btg(-1445320164))))
         {
-            LoadConfigFile(StringLookup.btg((-1445320164)));
+            LoadConfigFile(StringLookup.btg(-1445320164));
         }
-        else if (System.IO.File.Exists(workingFolder + (StringLookup.btg((-1445418266)))) || System.IO.File.Exists(workingFolder + (StringLookup.btg((-1445320065)))))
+        else if (System.IO.File.Exists(workingFolder + (StringLookup.btg(-1445418266))) || System.IO.File.Exists(workingFolder + (StringLookup.btg(-1445320065))))
         {
-            LoadConfigFile(StringLookup.btg((-1445320065)));
+            LoadConfigFile(StringLookup.btg(-1445320065));
         }
-        else if (System.IO.File.Exists(workingFolder + (StringLookup.btg((-1445418288)))) || System.IO.File.Exists(workingFolder + (StringLookup.btg((-1445418302)))))
+        else if (System.IO.File.Exists(workingFolder + (StringLookup.btg(-1445418288))) || System.IO.File.Exists(workingFolder + (StringLookup.btg(-1445418302))))
         {
-            LoadConfigFile((StringLookup.btg((-1445418302))));
+            LoadConfigFile((StringLookup.btg(-1445418302)));
         }
         else
         {
             // With no configuration file found, the process exits with code 0 after the message.
-            MessageBox.Show((StringLookup.btg((-1445418180))));
+            MessageBox.Show((StringLookup.btg(-1445418180)));
             Environment.Exit(0);
         }
 
-        CollectLinkEntries(ref ain, (StringLookup.btg((-1445418160))), ref ala);
+        CollectLinkEntries(ref ain, (StringLookup.btg(-1445418160)), ref ala);
 
         akz.Clear();
-        akz.AddRange(MainForm.GetFilteredSectionLines(ref aig, (StringLookup.btg((-1445439518))), string.Empty));
-        akz.AddRange(MainForm.GetFilteredSectionLines(ref aig, (StringLookup.btg((-1445418073))), string.Empty));
-        akz.AddRange(MainForm.GetFilteredSectionLines(ref aig, (StringLookup.btg((-1445418084))), string.Empty));
+        akz.AddRange(MainForm.GetFilteredSectionLines(ref aig, (StringLookup.btg(-1445439518)), string.Empty));
+        akz.AddRange(MainForm.GetFilteredSectionLines(ref aig, (StringLookup.btg(-1445418073)), string.Empty));
+        akz.AddRange(MainForm.GetFilteredSectionLines(ref aig, (StringLookup.btg(-1445418084)), string.Empty));
         
-        CollectPathEntries(ref aik, (StringLookup.btg((-1445418110))), ref alb);
+        CollectPathEntries(ref aik, (StringLookup.btg(-1445418110)), ref alb);
 
         StringCollection lines = new StringCollection();
 
@@ -723,12 +723,12 @@ public sealed partial class MainForm : Form
         ajr.Clear();
         ajs.Clear();
 
-        if (HasMatchingFile(StringLookup.btg((-1445418033))))
+        if (HasMatchingFile(StringLookup.btg(-1445418033)))
         {
-            ProcessList(StringLookup.btg((-1445418945)), ref lines);
-            ajo.AddRange(MainForm.GetFilteredSectionLines(ref lines, (StringLookup.btg((-1445418961))), string.Empty));
-            ajp.AddRange(MainForm.GetFilteredSectionLines(ref lines, (StringLookup.btg((-1445418985))), string.Empty));
-            ajq.AddRange(MainForm.GetFilteredSectionLines(ref lines, (StringLookup.btg((-1445418984))), string.Empty));
+            ProcessList(StringLookup.btg(-1445418945), ref lines);
+            ajo.AddRange(MainForm.GetFilteredSectionLines(ref lines, (StringLookup.btg(-1445418961)), string.Empty));
+            ajp.AddRange(MainForm.GetFilteredSectionLines(ref lines, (StringLookup.btg(-1445418985)), string.Empty));
+            ajq.AddRange(MainForm.GetFilteredSectionLines(ref lines, (StringLookup.btg(-1445418984)), string.Empty));
 
             // aqv ends as one more than the largest index found and is never lowered. With indexes
             // 3 and 7 and aqv at 0, it becomes 8. Convert.ToInt32 throws on non-numeric text.
@@ -739,7 +739,7 @@ public sealed partial class MainForm : Form
                     string number = entry.Substring(aqu.Length);
                     number = number.Substring(0, number.IndexOf('"'));
 
-                    if (!number.StartsWith((StringLookup.btg((-1445419007)))))
+                    if (!number.StartsWith((StringLookup.btg(-1445419007))))
                     {
                         int index = Convert.ToInt32(number);
 
@@ -749,8 +749,8 @@ public sealed partial class MainForm : Form
                 }
             }
 
-            ajr.AddRange(MainForm.GetFilteredSectionLines(ref lines, (StringLookup.btg((-1445247351))), string.Empty));
-            ajs.AddRange(MainForm.GetFilteredSectionLines(ref lines, (StringLookup.btg((-1445247247))), string.Empty));
+            ajr.AddRange(MainForm.GetFilteredSectionLines(ref lines, (StringLookup.btg(-1445247351)), string.Empty));
+            ajs.AddRange(MainForm.GetFilteredSectionLines(ref lines, (StringLookup.btg(-1445247247)), string.Empty));
         }
     }
 
@@ -784,8 +784,8 @@ public sealed partial class MainForm : Form
 	
 	private string FindEntryValue(string name)
 	{
-		string primaryKey = (StringLookup.btg((-1445418999))) + name + (StringLookup.btg((-1445418884)));
-        string secondaryKey = (StringLookup.btg((-1445418999))) + name + (StringLookup.btg((-1445418900)));
+		string primaryKey = (StringLookup.btg(-1445418999)) + name + (StringLookup.btg(-1445418884));
+        string secondaryKey = (StringLookup.btg(-1445418999)) + name + (StringLookup.btg(-1445418900));
 
         // The first key is searched through all lines before the second is tried, so it wins
         // wherever it appears. null means neither was found.
@@ -793,7 +793,7 @@ public sealed partial class MainForm : Form
         {
             if (ajh[i].StartsWith(primaryKey, ignoreCase))
             {
-                return ajh[i].Substring(ajh[i].IndexOf(StringLookup.btg((-1445330342)))).Trim('"');
+                return ajh[i].Substring(ajh[i].IndexOf(StringLookup.btg(-1445330342))).Trim('"');
             }
         }
 
@@ -801,7 +801,7 @@ public sealed partial class MainForm : Form
         {
             if (ajh[i].StartsWith(secondaryKey, ignoreCase))
             {
-                return ajh[i].Substring(ajh[i].IndexOf(StringLookup.btg((-1445330342)))).Trim('"');
+                return ajh[i].Substring(ajh[i].IndexOf(StringLookup.btg(-1445330342))).Trim('"');
             }
         }
 
@@ -812,18 +812,18 @@ public sealed partial class MainForm : Form
 	{
         // ahy is cleared on every call, whether or not a value is found.
         ahy = false;
-        string firstKey = (StringLookup.btg((-1445418913))) + name + (StringLookup.btg((-1445418929)));
-        string secondKey = (StringLookup.btg((-1445418822))) + name + (StringLookup.btg((-1445418929)));
-        string thirdKey = (StringLookup.btg((-1445418839))) + name + (StringLookup.btg((-1445418861)));
-        string fourthKey = (StringLookup.btg((-1445418913))) + name + (StringLookup.btg((-1445418870)));
-        string fifthKey = (StringLookup.btg((-1445418822))) + name + (StringLookup.btg((-1445418870)));
+        string firstKey = (StringLookup.btg(-1445418913)) + name + (StringLookup.btg(-1445418929));
+        string secondKey = (StringLookup.btg(-1445418822)) + name + (StringLookup.btg(-1445418929));
+        string thirdKey = (StringLookup.btg(-1445418839)) + name + (StringLookup.btg(-1445418861));
+        string fourthKey = (StringLookup.btg(-1445418913)) + name + (StringLookup.btg(-1445418870));
+        string fifthKey = (StringLookup.btg(-1445418822)) + name + (StringLookup.btg(-1445418870));
 
         // The first three keys take precedence over the last two regardless of line order.
         for (int i = 0; i < aji.Count; i++)
         {
             if (aji[i].StartsWith(firstKey, ignoreCase) || aji[i].StartsWith(secondKey, ignoreCase) || aji[i].StartsWith(thirdKey, ignoreCase))
             {
-                return aji[i].Substring(aji[i].IndexOf(StringLookup.btg((-1445330342)))).Trim('"');
+                return aji[i].Substring(aji[i].IndexOf(StringLookup.btg(-1445330342))).Trim('"');
             }
         }
 
@@ -831,7 +831,7 @@ public sealed partial class MainForm : Form
         {
             if (aji[i].StartsWith(fourthKey, ignoreCase) || aji[i].StartsWith(fifthKey, ignoreCase))
             {
-                return aji[i].Substring(aji[i].IndexOf(StringLookup.btg((-1445330342)))).Trim('"');
+                return aji[i].Substring(aji[i].IndexOf(StringLookup.btg(-1445330342))).Trim('"');
             }
         }
 
@@ -841,14 +841,14 @@ public sealed partial class MainForm : Form
 	private string FindPrimarySetting(string name)
 	{
         ahy = false;
-        string firstKey = name + (StringLookup.btg((-1445418772)));
-        string secondKey = name + (StringLookup.btg((-1445418797)));
+        string firstKey = name + (StringLookup.btg(-1445418772));
+        string secondKey = name + (StringLookup.btg(-1445418797));
         
         for (int i = 0; i < ajj.Count; i++)
         {
             if (ajj[i].StartsWith(firstKey, ignoreCase))
             {
-                return ajj[i].Substring(ajj[i].IndexOf(StringLookup.btg((-1445330342)))).Trim('"');
+                return ajj[i].Substring(ajj[i].IndexOf(StringLookup.btg(-1445330342))).Trim('"');
             }
         }
 
@@ -856,7 +856,7 @@ public sealed partial class MainForm : Form
         {
             if (ajj[i].StartsWith(secondKey, ignoreCase))
             {
-                return ajj[i].Substring(ajj[i].IndexOf(StringLookup.btg((-1445330342)))).Trim('"');
+                return ajj[i].Substring(ajj[i].IndexOf(StringLookup.btg(-1445330342))).Trim('"');
             }
         }
 
@@ -866,14 +866,14 @@ public sealed partial class MainForm : Form
 	private string FindSecondarySetting(string name)
 	{
         ahy = false;
-        string firstKey = name + (StringLookup.btg((-1445418772)));
-        string secondKey = name + (StringLookup.btg((-1445418797)));
+        string firstKey = name + (StringLookup.btg(-1445418772));
+        string secondKey = name + (StringLookup.btg(-1445418797));
 
         for (int i = 0; i < ajk.Count; i++)
         {
             if (ajk[i].StartsWith(firstKey, ignoreCase))
             {
-                return ajk[i].Substring(ajk[i].IndexOf(StringLookup.btg((-1445330342)))).Trim('"');
+                return ajk[i].Substring(ajk[i].IndexOf(StringLookup.btg(-1445330342))).Trim('"');
             }
         }
 
@@ -881,7 +881,7 @@ public sealed partial class MainForm : Form
         {
             if (ajk[i].StartsWith(secondKey, ignoreCase))
             {
-                return ajk[i].Substring(ajk[i].IndexOf(StringLookup.btg((-1445330342)))).Trim('"');
+                return ajk[i].Substring(ajk[i].IndexOf(StringLookup.btg(-1445330342))).Trim('"');
             }
         }
 
@@ -920,7 +920,7 @@ public sealed partial class MainForm : Form
 			string trimmed = lines[i].Trim();
             // Lines that trim to empty or to the looked-up text are dropped. Kept lines retain
             // their original spacing.
-            if (trimmed.Length != 0 && !trimmed.Equals(StringLookup.btg((-1445418809))))
+            if (trimmed.Length != 0 && !trimmed.Equals(StringLookup.btg(-1445418809)))
 				kept.Add(lines[i]);
 		}
 		
@@ -942,7 +942,7 @@ public sealed partial class MainForm : Form
 		{
 			// Lines before the first section header are dropped. A header seen before, ignoring
 			// case, is not added again.
-			if (lines[i].StartsWith((StringLookup.btg((-1445322295)))))
+			if (lines[i].StartsWith((StringLookup.btg(-1445322295))))
 			{
 				string key = lines[i].ToLowerInvariant();
 				
@@ -977,7 +977,7 @@ public sealed partial class MainForm : Form
             // true.
             if (Convert.ToInt32(ch) > 255)
             {
-                MessageBox.Show(this.Owner, textTable[925] + (StringLookup.btg((-1445439494))) + text + (StringLookup.btg((-1445233652))) + textTable[926], textTable[7], MessageBoxButtons.OK, MessageBoxIcon.Error);
+                MessageBox.Show(this.Owner, textTable[925] + (StringLookup.btg(-1445439494)) + text + (StringLookup.btg(-1445233652)) + textTable[926], textTable[7], MessageBoxButtons.OK, MessageBoxIcon.Error);
                 return false;
             }
         }

@@ -16,7 +16,7 @@ public sealed partial class MainForm : Form
     /// </summary>
     private void OnFirstBoxTextChanged(object a, EventArgs b)
     {
-        this.keyBox4.Text = this.keyBox4.Text.Replace((string)StringLookup.Get(-1445321028L), string.Empty);
+        this.keyBox4.Text = this.keyBox4.Text.Replace(StringLookup.Get(-1445321028L), string.Empty);
         if (this.keyBox4.Text.Length == 5)
         {
             this.keyBox5.Focus();
@@ -25,7 +25,7 @@ public sealed partial class MainForm : Form
 
     private void OnSecondBoxTextChanged(object a, EventArgs b)
     {
-        this.keyBox5.Text = this.keyBox5.Text.Replace((string)StringLookup.Get(-1445321028L), string.Empty);
+        this.keyBox5.Text = this.keyBox5.Text.Replace(StringLookup.Get(-1445321028L), string.Empty);
     }
 
     private void OnBoxKeyPress(object a, KeyPressEventArgs b)
@@ -143,7 +143,7 @@ public sealed partial class MainForm : Form
     private void AddListEntry(object a, EventArgs b)
     {
         string text = this.entryBox.Text.Trim();
-        if (text.StartsWith((string)StringLookup.Get(-1445330342L)) && text.EndsWith((string)StringLookup.Get(-1445330342L)))
+        if (text.StartsWith(StringLookup.Get(-1445330342L)) && text.EndsWith(StringLookup.Get(-1445330342L)))
         {
             // Trim removes every leading and trailing quote, not just one pair. For example, ""a""
             // becomes a.
@@ -264,7 +264,7 @@ public sealed partial class MainForm : Form
             if (this.wizard.NextButton.Focused)
             {
                 string str = (string)this.optionsBag.GetValue(this.lang[0x44]);
-                if (str.EndsWith((string)StringLookup.Get(-1445258816L)) && (currentVersion < requiredVersion))
+                if (str.EndsWith(StringLookup.Get(-1445258816L)) && (currentVersion < requiredVersion))
                 {
                     MessageBox.Show(this.Owner, this.lang[0x3b3], this.lang[0x44], MessageBoxButtons.OK, MessageBoxIcon.Hand);
                     this.optionsTabs.SelectedTab = this.generalTab;
@@ -344,11 +344,11 @@ public sealed partial class MainForm : Form
         };
         for (int i = 0; i < primaryEntries.Count; i++)
         {
-            dialog.PrimaryTextBox.AppendText(((string)primaryEntries[i]) + ((string)StringLookup.Get(-1445439494L)));
+            dialog.PrimaryTextBox.AppendText(((string)primaryEntries[i]) + StringLookup.Get(-1445439494L));
         }
         for (int j = 0; j < this.secondaryEntries.Count; j++)
         {
-            dialog.SecondaryTextBox.AppendText(((string)this.secondaryEntries[j]) + ((string)StringLookup.Get(-1445439494L)));
+            dialog.SecondaryTextBox.AppendText(((string)this.secondaryEntries[j]) + StringLookup.Get(-1445439494L));
         }
         DialogResult result = dialog.ShowDialog();
         if (result == DialogResult.OK)
@@ -440,7 +440,7 @@ public sealed partial class MainForm : Form
         OpenFileDialog dialog = new OpenFileDialog
         {
             Title = this.lang[0x54],
-            Filter = this.lang[0x1e2] + ((string)StringLookup.Get(-1445024503L))
+            Filter = this.lang[0x1e2] + StringLookup.Get(-1445024503L)
         };
         if (dialog.ShowDialog() == DialogResult.OK)
         {
@@ -460,7 +460,7 @@ public sealed partial class MainForm : Form
             ListEntry item = (ListEntry)this.packageList.Items[i];
             if (Path.GetDirectoryName(item.GetPath()).Equals(str))
             {
-                MessageBox.Show(this.Owner, this.lang[0x19c] + ((string)StringLookup.Get(-1445233652L)) + str, this.lang[0x19d], MessageBoxButtons.OK, MessageBoxIcon.Asterisk);
+                MessageBox.Show(this.Owner, this.lang[0x19c] + StringLookup.Get(-1445233652L) + str, this.lang[0x19d], MessageBoxButtons.OK, MessageBoxIcon.Asterisk);
                 return;
             }
         }
@@ -468,7 +468,7 @@ public sealed partial class MainForm : Form
         // If the companion file is missing, it is copied in from the parent folder. Success means
         // ImportPackage; any failure in the lookup or copy is swallowed and the path falls back to
         // AddPackage.
-        if (File.Exists(str + ((string)StringLookup.Get(-1445401427L))))
+        if (File.Exists(str + StringLookup.Get(-1445401427L)))
         {
             flag = true;
         }
@@ -478,11 +478,11 @@ public sealed partial class MainForm : Form
             {
                 // A directory with no separator makes LastIndexOf return -1, so Substring throws,
                 // and the catch below routes the path to AddPackage.
-                string str2 = str.Substring(0, str.LastIndexOf(Path.DirectorySeparatorChar)) + ((string)StringLookup.Get(-1445401427L));
+                string str2 = str.Substring(0, str.LastIndexOf(Path.DirectorySeparatorChar)) + StringLookup.Get(-1445401427L);
                 if (File.Exists(str2))
                 {
-                    File.Copy(str2, str + ((string)StringLookup.Get(-1445401427L)));
-                    if (File.Exists(str + ((string)StringLookup.Get(-1445401427L))))
+                    File.Copy(str2, str + StringLookup.Get(-1445401427L));
+                    if (File.Exists(str + StringLookup.Get(-1445401427L)))
                     {
                         flag = true;
                     }
@@ -535,7 +535,7 @@ public sealed partial class MainForm : Form
                 {
                     // Only the first file returned for each chosen folder is passed on. GetFiles
                     // does not guarantee any order, so which file that is can vary.
-                    this.AddFileByPath(Directory.GetFiles(str2, (string)StringLookup.Get(-1445024410L))[0]);
+                    this.AddFileByPath(Directory.GetFiles(str2, StringLookup.Get(-1445024410L))[0]);
                 }
             }
             picker.Dispose();
@@ -552,9 +552,9 @@ public sealed partial class MainForm : Form
     {
         try
         {
-            foreach (string str in Directory.GetFiles(a, (string)StringLookup.Get(-1445024410L)))
+            foreach (string str in Directory.GetFiles(a, StringLookup.Get(-1445024410L)))
             {
-                if (!str.EndsWith((string)StringLookup.Get(-1445024406L), this.pathComparison))
+                if (!str.EndsWith(StringLookup.Get(-1445024406L), this.pathComparison))
                 {
                     this.foundFolders.Add(a);
                     break;
@@ -631,7 +631,7 @@ public sealed partial class MainForm : Form
             ItemData item = (ItemData)this.itemList.SelectedItems[0].Tag;
             if (!labelRegex.IsMatch((string)item.GetValue(this.lang[0x504])))
             {
-                MessageBox.Show(this.Owner, this.lang[0x557] + ((string)StringLookup.Get(-1445455086L)) + item.GetName() + ((string)StringLookup.Get(-1445024444L)) + this.lang[0x504] + this.appTitle + this.lang[0x558] + ((string)StringLookup.Get(-1445233652L)) + this.lang[0x55a] + ((string)StringLookup.Get(-1445024433L)), this.lang[0x558], MessageBoxButtons.OK, MessageBoxIcon.Hand);
+                MessageBox.Show(this.Owner, this.lang[0x557] + StringLookup.Get(-1445455086L) + item.GetName() + StringLookup.Get(-1445024444L) + this.lang[0x504] + this.appTitle + this.lang[0x558] + StringLookup.Get(-1445233652L) + this.lang[0x55a] + StringLookup.Get(-1445024433L), this.lang[0x558], MessageBoxButtons.OK, MessageBoxIcon.Hand);
                 item.SetValue(this.lang[0x504], b.OldValue.ToString());
             }
             item = null;
@@ -645,7 +645,7 @@ public sealed partial class MainForm : Form
             item.SetName((string)item.GetValue(this.lang[0x505]));
             if (ItemData.Names.Contains(item.GetName()))
             {
-                MessageBox.Show(this.Owner, this.lang[0x557] + ((string)StringLookup.Get(-1445455086L)) + item.GetName() + ((string)StringLookup.Get(-1445024444L)) + this.lang[0x559], this.lang[0x270], MessageBoxButtons.OK, MessageBoxIcon.Hand);
+                MessageBox.Show(this.Owner, this.lang[0x557] + StringLookup.Get(-1445455086L) + item.GetName() + StringLookup.Get(-1445024444L) + this.lang[0x559], this.lang[0x270], MessageBoxButtons.OK, MessageBoxIcon.Hand);
                 string key = this.lang[0x505];
                 string oldName = b.OldValue.ToString();
                 item.SetName(oldName);
@@ -653,7 +653,7 @@ public sealed partial class MainForm : Form
             }
             else if (!nameRegex.IsMatch(item.GetName()))
             {
-                MessageBox.Show(this.Owner, this.lang[0x557] + ((string)StringLookup.Get(-1445455086L)) + item.GetName() + ((string)StringLookup.Get(-1445024444L)) + this.lang[0x505] + ((string)StringLookup.Get(-1445446358L)) + this.lang[0x558] + ((string)StringLookup.Get(-1445233652L)) + this.lang[0x55a] + ((string)StringLookup.Get(-1445024351L)), this.lang[0x558], MessageBoxButtons.OK, MessageBoxIcon.Hand);
+                MessageBox.Show(this.Owner, this.lang[0x557] + StringLookup.Get(-1445455086L) + item.GetName() + StringLookup.Get(-1445024444L) + this.lang[0x505] + StringLookup.Get(-1445446358L) + this.lang[0x558] + StringLookup.Get(-1445233652L) + this.lang[0x55a] + StringLookup.Get(-1445024351L), this.lang[0x558], MessageBoxButtons.OK, MessageBoxIcon.Hand);
                 string key = this.lang[0x505];
                 string oldName = b.OldValue.ToString();
                 item.SetName(oldName);
@@ -663,7 +663,7 @@ public sealed partial class MainForm : Form
             {
                 // The list text is rebuilt with the 1-based position. For example, an item at
                 // Index 2 shows 3.
-                this.itemList.SelectedItems[0].Text = this.lang[0x557] + (this.itemList.SelectedItems[0].Index + 1) + ((string)StringLookup.Get(-1445446358L)) + item.GetName();
+                this.itemList.SelectedItems[0].Text = this.lang[0x557] + (this.itemList.SelectedItems[0].Index + 1) + StringLookup.Get(-1445446358L) + item.GetName();
             }
         }
         else if (b.ChangedItem.Label.Equals(this.lang[0x506]))
@@ -671,7 +671,7 @@ public sealed partial class MainForm : Form
             ItemData item = (ItemData)this.itemList.SelectedItems[0].Tag;
             if (!nameRegex.IsMatch((string)item.GetValue(this.lang[0x506])))
             {
-                MessageBox.Show(this.Owner, this.lang[0x557] + ((string)StringLookup.Get(-1445455086L)) + item.GetName() + ((string)StringLookup.Get(-1445024444L)) + this.lang[0x506] + ((string)StringLookup.Get(-1445446358L)) + this.lang[0x558] + ((string)StringLookup.Get(-1445233652L)) + this.lang[0x55a] + ((string)StringLookup.Get(-1445024355L)), this.lang[0x558], MessageBoxButtons.OK, MessageBoxIcon.Hand);
+                MessageBox.Show(this.Owner, this.lang[0x557] + StringLookup.Get(-1445455086L) + item.GetName() + StringLookup.Get(-1445024444L) + this.lang[0x506] + StringLookup.Get(-1445446358L) + this.lang[0x558] + StringLookup.Get(-1445233652L) + this.lang[0x55a] + StringLookup.Get(-1445024355L), this.lang[0x558], MessageBoxButtons.OK, MessageBoxIcon.Hand);
                 item.SetValue(this.lang[0x506], b.OldValue.ToString());
             }
             item = null;
@@ -681,7 +681,7 @@ public sealed partial class MainForm : Form
             ItemData item = (ItemData)this.itemList.SelectedItems[0].Tag;
             if (!nameRegex.IsMatch((string)item.GetValue(this.lang[0x507])))
             {
-                MessageBox.Show(this.Owner, this.lang[0x557] + ((string)StringLookup.Get(-1445455086L)) + item.GetName() + ((string)StringLookup.Get(-1445024444L)) + this.lang[0x507] + ((string)StringLookup.Get(-1445446358L)) + this.lang[0x558] + ((string)StringLookup.Get(-1445233652L)) + this.lang[0x55a] + ((string)StringLookup.Get(-1445024351L)), this.lang[0x558], MessageBoxButtons.OK, MessageBoxIcon.Hand);
+                MessageBox.Show(this.Owner, this.lang[0x557] + StringLookup.Get(-1445455086L) + item.GetName() + StringLookup.Get(-1445024444L) + this.lang[0x507] + StringLookup.Get(-1445446358L) + this.lang[0x558] + StringLookup.Get(-1445233652L) + this.lang[0x55a] + StringLookup.Get(-1445024351L), this.lang[0x558], MessageBoxButtons.OK, MessageBoxIcon.Hand);
                 item.SetValue(this.lang[0x507], b.OldValue.ToString());
             }
             item = null;
@@ -691,7 +691,7 @@ public sealed partial class MainForm : Form
             ItemData item = (ItemData)this.itemList.SelectedItems[0].Tag;
             if (!nameRegex.IsMatch((string)item.GetValue(this.lang[0x508])))
             {
-                MessageBox.Show(this.Owner, this.lang[0x557] + ((string)StringLookup.Get(-1445455086L)) + item.GetName() + ((string)StringLookup.Get(-1445024444L)) + this.lang[0x508] + ((string)StringLookup.Get(-1445446358L)) + this.lang[0x558] + ((string)StringLookup.Get(-1445233652L)) + this.lang[0x55a] + ((string)StringLookup.Get(-1445024351L)), this.lang[0x558], MessageBoxButtons.OK, MessageBoxIcon.Hand);
+                MessageBox.Show(this.Owner, this.lang[0x557] + StringLookup.Get(-1445455086L) + item.GetName() + StringLookup.Get(-1445024444L) + this.lang[0x508] + StringLookup.Get(-1445446358L) + this.lang[0x558] + StringLookup.Get(-1445233652L) + this.lang[0x55a] + StringLookup.Get(-1445024351L), this.lang[0x558], MessageBoxButtons.OK, MessageBoxIcon.Hand);
                 item.SetValue(this.lang[0x508], b.OldValue.ToString());
             }
             item = null;
@@ -701,7 +701,7 @@ public sealed partial class MainForm : Form
             ItemData item = (ItemData)this.itemList.SelectedItems[0].Tag;
             if (!nameRegex.IsMatch((string)item.GetValue(this.lang[0x55b])))
             {
-                MessageBox.Show(this.Owner, this.lang[0x557] + ((string)StringLookup.Get(-1445455086L)) + item.GetName() + ((string)StringLookup.Get(-1445024444L)) + this.lang[0x55b] + ((string)StringLookup.Get(-1445446358L)) + this.lang[0x558] + ((string)StringLookup.Get(-1445233652L)) + this.lang[0x55a] + ((string)StringLookup.Get(-1445024351L)), this.lang[0x558], MessageBoxButtons.OK, MessageBoxIcon.Hand);
+                MessageBox.Show(this.Owner, this.lang[0x557] + StringLookup.Get(-1445455086L) + item.GetName() + StringLookup.Get(-1445024444L) + this.lang[0x55b] + StringLookup.Get(-1445446358L) + this.lang[0x558] + StringLookup.Get(-1445233652L) + this.lang[0x55a] + StringLookup.Get(-1445024351L), this.lang[0x558], MessageBoxButtons.OK, MessageBoxIcon.Hand);
                 item.SetValue(this.lang[0x55b], b.OldValue.ToString());
             }
             item = null;
@@ -711,7 +711,7 @@ public sealed partial class MainForm : Form
             ItemData item = (ItemData)this.itemList.SelectedItems[0].Tag;
             if (!nameRegex.IsMatch((string)item.GetValue(this.lang[0x509])))
             {
-                MessageBox.Show(this.Owner, this.lang[0x557] + ((string)StringLookup.Get(-1445455086L)) + item.GetName() + ((string)StringLookup.Get(-1445024444L)) + this.lang[0x509] + ((string)StringLookup.Get(-1445446358L)) + this.lang[0x558] + ((string)StringLookup.Get(-1445233652L)) + this.lang[0x55a] + ((string)StringLookup.Get(-1445024351L)), this.lang[0x558], MessageBoxButtons.OK, MessageBoxIcon.Hand);
+                MessageBox.Show(this.Owner, this.lang[0x557] + StringLookup.Get(-1445455086L) + item.GetName() + StringLookup.Get(-1445024444L) + this.lang[0x509] + StringLookup.Get(-1445446358L) + this.lang[0x558] + StringLookup.Get(-1445233652L) + this.lang[0x55a] + StringLookup.Get(-1445024351L), this.lang[0x558], MessageBoxButtons.OK, MessageBoxIcon.Hand);
                 item.SetValue(this.lang[0x509], b.OldValue.ToString());
             }
             item = null;
@@ -723,7 +723,7 @@ public sealed partial class MainForm : Form
             // labelRegex.
             if (!numberRegex.IsMatch((string)item.GetValue(this.lang[0x50e])))
             {
-                MessageBox.Show(this.Owner, this.lang[0x557] + ((string)StringLookup.Get(-1445455086L)) + item.GetName() + ((string)StringLookup.Get(-1445024444L)) + this.lang[0x50e] + ((string)StringLookup.Get(-1445446358L)) + this.lang[0x558] + ((string)StringLookup.Get(-1445233652L)) + this.lang[0x55a] + ((string)StringLookup.Get(-1445024373L)), this.lang[0x558], MessageBoxButtons.OK, MessageBoxIcon.Hand);
+                MessageBox.Show(this.Owner, this.lang[0x557] + StringLookup.Get(-1445455086L) + item.GetName() + StringLookup.Get(-1445024444L) + this.lang[0x50e] + StringLookup.Get(-1445446358L) + this.lang[0x558] + StringLookup.Get(-1445233652L) + this.lang[0x55a] + StringLookup.Get(-1445024373L), this.lang[0x558], MessageBoxButtons.OK, MessageBoxIcon.Hand);
                 item.SetValue(this.lang[0x50e], b.OldValue.ToString());
             }
             item = null;
@@ -904,7 +904,7 @@ public sealed partial class MainForm : Form
             }
             if (flag)
             {
-                result = MessageBox.Show(this.Owner, this.lang[600] + ((string)StringLookup.Get(-1445399037L)) + str2 + ((string)StringLookup.Get(-1445027025L)), this.lang[0x256], MessageBoxButtons.YesNo, MessageBoxIcon.Question);
+                result = MessageBox.Show(this.Owner, this.lang[600] + StringLookup.Get(-1445399037L) + str2 + StringLookup.Get(-1445027025L), this.lang[0x256], MessageBoxButtons.YesNo, MessageBoxIcon.Question);
                 if (result == DialogResult.Yes)
                 {
                     this.RenameFolder(str, str2);
@@ -927,10 +927,10 @@ public sealed partial class MainForm : Form
     /// </summary>
     public void RenameFolder(string a, string b)
     {
-        string path = this.presetFolder + a + ((string)StringLookup.Get(-1445447072L));
-        string str3 = this.presetFolder + a + ((string)StringLookup.Get(-1445433574L));
-        string str4 = this.presetFolder + b + ((string)StringLookup.Get(-1445447072L));
-        string str5 = this.presetFolder + b + ((string)StringLookup.Get(-1445433574L));
+        string path = this.presetFolder + a + StringLookup.Get(-1445447072L);
+        string str3 = this.presetFolder + a + StringLookup.Get(-1445433574L);
+        string str4 = this.presetFolder + b + StringLookup.Get(-1445447072L);
+        string str5 = this.presetFolder + b + StringLookup.Get(-1445433574L);
         if (!path.Equals(str4, this.pathComparison))
         {
             // Files at the target name are deleted first because File.Move throws when the
