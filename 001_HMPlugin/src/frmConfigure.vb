@@ -115,8 +115,8 @@ Public Class FrmConfigure
     End Sub
 
     ''' <summary>
-    ''' Returns False when a conversion throws, such as a non-numeric CheckTime. Fields assigned
-    ''' before the failing line keep their new values.
+    ''' Returns False when a conversion throws, such as a non-numeric CheckTime, or when the CPU value
+    ''' is out of range. Fields assigned before that keep their new values.
     ''' </summary>
     Private Function RetrieveValues() As Boolean
         Try
