@@ -151,7 +151,7 @@ Public Class CheckForUpdate
         Dim credential As NetworkCredential
 
         Try
-            page = "http://updates.example/cgi-bin/lastrelease.cgi?version=" & Release & _
+            page = "https://updates.example/cgi-bin/lastrelease.cgi?version=" & Release & _
                             "&OS=" & GetOSVersion() & _
                             "&ID=" & GetUniqueID()
             request = WebRequest.Create(page)

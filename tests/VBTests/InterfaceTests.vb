@@ -81,18 +81,24 @@ Public Class InterfaceTests
 
     ' The update server stand-in is the program's proxy; a newer release opens the version window,
     ' an equal one opens nothing. (A malformed page ends in a message box, so it is not run here.)
+    ' The stand-in answers over https alone, with a certificate for the server's name that this
+    ' user's Mono trusts while the test runs (cert-sync --user; the files it adds are removed after).
     <Fact>
     Public Sub CheckOpensTheVersionWindowOnlyForANewerRelease()
         Dim port As Integer
         Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
         l.Start() : port = CType(l.LocalEndpoint, Net.IPEndPoint).Port : l.Stop()
-        Dim page As String = IO.Path.GetTempFileName()
+        Dim page As String = IO.Path.GetTempFileName(), pem As String = IO.Path.GetTempFileName()
         IO.File.WriteAllText(page, ReleasePage("2.5"))
         Dim dir As String = AppDomain.CurrentDomain.BaseDirectory
         Do Until IO.File.Exists(IO.Path.Combine(dir, "stubs/UpdateServer/update_server.py"))
             dir = IO.Path.GetDirectoryName(dir.TrimEnd("/"c))
         Loop
-        Dim server As Process = Process.Start(New ProcessStartInfo("python3", String.Join(" ", IO.Path.Combine(dir, "stubs/UpdateServer/update_server.py"), port, page, 60)) With {.UseShellExecute = False})
+        Dim store As String = IO.Directory.CreateDirectory(IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), ".config/.mono")).FullName
+        Dim trusted As String() = IO.Directory.GetFiles(store, "*", IO.SearchOption.AllDirectories)
+        Process.Start(New ProcessStartInfo("openssl", "req -x509 -newkey rsa:2048 -nodes -days 1 -subj /O=" & IO.Path.GetFileName(pem) & "/CN=updates.example -addext subjectAltName=DNS:updates.example -keyout " & pem & " -out " & pem) With {.UseShellExecute = False, .RedirectStandardError = True}).WaitForExit()
+        Process.Start(New ProcessStartInfo("cert-sync", "--quiet --user " & pem) With {.UseShellExecute = False}).WaitForExit()
+        Dim server As Process = Process.Start(New ProcessStartInfo("python3", String.Join(" ", IO.Path.Combine(dir, "stubs/UpdateServer/update_server.py"), port, page, pem, 60)) With {.UseShellExecute = False})
         Try
             Dim ready As Boolean = False
             For i As Integer = 1 To 50
@@ -137,6 +143,10 @@ Public Class InterfaceTests
             Assert.Empty(Application.OpenForms.OfType(Of VersionInfo))
         Finally
             server.Kill()
+            For Each added As String In IO.Directory.GetFiles(store, "*", IO.SearchOption.AllDirectories).Except(trusted)
+                IO.File.Delete(added)
+            Next
+            IO.File.Delete(pem)
         End Try
     End Sub
 
