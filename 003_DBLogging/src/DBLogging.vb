@@ -315,8 +315,8 @@ Module MSSQL_Private
         Dim mystring As String
 
         Try
-            ' Login is required here even when integrated security is on.
-            If Priv_SQLServerName = "" Or Priv_Login = "" Then
+            ' Login is required only without integrated security, as in ConnectionString.
+            If Priv_SQLServerName = "" Or (Priv_Login = "" And Priv_UseIntegratedSecurity = False) Then
                 TestConnection = "Missing parameters"
                 Exit Function
             End If

@@ -69,6 +69,11 @@ Public Class DBLoggingTests
     <Fact>
     Public Sub TestConnectionWithExistingDatabaseSucceeds()
         Assert.Equal("Test connection completed succesfully", MSSQL_Private.TestConnection())
+        ' with integrated security no login is asked for: the connection is tried (and fails here,
+        ' where no Kerberos sign-in is to be had)
+        MSSQL_Private.Priv_UseIntegratedSecurity = True
+        MSSQL_Private.Priv_Login = ""
+        Assert.Equal("Connection failed", MSSQL_Private.TestConnection())
     End Sub
 
     ' TestConnection offers CREATE DATABASE (a message box) when CheckDBExistance gives False.
