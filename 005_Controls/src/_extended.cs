@@ -108,7 +108,8 @@ internal sealed class FileEntry : ListViewItem
 				// "D:\a\b\img.wim" with the project in "E:\p" gives "E:\p\b\img.wim".
 				var i = base_path.LastIndexOf(Path.DirectorySeparatorChar);
 				var h = string.Empty;
-				if (i > -1)
+				// An image directly in a drive root has no last folder and is not re-rooted.
+				if (i > 0 && base_path.LastIndexOf(Path.DirectorySeparatorChar, i - 1) > -1)
 				{
 					h = base_path.Substring(0, i);
 					h = h.Substring(0, h.LastIndexOf(Path.DirectorySeparatorChar));

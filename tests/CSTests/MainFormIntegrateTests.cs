@@ -113,6 +113,12 @@ public class MainFormIntegrateTests
 		MainFormHarness.Call(MainFormHarness.Get(form, "integrationAddonsRemove"), "OnClick", EventArgs.Empty);
 		ComboBox sources = (ComboBox)MainFormHarness.Get(form, "cbDriverSource");
 		Assert.Equal(new object[] { Path.Combine(root, "plain"), "plain" }, new[] { ((FileEntry)files.Items.Cast<ListViewItem>().Single()).FilePath, sources.Items[sources.Items.Count - 1] });
+		// a project file whose image lies in the root folder, with no copy beside the project: listed after the notice
+		File.WriteAllText(Path.Combine(root, "p.nliteos"), "ImageFile=/img.wim");
+		MainFormHarness.Accept();
+		MainFormHarness.Call(form, "AddFileIfNew", Path.Combine(root, "p.nliteos"), false);
+		Assert.Equal("/img.wim", ((FileEntry)files.Items[1]).ResolvedPath);
+		Assert.EndsWith(": /img.wim", MainFormHarness.LastMessage);
 		form.Dispose();
 		Directory.Delete(root, true);
 	}
