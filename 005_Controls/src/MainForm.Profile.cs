@@ -215,13 +215,13 @@ public sealed partial class MainForm : Form
             if (loadObject == 0 || loadObject == 1)
             {
                 #region Components
-                // All component flags start false except flag 11, which returns to its default.
-                // Only the matching lines below turn flags on.
+                // All component flags start false except flag 11, which returns to its default, and
+                // the driver option starts on. Only the matching lines below change them.
                 bool processall = false;
                 componentFlag14 = processall; componentFlag13 = processall; componentFlag12 = processall; componentFlag10 = processall;
                 componentFlag9 = processall; componentFlag8 = processall; componentFlag7 = processall; componentFlag6 = processall;
                 componentFlag5 = processall; componentFlag4 = processall; componentFlag3 = processall; componentFlag2 = processall; componentFlag1 = processall;
-                componentFlag11 = componentFlag11Default;
+                componentFlag11 = componentFlag11Default; driverOption = true;
                 // Uncheck everything.
                 foreach (TreeNode root in componentTree.Nodes)
                     componentTree.SetCheckState(root, NodeKind.NodeCheckState.Unchecked);
@@ -318,8 +318,7 @@ public sealed partial class MainForm : Form
                         driverFilterList.Add(options[i].ToLowerInvariant());
                 }
                 #endregion
-                // driverOption is true whenever LoadDriverList runs here.
-                driverOption = true; LoadDriverList();
+                LoadDriverList();
             }
 
 

@@ -86,23 +86,23 @@ public sealed partial class MainForm : Form
 				w.WriteLine(string.Concat(StringLookup.Get(-1445435807), resStrings[609], StringLookup.Get(-1445435797)));
 				#endregion
 				#region Toggles
-				if (DevolAnno) w.WriteLine(StringLookup.Get(-1445435812));
-				if (DevolImag) w.WriteLine(StringLookup.Get(-1445435837));
-				if (DevolIMDB) w.WriteLine(StringLookup.Get(-1445435726));
-				if (DevolJacI) w.WriteLine(StringLookup.Get(-1445435743));
-				if (DevolKor) w.WriteLine(StringLookup.Get(-1445435760));
-				if (DevolMCdI) w.WriteLine(StringLookup.Get(-1445435769));
-				if (DevolMCEn) w.WriteLine(StringLookup.Get(-1445435658));
-				if (DevolMCEF) w.WriteLine(StringLookup.Get(-1445435675));
-				if (DevolMedi) w.WriteLine(StringLookup.Get(-1445435692));
-				if (DevolMepa) w.WriteLine(StringLookup.Get(-1445435685));
-				if (DevolMDDF) w.WriteLine(StringLookup.Get(-1445435702));
-				if (DevolSpee) w.WriteLine(StringLookup.Get(-1445435591));
-				if (DevolTabL) w.WriteLine(StringLookup.Get(-1445435608));
-				if (DevolTerS) w.WriteLine(StringLookup.Get(-1445435617));
-				// This line is written when Optimize is off, unlike the toggles above, which are
-				// written when on.
-				if (!Optimize) w.WriteLine(StringLookup.Get(-1445435634));
+				if (componentFlag1) w.WriteLine(StringLookup.Get(-1445435812));
+				if (componentFlag2) w.WriteLine(StringLookup.Get(-1445435837));
+				if (componentFlag3) w.WriteLine(StringLookup.Get(-1445435726));
+				if (componentFlag4) w.WriteLine(StringLookup.Get(-1445435743));
+				if (componentFlag5) w.WriteLine(StringLookup.Get(-1445435760));
+				if (componentFlag6) w.WriteLine(StringLookup.Get(-1445435769));
+				if (componentFlag7) w.WriteLine(StringLookup.Get(-1445435658));
+				if (componentFlag8) w.WriteLine(StringLookup.Get(-1445435675));
+				if (componentFlag9) w.WriteLine(StringLookup.Get(-1445435692));
+				if (componentFlag10) w.WriteLine(StringLookup.Get(-1445435685));
+				if (componentFlag11) w.WriteLine(StringLookup.Get(-1445435702));
+				if (componentFlag12) w.WriteLine(StringLookup.Get(-1445435591));
+				if (componentFlag13) w.WriteLine(StringLookup.Get(-1445435608));
+				if (componentFlag14) w.WriteLine(StringLookup.Get(-1445435617));
+				// This line is written when the driver option is off, unlike the toggles above,
+				// which are written when on; ApplyProfile reads both back.
+				if (!driverOption) w.WriteLine(StringLookup.Get(-1445435634));
 				w.WriteLine(string.Empty);
 				#endregion
 				#region Lists

@@ -83,9 +83,10 @@ public class MainFormPresetTests
 			File.AppendAllLines(Path.Combine(export, "mine" + Side), new[] {
 				Section(-1445434867),
 				"Admin|path|source|False|key|target|False|True|False" }, System.Text.Encoding.Unicode);
-			// and a hotfix and an add-on section, as ApplyProfile finds them
+			// and a hotfix, an add-on and a components section (a toggle, the driver option off), as ApplyProfile finds them
+			string[] toggles = { StringLookup.Get(-1445435812), StringLookup.Get(-1445435634) };
 			File.AppendAllLines(Path.Combine(export, "mine" + Main), new[] {
-				Section(-1445431557), "kb1," + StringLookup.Get(-1445431575), Section(-1445431588), "/tmp/addons/pack.cab" }, System.Text.Encoding.Unicode);
+				Section(-1445431557), "kb1," + StringLookup.Get(-1445431575), Section(-1445431588), "/tmp/addons/pack.cab", Section(-1445434779) }.Concat(toggles), System.Text.Encoding.Unicode);
 			MainFormHarness.Accept(Path.Combine(export, "mine" + Main));
 			MainFormHarness.Call(form, "OnImportFileClick", form, EventArgs.Empty);
 			Assert.Equal("mine", list.Items.Count == 1 ? list.Items[0].Text : null);
@@ -96,6 +97,10 @@ public class MainFormPresetTests
 			// its hotfix in the package list, its add-on in the update list the run reads
 			Assert.Equal("kb1", ((ListView)MainFormHarness.Get(form, "packageList")).Items.Cast<ListViewItem>().Single().Text);
 			Assert.Equal("pack.cab", ((ListView)MainFormHarness.Get(form, "payloadList")).Items.Cast<ListViewItem>().Single().Text);
+			// saved again, it keeps both
+			MainFormHarness.Accept("again");
+			MainFormHarness.Call(form, "OnRenameProfileClick", form, EventArgs.Empty);
+			Assert.Subset(new System.Collections.Generic.HashSet<string>(File.ReadAllLines(Path.Combine(folder, "again" + Main))), new System.Collections.Generic.HashSet<string>(toggles));
 		}
 		finally
 		{
